@@ -1,0 +1,3 @@
+Partial Public Class CLS_Main
+
+End Class
