@@ -1,0 +1,15 @@
+#!/bin/bash
+# Builds everything (build.sh), starts the stand-in servers, runs the Visual Basic tests under Mono
+# (xvfb-run for the forms), stops the servers.  Exit code: that of the test run.
+set -e
+cd "$(dirname "$0")"
+./build.sh
+dotnet build -nologo -v:q -clp:ErrorsOnly tests/Tests.vbproj
+export MONO_IOMAP=all
+RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+set +e
+xvfb-run -a mono "$RUNNER" out/tests/Tests.dll -noshadow -parallel none "$@" | tee out/tests.log
+rc=${PIPESTATUS[0]}
+# The plain closing line: N passed, N failed.
+tail -5 out/tests.log | sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/echo "tests: $((\1-\3-\4-\2)) passed, $((\3+\2)) failed, \4 skipped"/p' | sh
+exit $rc
