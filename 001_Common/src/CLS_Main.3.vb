@@ -45,7 +45,7 @@ Partial Public Class CLS_Main
     End Sub
 
 
-    Public Shared Function Is_number(ByRef Text_Box As SHB_TextBox, ByVal Tol_adad As Integer, ByRef Tedad_Ashar As Integer, ByRef Key As Char, Optional ByVal ShowError As Boolean = True) As String
+    Public Overloads Shared Function Is_number(ByRef Text_Box As SHB_TextBox, ByVal Tol_adad As Integer, ByRef Tedad_Ashar As Integer, ByRef Key As Char, Optional ByVal ShowError As Boolean = True) As String
         ' Key = a Pressed char that we want to test that it is numeric or not
         ' Tol_adad = Righ Side
         ' Tedad_Ashar = Left Side
@@ -175,7 +175,7 @@ Partial Public Class CLS_Main
     ''' <summary>
     ''' Same rules as the SHB_TextBox overload, for a plain TextBox.
     ''' </summary>
-    Public Shared Function Is_number(ByRef Text_Box As System.Windows.Forms.TextBox, ByVal Tol_adad As Integer, ByRef Tedad_Ashar As Integer, ByRef Key As Char, Optional ByVal ShowError As Boolean = True) As String
+    Public Overloads Shared Function Is_number(ByRef Text_Box As System.Windows.Forms.TextBox, ByVal Tol_adad As Integer, ByRef Tedad_Ashar As Integer, ByRef Key As Char, Optional ByVal ShowError As Boolean = True) As String
         ' Key = a Pressed char that we want to test that it is numeric or not
         ' Tol_adad = Righ Side
         ' Tedad_Ashar = Left Side
@@ -290,7 +290,7 @@ Partial Public Class CLS_Main
     ''' Returns the key code to accept, or 0 to refuse. key and mted are late bound, so they must
     ''' compare with numbers.
     ''' </summary>
-    Public Shared Function Is_number(ByRef t As System.Windows.Forms.TextBox, ByRef mted As Object, ByRef key As Object, Optional ByVal ShowError As Boolean = True) As Short
+    Public Overloads Shared Function Is_number(ByRef t As System.Windows.Forms.TextBox, ByRef mted As Object, ByRef key As Object, Optional ByVal ShowError As Boolean = True) As Short
 
         ' Backspace first selects the whole text and tints the box.
         If key = 8 Then Select_txt(t)

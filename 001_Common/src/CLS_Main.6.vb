@@ -30,7 +30,6 @@ Imports System.Drawing.Printing.PrintDocument
 Imports System.Drawing.Printing.PaperSize
 Imports System.Drawing.Printing.PrintPageEventArgs
 Imports System.Threading
-Imports System.Threading.ThreadStart
 Imports System.Windows.Forms
 Imports System.Windows.Forms.RichTextBox
 Imports ComponentFactory.Krypton.Toolkit

@@ -37,7 +37,7 @@ Partial Public Class CLS_Main
     Public Shared TOL_ASHAR As Integer
     Public Shared __WebService_Enable As Boolean
 
-    Public Shared __WS As Common.WebReference.WS_DRAVADEX_DEH
+    Public Shared __WS As Global.Common.WebReference.WS_DRAVADEX_DEH
     Public Shared _LastErrorCode, _LastErrorMessage As String
     Public Shared SAK_Path, SAK_DBNAME As String
     Public Shared FIELD_ARRAY As ArrayList

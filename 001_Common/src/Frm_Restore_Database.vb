@@ -38,7 +38,7 @@ Public Class Frm_Restore_Database
 
         ' Set only after all four registry values are written, so the program exits only when a
         ' restore is queued.
-        RESTORE_Should_Exit_Program = True
+        REC_USER.RESTORE_Should_Exit_Program = True
         Me.Close()
     End Sub
     Private Function Save_Restor_To_Registery() As Boolean

@@ -75,8 +75,8 @@ Partial Public Class CLS_Main
             Try
                 oDoc.Close(PSave)
                 oWord.Quit()
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(oDoc)
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(oWord)
+                If System.Runtime.InteropServices.Marshal.IsComObject(oDoc) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oDoc)
+                If System.Runtime.InteropServices.Marshal.IsComObject(oWord) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oWord)
                 oDoc = Nothing
                 oWord = Nothing
 
