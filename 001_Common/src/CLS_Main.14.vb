@@ -303,7 +303,7 @@ Partial Public Class CLS_Main
 
 #Region "   Get data serail hard   "
 
-    Private Shared drives As ArrayList
+    Private Shared drives As New ArrayList
 
     Public Shared Function Get_Volume_Drive(ByVal Drive As String, _
                                      Optional ByVal Noe As Noe_Drive = Noe_Drive.سريال_درايو) _

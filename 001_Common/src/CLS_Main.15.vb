@@ -7,7 +7,7 @@ Imports Common.CLS_Main
 Partial Public Class CLS_Main
 
 #Region "Script Table"
-    Public Shared _SCRIPT_NAME_TABLE As ArrayList
+    Public Shared _SCRIPT_NAME_TABLE As New ArrayList
 
     ''' <summary>
     ''' Builds a drop-and-create script for one table from sp_columns and sp_helpindex, with one

@@ -48,7 +48,7 @@ Imports Microsoft.VisualBasic.Compatibility.VB6
 
 Partial Public Class CLS_Main
 
-    Public Shared M2_FIELD_NAME_SP As ArrayList
+    Public Shared M2_FIELD_NAME_SP As New ArrayList
 
     Public Shared __DBNULL As String
 

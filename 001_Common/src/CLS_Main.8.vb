@@ -16,7 +16,7 @@ Imports System.Web.Mail
 Imports System.Management
 
 Partial Public Class CLS_Main
-    Public Shared M2_NOE_FIELD_SP As ArrayList
+    Public Shared M2_NOE_FIELD_SP As New ArrayList
 #Region "Lay/Dat du lieu vao dieu khien"
     ''' <summary>
     ''' Fills one control from the first row of dt, using the control's Tag as the column name. dt
