@@ -4,16 +4,16 @@ Imports System.Threading
 Partial Public Class CLS_Main
 
     ''' <summary>
-    ''' Controls that are not SHB_TextBox are never checked and always yield True. Separators "/",
+    ''' Controls that are not RALDATEC_TextBox are never checked and always yield True. Separators "/",
     ''' ":" and "," are stripped before the minimum length is tested, so "12:30" counts as 4
     ''' characters and passes the noeModat check.
     ''' </summary>
     Public Shared Function Chek_Ejbari_TextBox(ByVal pControl As Object) As Boolean
         Dim OK As Boolean = True
-        If TypeOf pControl Is GALVANIX.SHB_TextBox Then
+        If TypeOf pControl Is GALVANIX.RALDATEC_TextBox Then
             ' pControl stays declared as Object, so the members below are resolved late-bound at
             ' run time.
-            pControl = CType(pControl, GALVANIX.SHB_TextBox)
+            pControl = CType(pControl, GALVANIX.RALDATEC_TextBox)
             Dim v As String = pControl.Text.Replace("/", "").Replace(":", "").Replace(",", "")
             Select Case pControl.U_Type_Text
                 Case GALVANIX.Get_Noe.noeCode_Modiriat_Aghsat_var '4

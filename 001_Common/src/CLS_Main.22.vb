@@ -43,7 +43,7 @@ Partial Public Class CLS_Main
 
             Return dr
         End Function
-        Public Shared Function GetDataTarif(pValueNoeRecord As String, ByRef PBindingSource As BindingSource, pTable As CLS_Main.Noe_NameTable, Optional PDgv As GALVANIX.MyDataGrid = Nothing, Optional PNavigator As GALVANIX.SHB_Nevigator = Nothing, Optional PTextBoxMaxNumber As Control = Nothing, Optional PFrm As Control = Nothing, Optional ByRef Padd_Reocrd As Boolean = False, Optional ByVal PLeaveControl As Boolean = True, Optional ByVal PWhere As String = "", Optional POrder As String = "") As DataTable
+        Public Shared Function GetDataTarif(pValueNoeRecord As String, ByRef PBindingSource As BindingSource, pTable As CLS_Main.Noe_NameTable, Optional PDgv As GALVANIX.MyDataGrid = Nothing, Optional PNavigator As GALVANIX.RALDATEC_Nevigator = Nothing, Optional PTextBoxMaxNumber As Control = Nothing, Optional PFrm As Control = Nothing, Optional ByRef Padd_Reocrd As Boolean = False, Optional ByVal PLeaveControl As Boolean = True, Optional ByVal PWhere As String = "", Optional POrder As String = "") As DataTable
             Dim _SQLSelect As String
             _SQLSelect = "select * from " & pTable.ToString
 
@@ -192,7 +192,7 @@ Partial Public Class CLS_Main
             Return dr
         End Function
 
-        Public Shared Function GetDataTarif(ByVal PIdParent As Noe_Record, ByRef PBindingSource As BindingSource, Optional PDgv As GALVANIX.MyDataGrid = Nothing, Optional PNavigator As GALVANIX.SHB_Nevigator = Nothing, Optional PTextBoxMaxNumber As Control = Nothing, Optional PFrm As Control = Nothing, Optional ByRef Padd_Reocrd As Boolean = False, Optional ByVal PLeaveControl As Boolean = True, Optional ByVal PWhere As String = "", Optional POrder As String = "") As DataTable
+        Public Shared Function GetDataTarif(ByVal PIdParent As Noe_Record, ByRef PBindingSource As BindingSource, Optional PDgv As GALVANIX.MyDataGrid = Nothing, Optional PNavigator As GALVANIX.RALDATEC_Nevigator = Nothing, Optional PTextBoxMaxNumber As Control = Nothing, Optional PFrm As Control = Nothing, Optional ByRef Padd_Reocrd As Boolean = False, Optional ByVal PLeaveControl As Boolean = True, Optional ByVal PWhere As String = "", Optional POrder As String = "") As DataTable
             Dim _SQLSelect As String
             _SQLSelect = "select * from T_CODING where noe='" & PIdParent.GetHashCode & "' " & PWhere & " " & POrder
             Dim dataSourceg As DataTable
@@ -407,7 +407,7 @@ Partial Public Class CLS_Main
 
         End Function
         Private Shared Function Chek_Object1(pConrtol As Control) As Boolean
-            If TypeOf (pConrtol) Is GALVANIX.SHB_TextBox Then
+            If TypeOf (pConrtol) Is GALVANIX.RALDATEC_TextBox Then
                 If Chek_Ejbari_TextBox(pConrtol) = False Then
                     pConrtol.Focus()
                     Return False

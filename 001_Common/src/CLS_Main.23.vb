@@ -75,7 +75,7 @@ Partial Public Class CLS_Main
             Return dr
         End Function
 
-        Public Shared Function GetDataTarif(ByVal PIdParent As Noe_Record, ByRef PBindingSource As BindingSource, Optional ByVal PDgv As MyDataGrid = Nothing, Optional ByVal PNavigator As SHB_Nevigator = Nothing, Optional ByVal PTextBoxMaxNumber As Control = Nothing, Optional ByVal PFrm As Control = Nothing, Optional ByRef Padd_Reocrd As Boolean = False, _
+        Public Shared Function GetDataTarif(ByVal PIdParent As Noe_Record, ByRef PBindingSource As BindingSource, Optional ByVal PDgv As MyDataGrid = Nothing, Optional ByVal PNavigator As RALDATEC_Nevigator = Nothing, Optional ByVal PTextBoxMaxNumber As Control = Nothing, Optional ByVal PFrm As Control = Nothing, Optional ByRef Padd_Reocrd As Boolean = False, _
                            Optional ByVal PLeaveControl As Boolean = True, Optional ByVal PWhere As String = "", Optional ByVal POrder As String = "") As DataTable
 
             Dim PDt As DataTable
@@ -349,7 +349,7 @@ Partial Public Class CLS_Main
 
         Private Shared Function CheckTextBoxControl(ByVal pConrtol As Control) As Boolean
 
-            If TypeOf pConrtol Is SHB_TextBox AndAlso CLS_Main.Chek_Ejbari_TextBox(pConrtol) = False Then
+            If TypeOf pConrtol Is RALDATEC_TextBox AndAlso CLS_Main.Chek_Ejbari_TextBox(pConrtol) = False Then
                 pConrtol.Focus()
                 Return False
             End If

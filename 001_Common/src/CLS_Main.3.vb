@@ -45,7 +45,7 @@ Partial Public Class CLS_Main
     End Sub
 
 
-    Public Shared Function Is_number(ByRef Text_Box As SHB_TextBox, ByVal Tol_adad As Integer, ByRef Tedad_Ashar As Integer, ByRef Key As Char, Optional ByVal ShowError As Boolean = True) As String
+    Public Shared Function Is_number(ByRef Text_Box As RALDATEC_TextBox, ByVal Tol_adad As Integer, ByRef Tedad_Ashar As Integer, ByRef Key As Char, Optional ByVal ShowError As Boolean = True) As String
         ' Key = a Pressed char that we want to test that it is numeric or not
         ' Tol_adad = Righ Side
         ' Tedad_Ashar = Left Side
@@ -173,7 +173,7 @@ Partial Public Class CLS_Main
     End Function
 
     ''' <summary>
-    ''' Same rules as the SHB_TextBox overload, for a plain TextBox.
+    ''' Same rules as the RALDATEC_TextBox overload, for a plain TextBox.
     ''' </summary>
     Public Shared Function Is_number(ByRef Text_Box As System.Windows.Forms.TextBox, ByVal Tol_adad As Integer, ByRef Tedad_Ashar As Integer, ByRef Key As Char, Optional ByVal ShowError As Boolean = True) As String
         ' Key = a Pressed char that we want to test that it is numeric or not

@@ -104,7 +104,7 @@ Skip_Addrrr:
     ''' Returns the key code, or 0 to drop it: 46 is ".", 48 to 57 digits, 13 Enter, 8 Backspace, 27
     ''' Escape.
     ''' </summary>
-    Public Overloads Shared Function Is_number(ByRef t As SHB_TextBox, ByRef mted As Object, ByRef key As Object, Optional ByVal ShowError As Boolean = True) As Short
+    Public Overloads Shared Function Is_number(ByRef t As RALDATEC_TextBox, ByRef mted As Object, ByRef key As Object, Optional ByVal ShowError As Boolean = True) As Short
         Dim Pos_nokte As Integer, Len_Ashar As Integer
 
         If key = 8 Then
@@ -164,7 +164,7 @@ Skip_Addrrr:
         Return T.Value
     End Function
 
-    Public Overloads Shared Function Is_number(ByVal T As SHB_TextBox, ByVal Tol As Integer)
+    Public Overloads Shared Function Is_number(ByVal T As RALDATEC_TextBox, ByVal Tol As Integer)
         Dim Tededoo As String
         Tol = Tol + Tol \ 3
         If T.Text.Length <= Tol Then
@@ -218,14 +218,14 @@ Skip_Addrrr:
             ElseIf TypeOf Ctrl_To_Clear Is System.Windows.Forms.ComboBox Then
                 Dim c As ComboBox = Ctrl_To_Clear
                 c.SelectedIndex = -1
-            ElseIf TypeOf Ctrl_To_Clear Is GALVANIX.SHB_TextBox Then
-                Dim c As GALVANIX.SHB_TextBox = Ctrl_To_Clear
+            ElseIf TypeOf Ctrl_To_Clear Is GALVANIX.RALDATEC_TextBox Then
+                Dim c As GALVANIX.RALDATEC_TextBox = Ctrl_To_Clear
                 c.Text = ""
                 ' The property is set False and then True again, so its setter runs though the
                 ' final value is unchanged.
                 If c.U_Insert_Default = True Then c.U_Insert_Default = False : c.U_Insert_Default = True
-            ElseIf TypeOf Ctrl_To_Clear Is SHB_PictureBox Then
-                Dim c As SHB_PictureBox = Ctrl_To_Clear
+            ElseIf TypeOf Ctrl_To_Clear Is RALDATEC_PictureBox Then
+                Dim c As RALDATEC_PictureBox = Ctrl_To_Clear
                 c.DeletePicture()
             ElseIf TypeOf Ctrl_To_Clear Is System.Windows.Forms.MaskedTextBox Then
                 Dim c As MaskedTextBox = Ctrl_To_Clear

@@ -13,21 +13,21 @@ Partial Public Class CLS_Main
         Get_Value_Tag = Nothing
 
         ' The early return keeps the later blocks from also setting this control.
-        If TypeOf C2 Is GALVANIX.SHB_ComboBox Then
-            With CType(C2, GALVANIX.SHB_ComboBox)
+        If TypeOf C2 Is GALVANIX.RALDATEC_ComboBox Then
+            With CType(C2, GALVANIX.RALDATEC_ComboBox)
                 ' Needs both a Tag and a U_SaveField, otherwise the control is left unchanged.
                 If C2.Tag <> "" And Not .U_SaveField & "" = "" Then ._Set_Item(DR.Item(C2.Tag), .U_SaveField)
             End With
             Return True
         End If
-        If TypeOf C2 Is GALVANIX.SHB_TextBoxExc Then
+        If TypeOf C2 Is GALVANIX.RALDATEC_TextBoxExc Then
             If C2.Tag <> "" Then
-                With CType(C2, GALVANIX.SHB_TextBoxExc)
+                With CType(C2, GALVANIX.RALDATEC_TextBoxExc)
                     If IsDBNull(DR.Item(C2.Tag)) Then
                         C2.Text = ""
                     Else
-                        CType(C2, GALVANIX.SHB_TextBoxExc).U_SetItem(.U_SaveField, DR.Item(C2.Tag).ToString)
-                        CType(C2, GALVANIX.SHB_TextBoxExc).U_GetItemNameControl()
+                        CType(C2, GALVANIX.RALDATEC_TextBoxExc).U_SetItem(.U_SaveField, DR.Item(C2.Tag).ToString)
+                        CType(C2, GALVANIX.RALDATEC_TextBoxExc).U_GetItemNameControl()
                     End If
                 End With
             End If
@@ -88,21 +88,21 @@ Partial Public Class CLS_Main
             End If
         End If
 
-        If TypeOf C2 Is GALVANIX.SHB_PictureBox Then
+        If TypeOf C2 Is GALVANIX.RALDATEC_PictureBox Then
             If Not C2.Tag = "" Then
                 ' When True the column holds a file path, otherwise image bytes.
-                If CType(C2, GALVANIX.SHB_PictureBox).U_SavePath = True Then
+                If CType(C2, GALVANIX.RALDATEC_PictureBox).U_SavePath = True Then
                     If IsDBNull(DR.Item(C2.Tag)) Then
-                        CType(C2, GALVANIX.SHB_PictureBox).U_PathPicture = ""
-                        CType(C2, GALVANIX.SHB_PictureBox).U_Picture.Image = Nothing
+                        CType(C2, GALVANIX.RALDATEC_PictureBox).U_PathPicture = ""
+                        CType(C2, GALVANIX.RALDATEC_PictureBox).U_Picture.Image = Nothing
                     Else
-                        CType(C2, GALVANIX.SHB_PictureBox).U_PathPicture = DR.Item(C2.Tag)
-                        CType(C2, GALVANIX.SHB_PictureBox).U_Picture.Image = Load_Pic_To_Image(DR.Item(C2.Tag))
+                        CType(C2, GALVANIX.RALDATEC_PictureBox).U_PathPicture = DR.Item(C2.Tag)
+                        CType(C2, GALVANIX.RALDATEC_PictureBox).U_Picture.Image = Load_Pic_To_Image(DR.Item(C2.Tag))
                     End If
                 Else
                     If IsDBNull(DR.Item(C2.Tag)) Then
-                        CType(C2, GALVANIX.SHB_PictureBox).U_PathPicture = ""
-                        CType(C2, GALVANIX.SHB_PictureBox).U_Picture.Image = Nothing
+                        CType(C2, GALVANIX.RALDATEC_PictureBox).U_PathPicture = ""
+                        CType(C2, GALVANIX.RALDATEC_PictureBox).U_Picture.Image = Nothing
                     Else
                         Dim Data As Object = DR.Item(C2.Tag)
                         Dim ArrImages() As Byte = CType(Data, Byte())
@@ -111,9 +111,9 @@ Partial Public Class CLS_Main
                         Dim ms As New System.IO.MemoryStream(ArrImages)
                         ' Ten bytes or fewer count as no picture.
                         If ms.Length > 10 Then
-                            CType(C2, GALVANIX.SHB_PictureBox).U_Picture.Image = System.Drawing.Image.FromStream(ms)
+                            CType(C2, GALVANIX.RALDATEC_PictureBox).U_Picture.Image = System.Drawing.Image.FromStream(ms)
                         Else
-                            CType(C2, GALVANIX.SHB_PictureBox).U_Picture.Image = Nothing
+                            CType(C2, GALVANIX.RALDATEC_PictureBox).U_Picture.Image = Nothing
                         End If
                     End If
                 End If

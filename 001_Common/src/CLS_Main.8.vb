@@ -24,8 +24,8 @@ Partial Public Class CLS_Main
     ''' </summary>
     Private Shared Function Get_Value_Tag(ByVal dt As DataTable, ByVal C2 As System.Windows.Forms.Control, Optional ByVal ShowError As Boolean = True) As Boolean
 
-        If TypeOf C2 Is SHB_ComboBox Then
-            Dim C2_ As SHB_ComboBox = C2
+        If TypeOf C2 Is RALDATEC_ComboBox Then
+            Dim C2_ As RALDATEC_ComboBox = C2
             ' Appending "" turns a Nothing U_SaveField into "", so the combo is filled only when
             ' both Tag and U_SaveField are set.
             If C2.Tag <> "" And (C2_.U_SaveField & "") <> "" Then
@@ -36,12 +36,12 @@ Partial Public Class CLS_Main
             Return True
         End If
 
-        If TypeOf C2 Is SHB_TextBoxExc Then
+        If TypeOf C2 Is RALDATEC_TextBoxExc Then
             If C2.Tag <> "" Then
                 If IsDBNull(dt.Rows(0).Item(C2.Tag)) Then
                     C2.Text = ""
                 Else
-                    Dim C2_ As SHB_TextBoxExc = C2
+                    Dim C2_ As RALDATEC_TextBoxExc = C2
                     C2_.U_SetItem(C2_.U_SaveField, dt.Rows(0).Item(C2.Tag).ToString)
                     C2_.U_GetItemNameControl()
                 End If
@@ -109,22 +109,22 @@ Partial Public Class CLS_Main
 
             End If
         End If
-        If TypeOf (C2) Is SHB_PictureBox Then
+        If TypeOf (C2) Is RALDATEC_PictureBox Then
             If C2.Tag <> "" Then
                 ' With U_SavePath the column holds a file path to load from. Otherwise it holds
                 ' the image bytes themselves.
-                If CType(C2, SHB_PictureBox).U_SavePath = True Then
+                If CType(C2, RALDATEC_PictureBox).U_SavePath = True Then
                     If IsDBNull(dt.Rows(0).Item(C2.Tag)) Then
-                        CType(C2, SHB_PictureBox).U_PathPicture = ""
-                        CType(C2, SHB_PictureBox).U_Picture.Image = Nothing
+                        CType(C2, RALDATEC_PictureBox).U_PathPicture = ""
+                        CType(C2, RALDATEC_PictureBox).U_Picture.Image = Nothing
                     Else
-                        CType(C2, SHB_PictureBox).U_PathPicture = dt.Rows(0).Item(C2.Tag)
-                        CType(C2, SHB_PictureBox).U_Picture.Image = (Load_Pic_To_Image(dt.Rows(0).Item(C2.Tag)))
+                        CType(C2, RALDATEC_PictureBox).U_PathPicture = dt.Rows(0).Item(C2.Tag)
+                        CType(C2, RALDATEC_PictureBox).U_Picture.Image = (Load_Pic_To_Image(dt.Rows(0).Item(C2.Tag)))
                     End If
                 Else
                     If IsDBNull(dt.Rows(0).Item(C2.Tag)) Then
-                        CType(C2, SHB_PictureBox).U_PathPicture = ""
-                        CType(C2, SHB_PictureBox).U_Picture.Image = Nothing
+                        CType(C2, RALDATEC_PictureBox).U_PathPicture = ""
+                        CType(C2, RALDATEC_PictureBox).U_Picture.Image = Nothing
                     Else
                         Dim o As Object = dt.Rows(0).Item(C2.Tag)
                         Dim mybytearray() As Byte
@@ -135,9 +135,9 @@ Partial Public Class CLS_Main
                         ' for image columns.
                         If stream.Length > 10 Then
 
-                            CType(C2, SHB_PictureBox).U_Picture.Image = System.Drawing.Image.FromStream(stream)
+                            CType(C2, RALDATEC_PictureBox).U_Picture.Image = System.Drawing.Image.FromStream(stream)
                         Else
-                            CType(C2, SHB_PictureBox).U_Picture.Image = Nothing
+                            CType(C2, RALDATEC_PictureBox).U_Picture.Image = Nothing
                         End If
                     End If
                 End If

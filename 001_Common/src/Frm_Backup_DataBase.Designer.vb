@@ -23,13 +23,13 @@ Partial Class Frm_Backup_DataBase
         Me.t1 = New System.Windows.Forms.TextBox()
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog()
         Me.fb = New System.Windows.Forms.FolderBrowserDialog()
-        Me.c_run = New GALVANIX.SHB_ButtonKrypton()
-        Me.c_exit = New GALVANIX.SHB_ButtonKrypton()
+        Me.c_run = New GALVANIX.RALDATEC_ButtonKrypton()
+        Me.c_exit = New GALVANIX.RALDATEC_ButtonKrypton()
         Me.KryptonPanel1 = New ComponentFactory.Krypton.Toolkit.KryptonPanel()
         Me.rdo2 = New System.Windows.Forms.RadioButton()
         Me.rdo1 = New System.Windows.Forms.RadioButton()
         Me.prgPercent = New System.Windows.Forms.ProgressBar()
-        Me.c_save = New GALVANIX.SHB_ButtonKrypton()
+        Me.c_save = New GALVANIX.RALDATEC_ButtonKrypton()
         Me.KryptonLabel14 = New ComponentFactory.Krypton.Toolkit.KryptonLabel()
         Me.l_prog = New System.Windows.Forms.Label()
         Me.l_message = New System.Windows.Forms.Label()
@@ -210,11 +210,11 @@ Partial Class Frm_Backup_DataBase
     Friend WithEvents t1 As System.Windows.Forms.TextBox
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
     Friend WithEvents fb As System.Windows.Forms.FolderBrowserDialog
-    Friend WithEvents c_run As GALVANIX.SHB_ButtonKrypton
-    Friend WithEvents c_exit As GALVANIX.SHB_ButtonKrypton
+    Friend WithEvents c_run As GALVANIX.RALDATEC_ButtonKrypton
+    Friend WithEvents c_exit As GALVANIX.RALDATEC_ButtonKrypton
     Friend WithEvents KryptonPanel1 As ComponentFactory.Krypton.Toolkit.KryptonPanel
     Friend WithEvents KryptonLabel14 As ComponentFactory.Krypton.Toolkit.KryptonLabel
-    Friend WithEvents c_save As GALVANIX.SHB_ButtonKrypton
+    Friend WithEvents c_save As GALVANIX.RALDATEC_ButtonKrypton
     Friend WithEvents prgPercent As System.Windows.Forms.ProgressBar
     Friend WithEvents rdo2 As System.Windows.Forms.RadioButton
     Friend WithEvents rdo1 As System.Windows.Forms.RadioButton

@@ -30,11 +30,11 @@ Partial Class Frm_Change_Password
         Me.KryptonLabel2 = New ComponentFactory.Krypton.Toolkit.KryptonLabel
         Me.KryptonLabel3 = New ComponentFactory.Krypton.Toolkit.KryptonLabel
         Me.KryptonPanel1 = New ComponentFactory.Krypton.Toolkit.KryptonPanel
-        Me.ShB_Panel2 = New GALVANIX.SHB_Panel(Me.components)
+        Me.ShB_Panel2 = New GALVANIX.RALDATEC_Panel(Me.components)
         Me.SpecialLine1 = New GALVANIX.Tashrifat.SpecialLine
-        Me.c_cancel = New GALVANIX.SHB_ButtonKrypton
-        Me.c_ok = New GALVANIX.SHB_ButtonKrypton
-        Me.ShB_Panel1 = New GALVANIX.SHB_Panel(Me.components)
+        Me.c_cancel = New GALVANIX.RALDATEC_ButtonKrypton
+        Me.c_ok = New GALVANIX.RALDATEC_ButtonKrypton
+        Me.ShB_Panel1 = New GALVANIX.RALDATEC_Panel(Me.components)
         Me.SpecialLine2 = New GALVANIX.Tashrifat.SpecialLine
         CType(Me.KryptonPanel1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.KryptonPanel1.SuspendLayout()
@@ -298,10 +298,10 @@ Partial Class Frm_Change_Password
     Friend WithEvents KryptonLabel2 As ComponentFactory.Krypton.Toolkit.KryptonLabel
     Friend WithEvents KryptonLabel3 As ComponentFactory.Krypton.Toolkit.KryptonLabel
     Friend WithEvents KryptonPanel1 As ComponentFactory.Krypton.Toolkit.KryptonPanel
-    Friend WithEvents c_cancel As GALVANIX.SHB_ButtonKrypton
-    Friend WithEvents c_ok As GALVANIX.SHB_ButtonKrypton
-    Friend WithEvents ShB_Panel1 As GALVANIX.SHB_Panel
-    Friend WithEvents ShB_Panel2 As GALVANIX.SHB_Panel
+    Friend WithEvents c_cancel As GALVANIX.RALDATEC_ButtonKrypton
+    Friend WithEvents c_ok As GALVANIX.RALDATEC_ButtonKrypton
+    Friend WithEvents ShB_Panel1 As GALVANIX.RALDATEC_Panel
+    Friend WithEvents ShB_Panel2 As GALVANIX.RALDATEC_Panel
     Friend WithEvents SpecialLine1 As GALVANIX.Tashrifat.SpecialLine
     Friend WithEvents SpecialLine2 As GALVANIX.Tashrifat.SpecialLine
 End Class

@@ -23,9 +23,9 @@ Partial Class Frm_Find
         Me.KryptonPanel = New ComponentFactory.Krypton.Toolkit.KryptonPanel()
         Me.chk_open = New ComponentFactory.Krypton.Toolkit.KryptonCheckBox()
         Me.chkMatchCase = New ComponentFactory.Krypton.Toolkit.KryptonCheckBox()
-        Me.txtSearchTerm = New GALVANIX.SHB_TextBox()
+        Me.txtSearchTerm = New GALVANIX.RALDATEC_TextBox()
         Me.KryptonLabel1 = New ComponentFactory.Krypton.Toolkit.KryptonLabel()
-        Me.btnFind = New GALVANIX.SHB_ButtonKrypton()
+        Me.btnFind = New GALVANIX.RALDATEC_ButtonKrypton()
         CType(Me.KryptonPanel, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.KryptonPanel.SuspendLayout()
         Me.SuspendLayout()
@@ -134,8 +134,8 @@ Partial Class Frm_Find
     End Sub
     Friend WithEvents KryptonPanel As ComponentFactory.Krypton.Toolkit.KryptonPanel
     Friend WithEvents KryptonLabel1 As ComponentFactory.Krypton.Toolkit.KryptonLabel
-    Friend WithEvents btnFind As GALVANIX.SHB_ButtonKrypton
-    Friend WithEvents txtSearchTerm As GALVANIX.SHB_TextBox
+    Friend WithEvents btnFind As GALVANIX.RALDATEC_ButtonKrypton
+    Friend WithEvents txtSearchTerm As GALVANIX.RALDATEC_TextBox
     Friend WithEvents chkMatchCase As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
     Friend WithEvents chk_open As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
 End Class

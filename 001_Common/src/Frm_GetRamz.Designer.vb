@@ -24,22 +24,22 @@ Partial Class Frm_GetRamz
         Me.KryptonPanel = New ComponentFactory.Krypton.Toolkit.KryptonPanel()
         Me.p_chek_sign = New System.Windows.Forms.Panel()
         Me.pg1 = New System.Windows.Forms.ProgressBar()
-        Me.lbl_pg = New GALVANIX.SHB_Label(Me.components)
+        Me.lbl_pg = New GALVANIX.RALDATEC_Label(Me.components)
         Me.l_message = New System.Windows.Forms.Label()
         Me.l_ans = New System.Windows.Forms.Label()
-        Me.ShB_Label4 = New GALVANIX.SHB_Label(Me.components)
-        Me.t_ans = New GALVANIX.SHB_TextBox()
+        Me.ShB_Label4 = New GALVANIX.RALDATEC_Label(Me.components)
+        Me.t_ans = New GALVANIX.RALDATEC_TextBox()
         Me.SpecialLine1 = New GALVANIX.Tashrifat.SpecialLine()
-        Me.ShB_Label2 = New GALVANIX.SHB_Label(Me.components)
-        Me.t_date = New GALVANIX.SHB_TextBox()
-        Me.c_exit = New GALVANIX.SHB_ButtonKrypton()
-        Me.c_ok = New GALVANIX.SHB_ButtonKrypton()
+        Me.ShB_Label2 = New GALVANIX.RALDATEC_Label(Me.components)
+        Me.t_date = New GALVANIX.RALDATEC_TextBox()
+        Me.c_exit = New GALVANIX.RALDATEC_ButtonKrypton()
+        Me.c_ok = New GALVANIX.RALDATEC_ButtonKrypton()
         Me.PictureBox3 = New System.Windows.Forms.PictureBox()
-        Me.t_ramz = New GALVANIX.SHB_TextBox()
-        Me.ShB_Label3 = New GALVANIX.SHB_Label(Me.components)
-        Me.t_name = New GALVANIX.SHB_TextBox()
-        Me.t_code = New GALVANIX.SHB_TextBox()
-        Me.ShB_Label1 = New GALVANIX.SHB_Label(Me.components)
+        Me.t_ramz = New GALVANIX.RALDATEC_TextBox()
+        Me.ShB_Label3 = New GALVANIX.RALDATEC_Label(Me.components)
+        Me.t_name = New GALVANIX.RALDATEC_TextBox()
+        Me.t_code = New GALVANIX.RALDATEC_TextBox()
+        Me.ShB_Label1 = New GALVANIX.RALDATEC_Label(Me.components)
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.Timer2 = New System.Windows.Forms.Timer(Me.components)
         Me.Timer3 = New System.Windows.Forms.Timer(Me.components)
@@ -99,7 +99,7 @@ Partial Class Frm_GetRamz
         Me.lbl_pg.Size = New System.Drawing.Size(96, 20)
         Me.lbl_pg.StateCommon.ShortText.Font = New System.Drawing.Font("Tahoma", 9.75!)
         Me.lbl_pg.TabIndex = 106
-        Me.lbl_pg.U_Languege = GALVANIX.SHB_Label._Languege.Farsi
+        Me.lbl_pg.U_Languege = GALVANIX.RALDATEC_Label._Languege.Farsi
         Me.lbl_pg.U_TextArabi = Nothing
         Me.lbl_pg.U_TextFarsi = Nothing
         Me.lbl_pg.Values.Text = "بررسی فایل ها"
@@ -135,7 +135,7 @@ Partial Class Frm_GetRamz
         Me.ShB_Label4.Size = New System.Drawing.Size(85, 20)
         Me.ShB_Label4.StateCommon.ShortText.Font = New System.Drawing.Font("Tahoma", 9.75!)
         Me.ShB_Label4.TabIndex = 102
-        Me.ShB_Label4.U_Languege = GALVANIX.SHB_Label._Languege.Farsi
+        Me.ShB_Label4.U_Languege = GALVANIX.RALDATEC_Label._Languege.Farsi
         Me.ShB_Label4.U_TextArabi = Nothing
         Me.ShB_Label4.U_TextFarsi = Nothing
         Me.ShB_Label4.Values.Text = "عبارت امنیتی"
@@ -187,7 +187,7 @@ Partial Class Frm_GetRamz
         Me.ShB_Label2.Size = New System.Drawing.Size(67, 20)
         Me.ShB_Label2.StateCommon.ShortText.Font = New System.Drawing.Font("Tahoma", 9.75!)
         Me.ShB_Label2.TabIndex = 100
-        Me.ShB_Label2.U_Languege = GALVANIX.SHB_Label._Languege.Farsi
+        Me.ShB_Label2.U_Languege = GALVANIX.RALDATEC_Label._Languege.Farsi
         Me.ShB_Label2.U_TextArabi = Nothing
         Me.ShB_Label2.U_TextFarsi = Nothing
         Me.ShB_Label2.Values.Text = "تاریخ امروز"
@@ -298,7 +298,7 @@ Partial Class Frm_GetRamz
         Me.ShB_Label3.Size = New System.Drawing.Size(66, 20)
         Me.ShB_Label3.StateCommon.ShortText.Font = New System.Drawing.Font("Tahoma", 9.75!)
         Me.ShB_Label3.TabIndex = 93
-        Me.ShB_Label3.U_Languege = GALVANIX.SHB_Label._Languege.Farsi
+        Me.ShB_Label3.U_Languege = GALVANIX.RALDATEC_Label._Languege.Farsi
         Me.ShB_Label3.U_TextArabi = Nothing
         Me.ShB_Label3.U_TextFarsi = Nothing
         Me.ShB_Label3.Values.Text = "رمز عبـــور"
@@ -366,7 +366,7 @@ Partial Class Frm_GetRamz
         Me.ShB_Label1.Size = New System.Drawing.Size(67, 20)
         Me.ShB_Label1.StateCommon.ShortText.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(178, Byte))
         Me.ShB_Label1.TabIndex = 90
-        Me.ShB_Label1.U_Languege = GALVANIX.SHB_Label._Languege.Farsi
+        Me.ShB_Label1.U_Languege = GALVANIX.RALDATEC_Label._Languege.Farsi
         Me.ShB_Label1.U_TextArabi = Nothing
         Me.ShB_Label1.U_TextFarsi = Nothing
         Me.ShB_Label1.Values.Text = "کد کاربــــر"
@@ -404,16 +404,16 @@ Partial Class Frm_GetRamz
 
     End Sub
     Friend WithEvents KryptonPanel As ComponentFactory.Krypton.Toolkit.KryptonPanel
-    Friend WithEvents ShB_Label3 As GALVANIX.SHB_Label
-    Friend WithEvents t_name As GALVANIX.SHB_TextBox
-    Friend WithEvents ShB_Label1 As GALVANIX.SHB_Label
+    Friend WithEvents ShB_Label3 As GALVANIX.RALDATEC_Label
+    Friend WithEvents t_name As GALVANIX.RALDATEC_TextBox
+    Friend WithEvents ShB_Label1 As GALVANIX.RALDATEC_Label
     Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
-    Public WithEvents c_exit As GALVANIX.SHB_ButtonKrypton
-    Public WithEvents c_ok As GALVANIX.SHB_ButtonKrypton
-    Friend WithEvents ShB_Label2 As GALVANIX.SHB_Label
-    Friend WithEvents t_date As GALVANIX.SHB_TextBox
+    Public WithEvents c_exit As GALVANIX.RALDATEC_ButtonKrypton
+    Public WithEvents c_ok As GALVANIX.RALDATEC_ButtonKrypton
+    Friend WithEvents ShB_Label2 As GALVANIX.RALDATEC_Label
+    Friend WithEvents t_date As GALVANIX.RALDATEC_TextBox
     Friend WithEvents SpecialLine1 As GALVANIX.Tashrifat.SpecialLine
-    Friend WithEvents ShB_Label4 As GALVANIX.SHB_Label
+    Friend WithEvents ShB_Label4 As GALVANIX.RALDATEC_Label
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents Timer2 As System.Windows.Forms.Timer
     Friend WithEvents Timer3 As System.Windows.Forms.Timer
@@ -421,8 +421,8 @@ Partial Class Frm_GetRamz
     Friend WithEvents l_message As System.Windows.Forms.Label
     Friend WithEvents p_chek_sign As System.Windows.Forms.Panel
     Friend WithEvents pg1 As System.Windows.Forms.ProgressBar
-    Friend WithEvents lbl_pg As GALVANIX.SHB_Label
-    Public WithEvents t_ramz As GALVANIX.SHB_TextBox
-    Public WithEvents t_code As GALVANIX.SHB_TextBox
-    Public WithEvents t_ans As GALVANIX.SHB_TextBox
+    Friend WithEvents lbl_pg As GALVANIX.RALDATEC_Label
+    Public WithEvents t_ramz As GALVANIX.RALDATEC_TextBox
+    Public WithEvents t_code As GALVANIX.RALDATEC_TextBox
+    Public WithEvents t_ans As GALVANIX.RALDATEC_TextBox
 End Class

@@ -24,8 +24,8 @@ Partial Class Frm_Get_Password
         Me.KryptonPanel1 = New ComponentFactory.Krypton.Toolkit.KryptonPanel()
         Me.l_Msg = New ComponentFactory.Krypton.Toolkit.KryptonLabel()
         Me.KryptonLabel14 = New ComponentFactory.Krypton.Toolkit.KryptonLabel()
-        Me.c_exit = New GALVANIX.SHB_ButtonKrypton()
-        Me.c_run = New GALVANIX.SHB_ButtonKrypton()
+        Me.c_exit = New GALVANIX.RALDATEC_ButtonKrypton()
+        Me.c_run = New GALVANIX.RALDATEC_ButtonKrypton()
         CType(Me.KryptonPanel1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.KryptonPanel1.SuspendLayout()
         Me.SuspendLayout()
@@ -140,8 +140,8 @@ Partial Class Frm_Get_Password
     End Sub
     Friend WithEvents T_Pass As System.Windows.Forms.TextBox
     Friend WithEvents KryptonPanel1 As ComponentFactory.Krypton.Toolkit.KryptonPanel
-    Friend WithEvents c_run As GALVANIX.SHB_ButtonKrypton
-    Friend WithEvents c_exit As GALVANIX.SHB_ButtonKrypton
+    Friend WithEvents c_run As GALVANIX.RALDATEC_ButtonKrypton
+    Friend WithEvents c_exit As GALVANIX.RALDATEC_ButtonKrypton
     Friend WithEvents l_Msg As ComponentFactory.Krypton.Toolkit.KryptonLabel
     Friend WithEvents KryptonLabel14 As ComponentFactory.Krypton.Toolkit.KryptonLabel
 End Class

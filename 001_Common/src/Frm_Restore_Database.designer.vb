@@ -29,11 +29,11 @@ Partial Class Frm_Restore_Database
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
         Me.CD = New System.Windows.Forms.OpenFileDialog()
         Me.KryptonPanel1 = New ComponentFactory.Krypton.Toolkit.KryptonPanel()
-        Me.ShB_Panel1 = New GALVANIX.SHB_Panel(Me.components)
+        Me.ShB_Panel1 = New GALVANIX.RALDATEC_Panel(Me.components)
         Me.KryptonLabel14 = New ComponentFactory.Krypton.Toolkit.KryptonLabel()
-        Me.c_brows = New GALVANIX.SHB_ButtonKrypton()
-        Me.c_cancel = New GALVANIX.SHB_ButtonKrypton()
-        Me.c_ok = New GALVANIX.SHB_ButtonKrypton()
+        Me.c_brows = New GALVANIX.RALDATEC_ButtonKrypton()
+        Me.c_cancel = New GALVANIX.RALDATEC_ButtonKrypton()
+        Me.c_ok = New GALVANIX.RALDATEC_ButtonKrypton()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.KryptonPanel1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.KryptonPanel1.SuspendLayout()
@@ -221,9 +221,9 @@ Partial Class Frm_Restore_Database
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents CD As System.Windows.Forms.OpenFileDialog
     Friend WithEvents KryptonPanel1 As ComponentFactory.Krypton.Toolkit.KryptonPanel
-    Friend WithEvents ShB_Panel1 As GALVANIX.SHB_Panel
-    Friend WithEvents c_cancel As GALVANIX.SHB_ButtonKrypton
-    Friend WithEvents c_ok As GALVANIX.SHB_ButtonKrypton
-    Friend WithEvents c_brows As GALVANIX.SHB_ButtonKrypton
+    Friend WithEvents ShB_Panel1 As GALVANIX.RALDATEC_Panel
+    Friend WithEvents c_cancel As GALVANIX.RALDATEC_ButtonKrypton
+    Friend WithEvents c_ok As GALVANIX.RALDATEC_ButtonKrypton
+    Friend WithEvents c_brows As GALVANIX.RALDATEC_ButtonKrypton
     Friend WithEvents KryptonLabel14 As ComponentFactory.Krypton.Toolkit.KryptonLabel
 End Class
