@@ -148,12 +148,14 @@ Public Enum CellTextHorizontalAlignment
     LeftAlign = 1
     CentreAlign = 2
     RightAlign = 3
+    Center = CentreAlign
 End Enum
 
 Public Enum CellTextVerticalAlignment
     TopAlign = 1
     MiddleAlign = 2
     BottomAlign = 3
+    Middle = MiddleAlign
 End Enum
 
 ''' <summary>

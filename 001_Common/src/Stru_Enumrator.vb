@@ -16,6 +16,9 @@ Public Enum Enu_Goshehaye_Safhe As Byte
     پايين_راست = 4
     پايين_وسط = 5
     پايين_چپ = 6
+    ' Names GALVANIX's Frm_Print uses: the number is the member's value.
+    Goshehaye_Safhe_0 = چاپ_نشود
+    Goshehaye_Safhe_5 = پايين_وسط
 End Enum
 
 Public Enum Enu_Type_HF_Print As Byte
@@ -23,4 +26,5 @@ Public Enum Enu_Type_HF_Print As Byte
     تمامي_صفحات = 1
     صفحه_اول = 2
     صفحه_آخر = 3
+    _None = چاپ_نشود
 End Enum

@@ -104,4 +104,6 @@ Public Enum Noe_SavePicture
     None
     Path
     Picture
+    ' The picture is kept as its path string.
+    Savepicture_String = Path
 End Enum

@@ -53,6 +53,16 @@ Public Enum Noe_Icon_24
     Static_1 = 38
     Static_2 = 39
     Static_3 = 40
+    [Exit] = 41
+    Exit_2 = 42
+    Sign = 43
+    Exit_24 = 44
+    Ok_24 = 45
+    na = 46
+    Icon_24 = 47
+    dartmouth_university_003_Logo_24_24 = 48
+    Misc_01__Logo_24_24 = 49
+    Sign_Ok_24_24 = 50
 End Enum
 Public Enum Noe_Icon_32
     None = 0
@@ -60,6 +70,10 @@ Public Enum Noe_Icon_32
     Add = 2
     Logoff = 3
     TurnOff = 4
+    Gif = 5
+    New_32 = 6
+    na = 7
+    dartmouth_university_003_Logo_32_32 = 8
 End Enum
 ''' <summary>
 ''' None is 3 rather than 0, so an unset field of this type defaults to ChangeColor.
@@ -88,8 +102,9 @@ Public Enum Noe_Object
 End Enum
 
 ''' <summary>
-''' Members take implicit values 0 to 14 in declaration order, so inserting or reordering one
-''' renumbers every member after it.
+''' Members up to _Number_Float take implicit values 0 to 14 in declaration order, so inserting or
+''' reordering one renumbers every member after it. The members after it, used by Common, are numbered
+''' from 15 (the numbers Common's comments give the noe* members are taken by _Currency .. _CodeMeli).
 ''' </summary>
 Public Enum Get_Noe
     _None
@@ -107,6 +122,20 @@ Public Enum Get_Noe
     _CodePosti
     _CodeMeli
     _Number_Float
+    Matn = 15
+    Only_Adad = 16
+    Bank_Card = 17
+    PassWord = 18
+    String_ALL = 19
+    So = 20
+    noeCallNo = 21
+    noeCode_Modiriat_Aghsat_var = 22
+    noeJari = 23
+    noeTarikh_NoDot = 24
+    noeMobile = 25
+    noeModat = 26
+    noeTracking_Code = 27
+    noeNoEntekhab = 28
 End Enum
 
 #End Region

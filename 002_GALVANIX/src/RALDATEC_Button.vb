@@ -87,8 +87,11 @@ Public Class RALDATEC_Button
                 Me.Image = My.Resources.edit1
             Case Noe_Icon_24.Edit
                 Me.Image = My.Resources.Edit.ToBitmap
-            Case Noe_Icon_24.None
+            Case Noe_Icon_24.None, Noe_Icon_24.Sign, Noe_Icon_24.Ok_24, Noe_Icon_24.na, Noe_Icon_24.Icon_24, Noe_Icon_24.dartmouth_university_003_Logo_24_24, Noe_Icon_24.Misc_01__Logo_24_24, Noe_Icon_24.Sign_Ok_24_24
+                ' No resource fits these names by name, so they show no image.
                 Me.Image = Nothing
+            Case Noe_Icon_24.Exit, Noe_Icon_24.Exit_2, Noe_Icon_24.Exit_24
+                Me.Image = My.Resources._exit
             Case Noe_Icon_24.Print_2
                 Me.Image = My.Resources.printer1
             Case Noe_Icon_24.Print
@@ -163,7 +166,8 @@ Public Class RALDATEC_Button
         ' U_Icon_24_24 back to None clears the image but does not reapply the 32-pixel icon.
         If U_Icon_24_24 <> Noe_Icon_24.None Then Exit Sub
         Select Case U_Icon_32_32
-            Case Noe_Icon_32.None
+            Case Noe_Icon_32.None, Noe_Icon_32.Gif, Noe_Icon_32.New_32, Noe_Icon_32.na, Noe_Icon_32.dartmouth_university_003_Logo_32_32
+                ' No resource fits Gif, New_32, na or the logo by name, so they show no image.
                 Me.Image = Nothing
             Case Noe_Icon_32.Add
                 Me.Image = My.Resources.add

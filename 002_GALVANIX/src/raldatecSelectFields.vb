@@ -222,6 +222,7 @@ Public Enum Get_Langueg
     Farsi = 1
     English = 2
     [Default] = 3
+    Ramz = 4
 End Enum
 
 Public Enum Action
