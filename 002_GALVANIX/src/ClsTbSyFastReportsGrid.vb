@@ -80,7 +80,7 @@ Public Class ClsTbSyFastReportsGrid
     Public Sub FillMyselfFromDB()
         ' Loads the row with this dcId; if none exists, every field is reset below and earlier
         ' values are lost.
-        Dim dt As DataTable = Get_DataTable("select * from " & _TableName & " where dcid='" & dcId & "' ", False, Nothing, True)
+        Dim dt As DataTable = CLS_Main.Get_DataTable("select * from " & _TableName & " where dcid='" & dcId & "' ", False, Nothing, True)
         If dt.Rows.Count > 0 Then
             dcId = CType(dt.Rows(0)("dcid"), Int64)
             vcCode = CType(dt.Rows(0)("vcCode"), String)
@@ -100,32 +100,32 @@ Public Class ClsTbSyFastReportsGrid
         End If
     End Sub
     Public Function WriteMeToDb() As Boolean
-        Clear_Field_And_Value_Store_Procedure()
+        CLS_Main.Clear_Field_And_Value_Store_Procedure()
         ' An Action other than Insert, Update or Delete writes nothing.
         Select Case Action
             Case Action.Insert
-                Fill_Store_Procedure(0, "action", "insert")
+                CLS_Main.Fill_Store_Procedure(0, "action", "insert")
                 ' Insert sends an empty dcId, and this method never stores the new id on the
                 ' object.
-                Fill_Store_Procedure(0, "dcId", "")
-                Fill_Store_Procedure(0, "vcCode", vcCode)
-                Fill_Store_Procedure(0, "vcDesc", vcDesc)
-                Fill_Store_Procedure(0, "vcKey", vcKey)
-                Fill_Store_Procedure(0, "vcName", vcName)
+                CLS_Main.Fill_Store_Procedure(0, "dcId", "")
+                CLS_Main.Fill_Store_Procedure(0, "vcCode", vcCode)
+                CLS_Main.Fill_Store_Procedure(0, "vcDesc", vcDesc)
+                CLS_Main.Fill_Store_Procedure(0, "vcKey", vcKey)
+                CLS_Main.Fill_Store_Procedure(0, "vcName", vcName)
                 ' The procedure name is built from the table name, giving SP_TbSyFastReportsGrid.
-                Fill_Store_Procedure_Auto(New TextBox, _TableName, "SP_" & _TableName, True, True, Nothing)
+                CLS_Main.Fill_Store_Procedure_Auto(New TextBox, _TableName, "SP_" & _TableName, True, True, Nothing)
             Case Action.Update
-                Fill_Store_Procedure(0, "action", "update")
-                Fill_Store_Procedure(0, "dcId", dcId)
-                Fill_Store_Procedure(0, "vcCode", vcCode)
-                Fill_Store_Procedure(0, "vcDesc", vcDesc)
-                Fill_Store_Procedure(0, "vcKey", vcKey)
-                Fill_Store_Procedure(0, "vcName", vcName)
+                CLS_Main.Fill_Store_Procedure(0, "action", "update")
+                CLS_Main.Fill_Store_Procedure(0, "dcId", dcId)
+                CLS_Main.Fill_Store_Procedure(0, "vcCode", vcCode)
+                CLS_Main.Fill_Store_Procedure(0, "vcDesc", vcDesc)
+                CLS_Main.Fill_Store_Procedure(0, "vcKey", vcKey)
+                CLS_Main.Fill_Store_Procedure(0, "vcName", vcName)
                 ' The trailing select names the row being updated by its dcId.
-                Fill_Store_Procedure_Auto(New TextBox, _TableName, "SP_" & _TableName, True, True, " select * from " & _TableName & " where dcId='" & dcId & "'")
+                CLS_Main.Fill_Store_Procedure_Auto(New TextBox, _TableName, "SP_" & _TableName, True, True, " select * from " & _TableName & " where dcId='" & dcId & "'")
             Case Action.Delete
                 ' Delete runs a direct statement instead of the stored procedure.
-                Run_Sql("delete " & _TableName & " where dcid='" & dcId & "'", True, True)
+                CLS_Main.Run_Sql("delete " & _TableName & " where dcid='" & dcId & "'", True, True)
         End Select
     End Function
 
@@ -134,7 +134,7 @@ Public Class ClsTbSyFastReportsGrid
         ' Doubling single quotes keeps a quote in vcKey as plain text. LIKE still treats % and _
         ' as wildcards; without them only keys equal to vcKey match.
         SqlLine = "select * from " & _TableName & " g    where g.vcKey like '" & Replace(vcKey, "'", "''") & "'"
-        Return Get_DataTable(SqlLine, False, Nothing, True)
+        Return CLS_Main.Get_DataTable(SqlLine, False, Nothing, True)
     End Function
 
 

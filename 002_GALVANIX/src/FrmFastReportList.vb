@@ -40,7 +40,7 @@ Public Class FrmFastReportList
         Columns(2) = New RALDATECTextBoxColumn("vcName", "عنوان", Nothing, Get_Noe._None, 100, 100, 0, True, Noe_SearchMode._Like, DataGridViewContentAlignment.NotSet, DataGridViewTriState.True, True, False, DataGridViewColumnSortMode.Automatic, False, False, False, False, False, 5, Nothing, Nothing, Nothing, "", Nothing)
         Columns(3) = New RALDATECTextBoxColumn("vcDesc", "توضیحات", Nothing, Get_Noe._None, 200, 100, 0, True, Noe_SearchMode._Like, DataGridViewContentAlignment.NotSet, DataGridViewTriState.True, True, False, DataGridViewColumnSortMode.Automatic, False, False, False, False, False, 5, Nothing, Nothing, Nothing, "", Nothing)
 
-        Me.dgrMaster.Dgv_SetData(Me.dgrMaster.Dgv, Nothing, Columns)
+        Me.dgrMaster.Dgv_SetData(Me.dgrMaster.Dgv, dt:=Nothing, Columns)
     End Sub
     Private Sub RefreshDgv()
         Dim dt As DataTable = ClsTbSyFastReportsGrid.GetReportList(Me.GridName)
@@ -85,7 +85,7 @@ Public Class FrmFastReportList
             ' The grid data is read once, on first use, and cached for the life of this form.
             ' Later changes in the base grid are not picked up.
             If _dtData Is Nothing Then
-                _dtData = Common.ClsHelper.GetGridDatatableWithePersianCaption(Me.baseGrid)
+                _dtData = ClsHelper.GetGridDatatableWithePersianCaption(Me.baseGrid)
                 _dtData.TableName = "dtData"
                 ' RegisterData below takes a DataSet, so a table that has none is wrapped in one.
                 If _dtData.DataSet Is Nothing Then

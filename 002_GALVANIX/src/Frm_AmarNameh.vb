@@ -12,7 +12,7 @@ Public Class Frm_AmarNameh
     Private mTableName As String
 
     Private Sub Frm_AmarNameh_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        Run_Sql("drop table [" & mTableName.Replace("]", "]]") & "]", True, False)
+        Common.CLS_Main.Run_Sql("drop table [" & mTableName.Replace("]", "]]") & "]", True, False)
     End Sub
 
     Private Sub Frm_AmarNameh_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
@@ -35,7 +35,7 @@ Public Class Frm_AmarNameh
         If dt Is Nothing Then Exit Sub
         If dt.Rows.Count = 0 Then Exit Sub
 
-        ss = Table2Sql.CreateCopyTableDataSQLServer(dt, mTableName, CONNECTION_STRING)
+        ss = Table2Sql.CreateCopyTableDataSQLServer(dt, mTableName, Common.CLS_Main.CONNECTION_STRING)
         ' A non-empty result means the copy failed; closing still raises FormClosed, which drops
         ' the table.
         If ss <> "" Then

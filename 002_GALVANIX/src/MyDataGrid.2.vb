@@ -46,7 +46,7 @@ Partial Public Class MyDataGrid
 #End Region
 
 #Region "کنترل کننده های جستجو و جایگزینی داده های گرید در  بانک اطلاعاتی و ورودی کاربر"
-    Dim bs As New BindingSource
+    Public bs As New BindingSource
     Dim ds As New DataSet
     Dim dt_main As New DataTable
 

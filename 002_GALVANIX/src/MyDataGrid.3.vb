@@ -115,7 +115,7 @@ Partial Public Class MyDataGrid
         list(1) = New RALDATECTextBoxColumn("code", "كد", Nothing, Get_Noe._None, 100, 100, 0, True, Noe_SearchMode._Like, DataGridViewContentAlignment.NotSet, DataGridViewTriState.True, True, False, DataGridViewColumnSortMode.Automatic, False, False, False, False, False, 5, Nothing, Nothing, Nothing, "", Nothing)
         list(2) = New RALDATECTextBoxColumn("name", "عنوان", Nothing, Get_Noe._None, 100, 100, 0, True, Noe_SearchMode._Like, DataGridViewContentAlignment.NotSet, DataGridViewTriState.True, True, False, DataGridViewColumnSortMode.Automatic, False, False, False, False, False, 5, Nothing, Nothing, Nothing, "", Nothing)
         list(3) = New RALDATECTextBoxColumn("mab", "formol", Nothing, Get_Noe._None, 100, 100, 0, True, Noe_SearchMode._Like, DataGridViewContentAlignment.NotSet, DataGridViewTriState.True, True, False, DataGridViewColumnSortMode.Automatic, False, False, False, False, False, 5, Nothing, Nothing, Nothing, "C0+C1", Nothing)
-        Dgv_SetData(Dgv, Nothing, list)
+        Dgv_SetData(Dgv, dt:=Nothing, list)
     End Sub
 
 

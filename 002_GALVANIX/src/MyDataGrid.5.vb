@@ -16,7 +16,7 @@ Partial Public Class MyDataGrid
             End If
 
         Catch ex As Exception
-            ShowError_Handle(ex, True)
+            CLS_Main.ShowError_Handle(ex, True)
         End Try
 
 
@@ -32,7 +32,7 @@ Partial Public Class MyDataGrid
         Dim _Max As Integer = 0
         If _pervios <> "" Then
             _Max = Val(Mid(_pervios, 2))
-            e.KeyChar = Is_numberMask(CType(s, KryptonDataGridViewMaskedTextBoxEditingControl), 15, _Max, e.KeyChar, True)
+            e.KeyChar = CLS_Main.Is_numberMask(CType(s, KryptonDataGridViewMaskedTextBoxEditingControl), 15, _Max, e.KeyChar, True)
         End If
         Dim Mytype As RALDATECTextBoxColumn
         ' COLS_TYPE must hold one RALDATECTextBoxColumn per grid column, in column-index order.
@@ -41,14 +41,14 @@ Partial Public Class MyDataGrid
         ' This filter receives the key already filtered by the Tag check, so a key must pass both.
         Select Case Mytype.__InputType
             Case Get_Noe._Number
-                e.KeyChar = Is_numberMask(CType(s, KryptonDataGridViewMaskedTextBoxEditingControl), 15, 0, e.KeyChar, True)
+                e.KeyChar = CLS_Main.Is_numberMask(CType(s, KryptonDataGridViewMaskedTextBoxEditingControl), 15, 0, e.KeyChar, True)
             Case Get_Noe._Number_Float
-                e.KeyChar = Is_numberMask(CType(s, KryptonDataGridViewMaskedTextBoxEditingControl), 15, 3, e.KeyChar, True)
+                e.KeyChar = CLS_Main.Is_numberMask(CType(s, KryptonDataGridViewMaskedTextBoxEditingControl), 15, 3, e.KeyChar, True)
             Case Get_Noe._Currency
-                e.KeyChar = Is_numberMask(CType(s, KryptonDataGridViewMaskedTextBoxEditingControl), 15, 0, e.KeyChar, True)
+                e.KeyChar = CLS_Main.Is_numberMask(CType(s, KryptonDataGridViewMaskedTextBoxEditingControl), 15, 0, e.KeyChar, True)
             Case Get_Noe._Nomreh
 
-                e.KeyChar = Is_numberMask(CType(s, KryptonDataGridViewMaskedTextBoxEditingControl), 4, 2, e.KeyChar, True)
+                e.KeyChar = CLS_Main.Is_numberMask(CType(s, KryptonDataGridViewMaskedTextBoxEditingControl), 4, 2, e.KeyChar, True)
         End Select
     End Sub
 
@@ -231,7 +231,7 @@ Partial Public Class MyDataGrid
                 Dim _value As String = Dgv.SelectedCells(i).Value
                 ' Empty cells stay empty instead of becoming a formatted zero.
                 If _value <> "" Then
-                    Dgv.SelectedCells(i).Value = MyFormat_Ashar(Val(Dgv.SelectedCells(i).Value), 10, MFloatNumber)
+                    Dgv.SelectedCells(i).Value = CLS_FUNCTIONS.MyFormat_Ashar(Val(Dgv.SelectedCells(i).Value), 10, MFloatNumber)
                 End If
             Next
         End If

@@ -187,7 +187,7 @@ Partial Public Class MyDataGrid
             RALDATEC(ccc) = New RALDATECTextBoxColumn(dt.Columns(ccc).ColumnName, dt.Columns(ccc).Caption, Nothing, Get_Noe._None, 90, 100, 0, True, Noe_SearchMode._Like, DataGridViewContentAlignment.NotSet, DataGridViewTriState.True, True, False, DataGridViewColumnSortMode.Automatic, False, False, False, False, False, 5, Nothing, Nothing, Nothing, "", Nothing)
         Next
         ' Columns are set in a first call and the data in a second one.
-        Dgv_SetData(Me.Dgv, Nothing, RALDATEC)
+        Dgv_SetData(Me.Dgv, dt:=Nothing, RALDATEC)
         Dgv_SetData(Me.Dgv, dt, Nothing)
         If U_SetAutoColSum = True Then U_SetColsSum("", True, True)
     End Sub
