@@ -98,10 +98,10 @@ Public Class Filters
                 End If
 
                 Marshal.WriteByte(ptr, 2, CByte(pixelValue))
-                ptr = CType(ptr.ToInt32() + 3, IntPtr)
+                ptr = IntPtr.Add(ptr, 3)
 
             Next
-            ptr = CType(ptr.ToInt32() + nOffset, IntPtr)
+            ptr = IntPtr.Add(ptr, nOffset)
         Next
 
         b.UnlockBits(bmData)
@@ -141,9 +141,9 @@ Public Class Filters
                     value = 0
                 End If
                 Marshal.WriteByte(ptr, 0, CByte(value))
-                ptr = CType(ptr.ToInt32() + 1, IntPtr)
+                ptr = IntPtr.Add(ptr, 1)
             Next
-            ptr = CType(ptr.ToInt32() + nOffset, IntPtr)
+            ptr = IntPtr.Add(ptr, nOffset)
         Next
 
         b.UnlockBits(bmData)
@@ -166,9 +166,9 @@ Public Class Filters
         For y = 0 To b.Height - 1
             For x = 0 To (b.Width * 3) - 1
                 Marshal.WriteByte(ptr, 0, CByte(255 - Marshal.ReadByte(ptr, 0)))
-                ptr = CType(ptr.ToInt32() + 1, IntPtr)
+                ptr = IntPtr.Add(ptr, 1)
             Next
-            ptr = CType(ptr.ToInt32() + nOffset, IntPtr)
+            ptr = IntPtr.Add(ptr, nOffset)
         Next
 
         b.UnlockBits(bmData)
@@ -198,9 +198,9 @@ Public Class Filters
                 Marshal.WriteByte(ptr, 0, value)
                 Marshal.WriteByte(ptr, 1, value)
                 Marshal.WriteByte(ptr, 2, value)
-                ptr = CType(ptr.ToInt32() + 3, IntPtr)
+                ptr = IntPtr.Add(ptr, 3)
             Next
-            ptr = CType(ptr.ToInt32() + nOffset, IntPtr)
+            ptr = IntPtr.Add(ptr, nOffset)
         Next
 
         b.UnlockBits(bmData)
@@ -240,9 +240,9 @@ Public Class Filters
                 Marshal.WriteByte(ptr, 0, CByte(Blue))
                 Marshal.WriteByte(ptr, 1, CByte(Green))
                 Marshal.WriteByte(ptr, 2, CByte(Red))
-                ptr = CType(ptr.ToInt32() + 3, IntPtr)
+                ptr = IntPtr.Add(ptr, 3)
             Next
-            ptr = CType(ptr.ToInt32() + nOffset, IntPtr)
+            ptr = IntPtr.Add(ptr, nOffset)
         Next
 
         b.UnlockBits(bmData)
@@ -294,9 +294,9 @@ Public Class Filters
                 Marshal.WriteByte(ptr, 0, blueGamma(Marshal.ReadByte(ptr, 0)))
                 Marshal.WriteByte(ptr, 1, greenGamma(Marshal.ReadByte(ptr, 1)))
                 Marshal.WriteByte(ptr, 2, redGamma(Marshal.ReadByte(ptr, 2)))
-                ptr = CType(ptr.ToInt32() + 3, IntPtr)
+                ptr = IntPtr.Add(ptr, 3)
             Next
-            ptr = CType(ptr.ToInt32() + nOffset, IntPtr)
+            ptr = IntPtr.Add(ptr, nOffset)
         Next
 
         b.UnlockBits(bmData)
@@ -323,9 +323,9 @@ Public Class Filters
                 Marshal.WriteByte(ptr, 0, CByte(Blue))
                 Marshal.WriteByte(ptr, 1, CByte(Green))
                 Marshal.WriteByte(ptr, 2, CByte(Red))
-                ptr = CType(ptr.ToInt32() + 3, IntPtr)
+                ptr = IntPtr.Add(ptr, 3)
             Next
-            ptr = CType(ptr.ToInt32() + nOffset, IntPtr)
+            ptr = IntPtr.Add(ptr, nOffset)
         Next
 
         b.UnlockBits(bmData)

@@ -184,5 +184,40 @@ Public Class RALDATEC_PanelEx
         Return gp
     End Function
 
+    ''' <summary>
+    ''' Paints the background image: a shadow U_Shodow pixels deep to the lower right, a face with
+    ''' corners of U_Round filled from U_BackColor to U_BackColor2 at U_Angle degrees with alpha
+    ''' U_Alpha, edged in U_BorderColor, an inner edge in U_BorderColorIn when one is set, and U_Text
+    ''' in the middle.
+    ''' </summary>
+    Public Sub draw()
+        Dim s As Integer = CInt(_Shadow)
+        If Me.Width < 2 * s + 4 Or Me.Height < 2 * s + 4 Then Exit Sub
+        Dim btm As Bitmap = New Bitmap(Me.Width, Me.Height)
+        Dim w As Single = Me.Width - s - 1, h As Single = Me.Height - s - 1
+        Using g As Graphics = Graphics.FromImage(btm)
+            g.SmoothingMode = SmoothingMode.AntiAlias
+            For i As Integer = 1 To s
+                Using p As New Pen(Color.FromArgb(60 \ i, Color.Black))
+                    g.DrawPath(p, DrawRoundRect(i, i, w, h, _Round))
+                End Using
+            Next
+            Dim face As GraphicsPath = DrawRoundRect(0, 0, w, h, _Round)
+            Using br As New LinearGradientBrush(New RectangleF(0, 0, w + 1, h + 1), Color.FromArgb(_Alpha, _BackColor), Color.FromArgb(_Alpha, _BackColor2), CSng(_Angle))
+                g.FillPath(br, face)
+            End Using
+            Using p As New Pen(_BorderColor)
+                g.DrawPath(p, face)
+            End Using
+            If Not _BorderColorIn.IsEmpty Then
+                Using p As New Pen(_BorderColorIn)
+                    g.DrawPath(p, DrawRoundRect(1, 1, w - 2, h - 2, _Round))
+                End Using
+            End If
+            If _Text <> "" Then TextRenderer.DrawText(g, _Text, Me.Font, New Rectangle(0, 0, CInt(w), CInt(h)), Me.ForeColor, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.WordBreak)
+        End Using
+        Me.BackgroundImage = btm
+    End Sub
+
 
 End Class

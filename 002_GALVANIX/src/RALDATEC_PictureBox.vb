@@ -92,6 +92,10 @@ Public Class RALDATEC_PictureBox
         AddHandler U_Picture.MouseDown, AddressOf pb1_MouseDown
     End Sub
 #Region " Pan & Zoom "
+    Private Sub pb1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        ' The point pressed on the picture, from which pb1_MouseMove measures the drag.
+        Me.m_PanStartPoint = New Point(e.X, e.Y)
+    End Sub
     Private Sub pb1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles U_Picture.MouseMove
 
         ' Check if mouse button is depressed
@@ -581,7 +585,7 @@ Public Class RALDATEC_PictureBox
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Cursor.Current = Cursors.WaitCursor
 
-            Filters.AdjustColors(DirectCast(U_Picture.Image, Bitmap), frmAdjustColors.nRed, frmAdjustColors.nGreen, frmAdjustColors.nBlue)
+            Filters.AdjustColors(DirectCast(U_Picture.Image, Bitmap), frmAdjustColors.nRed, frmAdjustColors.nBlue, frmAdjustColors.nGreen)
 
             U_Picture.Refresh()
             Cursor.Current = Cursors.Arrow

@@ -69,7 +69,7 @@ Public Class frmAdjustColors
     Public Sub OKK()
 
         Cursor.Current = Cursors.WaitCursor
-        Call Filters.AdjustColors(_Pic.U_Picture.Image, nRed, nGreen, nBlue)
+        Call Filters.AdjustColors(_Pic.U_Picture.Image, nRed, nBlue, nGreen)
         _Pic.U_Picture.Refresh()
         Cursor.Current = Cursors.Arrow
 
