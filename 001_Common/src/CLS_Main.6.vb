@@ -30,7 +30,6 @@ Imports System.Drawing.Printing.PrintDocument
 Imports System.Drawing.Printing.PaperSize
 Imports System.Drawing.Printing.PrintPageEventArgs
 Imports System.Threading
-Imports System.Threading.ThreadStart
 Imports System.Windows.Forms
 Imports System.Windows.Forms.RichTextBox
 Imports ComponentFactory.Krypton.Toolkit
@@ -49,7 +48,7 @@ Imports Microsoft.VisualBasic.Compatibility.VB6
 
 Partial Public Class CLS_Main
 
-    Public Shared M2_FIELD_NAME_SP As ArrayList
+    Public Shared M2_FIELD_NAME_SP As New ArrayList
 
     Public Shared __DBNULL As String
 
