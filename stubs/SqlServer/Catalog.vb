@@ -2,7 +2,7 @@
 ' computed from SQLite's own catalog, its built-in functions, and the system procedures the code calls.
 
 Partial Public Class Session
-    Private Const CatalogVersion As Integer = 3
+    Private Const CatalogVersion As Integer = 5
     Private Shared ReadOnly CatalogViews As String() = {"sysobjects", "syscolumns", "sys_objects", "sys_tables", "sys_views", "sys_procedures",
         "sys_columns", "sys_schemas", "INFORMATION_SCHEMA_TABLES", "INFORMATION_SCHEMA_COLUMNS", "INFORMATION_SCHEMA_ROUTINES", "INFORMATION_SCHEMA_VIEWS"}
 
@@ -17,7 +17,7 @@ Partial Public Class Session
             For Each v In CatalogViews
                 sb.Append("DROP VIEW IF EXISTS """ & v & """;")
             Next
-            sb.Append("CREATE VIEW sysobjects AS SELECT name, t_objid(name) AS id, xtype, 1 AS uid, 0 AS info, 0 AS status, 0 AS base_schema_ver, 0 AS replinfo, " &
+            sb.Append("CREATE VIEW sysobjects AS SELECT name COLLATE NOCASE AS name, t_objid(name) AS id, xtype, 1 AS uid, 0 AS info, 0 AS status, 0 AS base_schema_ver, 0 AS replinfo, " &
                 "CASE WHEN tbl IS NULL THEN 0 ELSE t_objid(tbl) END AS parent_obj, crdate, 0 AS ftcatid, 0 AS schema_ver, 0 AS stats_schema_ver, xtype AS type, " &
                 "CASE xtype WHEN 'U' THEN 1 ELSE 0 END AS userstat, CASE xtype WHEN 'U' THEN 3 WHEN 'V' THEN 2 WHEN 'P' THEN 4 WHEN 'D' THEN 6 WHEN 'S' THEN 1 ELSE 9 END AS sysstat, " &
                 "0 AS indexdel, crdate AS refdate, 0 AS version, 0 AS deltrig, 0 AS instrig, 0 AS updtrig, 0 AS seltrig, 0 AS category, 0 AS cache FROM (" &
@@ -25,14 +25,16 @@ Partial Public Class Session
                 "FROM sqlite_master m WHERE m.type IN ('table','view') AND " & user &
                 " UNION ALL SELECT name, xtype, tbl, crdate FROM __objs WHERE xtype NOT IN ('U','V')" &
                 " UNION ALL SELECT m.name, 'S', NULL, '2000-01-01 00:00:00.000' FROM sqlite_master m WHERE m.type = 'view' AND m.name IN ('sysobjects','syscolumns'));")
-            Dim ct = Function(what As String) "t_coltype(p.type, '" & what & "')"
-            sb.Append("CREATE VIEW syscolumns AS SELECT p.name AS name, t_objid(m.name) AS id, " & ct("xtype") & " AS xtype, 0 AS typestat, " & ct("xtype") & " AS xusertype, " &
-                ct("length") & " AS length, " & ct("prec") & " AS xprec, " & ct("scale") & " AS xscale, p.cid + 1 AS colid, 0 AS xoffset, 0 AS bitpos, 0 AS reserved, 0 AS colstat, " &
-                "0 AS cdefault, 0 AS domain, 0 AS number, p.cid + 1 AS colorder, NULL AS autoval, 0 AS offset, NULL AS collationid, 0 AS language, " &
-                "CASE WHEN " & ct("identity") & " = 1 THEN 128 ELSE 0 END + CASE WHEN p.""notnull"" = 0 AND p.pk = 0 THEN 8 ELSE 0 END AS status, " &
+            Dim ct = Function(what As String) "t_coltype(decl, '" & what & "')"
+            sb.Append("CREATE VIEW syscolumns AS SELECT name COLLATE NOCASE AS name, t_objid(tbl) AS id, " & ct("xtype") & " AS xtype, 0 AS typestat, " & ct("xtype") & " AS xusertype, " &
+                ct("length") & " AS length, " & ct("prec") & " AS xprec, " & ct("scale") & " AS xscale, cid + 1 AS colid, 0 AS xoffset, 0 AS bitpos, 0 AS reserved, 0 AS colstat, " &
+                "0 AS cdefault, 0 AS domain, 0 AS number, cid + 1 AS colorder, NULL AS autoval, 0 AS offset, NULL AS collationid, 0 AS language, " &
+                "CASE WHEN " & ct("identity") & " = 1 THEN 128 ELSE 0 END + CASE WHEN nn = 0 AND pk = 0 THEN 8 ELSE 0 END AS status, " &
                 ct("type") & " AS type, " & ct("xtype") & " AS usertype, NULL AS printfmt, " & ct("prec") & " AS prec, " & ct("scale") & " AS scale, 0 AS iscomputed, 0 AS isoutparam, " &
-                "CASE WHEN p.""notnull"" = 0 AND p.pk = 0 THEN 1 ELSE 0 END AS isnullable, NULL AS collation, m.name AS tbl, p.type AS decl, p.dflt_value AS dflt " &
-                "FROM sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type IN ('table','view') AND " & user & ";")
+                "CASE WHEN nn = 0 AND pk = 0 THEN 1 ELSE 0 END AS isnullable, NULL AS collation, tbl COLLATE NOCASE AS tbl, decl, dflt FROM (" &
+                "SELECT m.name AS tbl, p.name AS name, p.cid AS cid, p.""notnull"" AS nn, p.pk AS pk, p.dflt_value AS dflt, " &
+                "CASE WHEN p.type = 'INTEGER' THEN coalesce((SELECT o.cols FROM __objs o WHERE o.name = m.name AND o.xtype = 'U'), 'int') || ' identity' ELSE p.type END AS decl " &
+                "FROM sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type IN ('table','view') AND " & user & ");")
             Dim typeDesc = "CASE xtype WHEN 'U' THEN 'USER_TABLE' WHEN 'V' THEN 'VIEW' WHEN 'P' THEN 'SQL_STORED_PROCEDURE' WHEN 'PK' THEN 'PRIMARY_KEY_CONSTRAINT' WHEN 'UQ' THEN 'UNIQUE_CONSTRAINT' " &
                 "WHEN 'F' THEN 'FOREIGN_KEY_CONSTRAINT' WHEN 'D' THEN 'DEFAULT_CONSTRAINT' WHEN 'C' THEN 'CHECK_CONSTRAINT' ELSE 'SYSTEM_TABLE' END"
             Dim so = "SELECT name, id AS object_id, NULL AS principal_id, 1 AS schema_id, parent_obj AS parent_object_id, xtype AS type, " & typeDesc & " AS type_desc, " &
@@ -65,9 +67,9 @@ Partial Public Class Session
     ''' <summary>sysdatabases / sys.databases as temporary tables filled from the data folder.</summary>
     Private Sub RefreshSysDatabases(cn As SqliteConnection)
         Using cmd = cn.CreateCommand()
-            cmd.CommandText = "CREATE TEMP TABLE IF NOT EXISTS sysdatabases (name nvarchar(128), dbid smallint, sid varbinary(85), mode smallint, status int, status2 int, crdate datetime, " &
+            cmd.CommandText = "CREATE TEMP TABLE IF NOT EXISTS sysdatabases (name nvarchar(128) COLLATE NOCASE, dbid smallint, sid varbinary(85), mode smallint, status int, status2 int, crdate datetime, " &
                 "reserved datetime, category int, cmptlevel tinyint, filename nvarchar(260), version smallint);" &
-                "CREATE TEMP TABLE IF NOT EXISTS sys_databases (name nvarchar(128), database_id int, source_database_id int, owner_sid varbinary(85), create_date datetime, " &
+                "CREATE TEMP TABLE IF NOT EXISTS sys_databases (name nvarchar(128) COLLATE NOCASE, database_id int, source_database_id int, owner_sid varbinary(85), create_date datetime, " &
                 "compatibility_level tinyint, collation_name nvarchar(128), state tinyint, state_desc nvarchar(60), physical_database_name nvarchar(260));" &
                 "DELETE FROM temp.sysdatabases; DELETE FROM temp.sys_databases;"
             cmd.ExecuteNonQuery()

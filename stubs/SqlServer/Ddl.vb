@@ -49,7 +49,7 @@ Partial Public Class Session
         If Not temp AndAlso ObjectType(name) IsNot Nothing Then Throw New SqlErr(2714, "There is already an object named '" & name & "' in the database.")
         Dim close = Lexer.Close(t, i)
         Dim cons As New List(Of Translator.Constraint_), defs As New List(Of String)
-        Dim identCol As String = Nothing, seed As Long = 1
+        Dim identCol As String = Nothing, seed As Long = 1, identType As String = Nothing
         For Each it In Lexer.SplitCommas(t, i + 1, close)
             If it.Count = 0 Then Continue For
             If it(0).Is_("CONSTRAINT", "PRIMARY", "UNIQUE", "FOREIGN", "CHECK") Then
@@ -57,7 +57,7 @@ Partial Public Class Session
             Else
                 Dim ident = False
                 defs.Add(Tr.ColumnDef(it, name, cons, ident, seed, False))
-                If ident Then identCol = it(0).Text
+                If ident Then identCol = it(0).Text : identType = Tr.IdentityType
             End If
         Next
         For Each c In cons
@@ -70,7 +70,7 @@ Partial Public Class Session
         Next
         Exec("CREATE " & If(temp, "TEMP ", "") & "TABLE " & Q(name) & " (" & String.Join(", ", defs) & ")")
         If temp Then Return
-        RecordObject(name, "U", Nothing, Nothing, Nothing)
+        RecordObject(name, "U", Nothing, identType, Nothing)
         For Each c In cons
             RecordObject(c.Name, c.XType, name, c.Cols, c.Src)
         Next

@@ -20,7 +20,7 @@ Partial Public Class Session
     Private ReadOnly Attached As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
     Public Fr As New Frame
     Public LastIdentity As Object = DBNull.Value, RowCount As Long
-    Public NoCount As Boolean, FmtOnly As Boolean, InTran As Boolean
+    Public NoCount As Boolean, FmtOnly As Boolean, InTran As Boolean, Browse As Boolean
     Public ProcDepth As Integer, CurLine As Integer
     Public PendingErr As Exception
     Public Tr As Translator
@@ -39,7 +39,7 @@ Partial Public Class Session
 
     ''' <summary>Connection reset (pooled connection handed out again): back to the login database.</summary>
     Public Sub Reset()
-        Fr = New Frame : NoCount = False : FmtOnly = False
+        Fr = New Frame : NoCount = False : FmtOnly = False : Browse = False
         If InTran Then Try : Exec("ROLLBACK") : Catch : End Try
         InTran = False
         Dim back = If(FindDb(LoginDb), "master")
@@ -106,6 +106,18 @@ Partial Public Class Session
 
     ''' <summary>Runs one SQLite statement with the frame's variables bound; returns its rows (Nothing when it has no columns).</summary>
     Public Function Exec(sql As String, Optional ByRef changes As Long = 0) As ResultSet
+        Dim rs = Run(sql, changes)
+        ' an identity column is SQLite's INTEGER rowid; its declared type is kept in __objs
+        If rs IsNot Nothing Then
+            For Each c In rs.Cols.Where(Function(x) x.Type.Identity AndAlso Not String.IsNullOrEmpty(x.Table))
+                Dim q = Run("SELECT cols FROM __objs WHERE xtype = 'U' AND name = " & Translator.Lit(c.Table) & " COLLATE NOCASE", 0)
+                If q.Rows.Count > 0 AndAlso TypeOf q.Rows(0)(0) Is String Then c.Type = If(SqlType.Parse(CStr(q.Rows(0)(0)) & " identity"), c.Type)
+            Next
+        End If
+        Return rs
+    End Function
+
+    Private Function Run(sql As String, ByRef changes As Long) As ResultSet
         Dim conn = Cn()
         If sql.IndexOf("databases", StringComparison.OrdinalIgnoreCase) >= 0 Then RefreshSysDatabases(conn)
         Dim h = conn.Handle, st As sqlite3_stmt = Nothing, tail As String = Nothing
@@ -123,7 +135,7 @@ Partial Public Class Session
             If n > 0 Then
                 rs = New ResultSet
                 For i = 0 To n - 1
-                    rs.Cols.Add(New ColDef(raw.sqlite3_column_name(st, i).utf8_to_string(), SqlType.Parse(raw.sqlite3_column_decltype(st, i).utf8_to_string())) With {.Table = raw.sqlite3_column_table_name(st, i).utf8_to_string()})
+                    rs.Cols.Add(New ColDef(raw.sqlite3_column_name(st, i).utf8_to_string(), SqlType.Parse(raw.sqlite3_column_decltype(st, i).utf8_to_string())) With {.Table = raw.sqlite3_column_table_name(st, i).utf8_to_string(), .Origin = raw.sqlite3_column_origin_name(st, i).utf8_to_string()})
                 Next
             End If
             Do
@@ -301,7 +313,7 @@ Partial Public Class Session
             Case Else
                 Try
                     Simple(s)
-                Catch e As SqlErr When e.Number = 50000 AndAlso Not e.Message.Contains(" in statement: ")
+                Catch e As SqlErr When e.Number = 50000 AndAlso Not e.Message.Contains(s.Src)
                     Throw New SqlErr(50000, e.Message & " in statement: " & s.Src, e.Cls)
                 End Try
         End Select
@@ -369,11 +381,38 @@ Partial Public Class Session
 
     Private Sub SendResult(rs As ResultSet)
         W.ColMetadata(rs.Cols)
+        If Browse Then BrowseInfo(rs)
         If Not FmtOnly Then
             For Each r In rs.Rows : W.Row(rs.Cols, r) : Next
         End If
         RowCount = rs.Rows.Count
         Done(&HC1, rs.Rows.Count, True)
+    End Sub
+
+    ''' <summary>Browse mode (NO_BROWSETABLE ON, asked for by CommandBehavior.KeyInfo): TABNAME and COLINFO
+    ''' tokens naming each column's table, base column and whether it is part of the key.</summary>
+    Private Sub BrowseInfo(rs As ResultSet)
+        Dim tables = rs.Cols.Where(Function(c) Not String.IsNullOrEmpty(c.Table)).Select(Function(c) c.Table).Distinct(StringComparer.OrdinalIgnoreCase).ToList()
+        Dim keys As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+        For Each t In tables
+            For Each r In Exec("SELECT name FROM pragma_table_info(" & Translator.Lit(t) & ") WHERE pk > 0").Rows
+                keys.Add(t & "." & CStr(r(0)))
+            Next
+        Next
+        Dim tab As New TdsWriter
+        For Each t In tables
+            tab.B(2) : tab.UsVarChar("dbo") : tab.UsVarChar(t)
+        Next
+        W.B(&HA4) : W.U16(CInt(tab.Ms.Length)) : W.Bytes(tab.Ms.ToArray())
+        Dim info As New TdsWriter
+        For i = 0 To rs.Cols.Count - 1
+            Dim c = rs.Cols(i), tn = If(String.IsNullOrEmpty(c.Table), 0, tables.FindIndex(Function(x) x.Equals(c.Table, StringComparison.OrdinalIgnoreCase)) + 1)
+            Dim differs = tn > 0 AndAlso Not String.Equals(c.Origin, c.Name, StringComparison.Ordinal)
+            info.B(i + 1) : info.B(tn)
+            info.B(If(tn = 0, 4, 0) Or If(tn > 0 AndAlso keys.Contains(c.Table & "." & c.Origin), 8, 0) Or If(differs, &H20, 0))
+            If differs Then info.BVarChar(c.Origin)
+        Next
+        W.B(&HA5) : W.U16(CInt(info.Ms.Length)) : W.Bytes(info.Ms.ToArray())
     End Sub
 
     Private Sub DoSelect(s As Stmt)
@@ -488,6 +527,7 @@ Partial Public Class Session
         Dim opt = If(t.Count > 1, t(1).Up(), ""), onOff = t.Last().Up()
         If opt = "NOCOUNT" Then NoCount = onOff = "ON"
         If opt = "FMTONLY" Then FmtOnly = onOff = "ON"
+        If opt = "NO_BROWSETABLE" Then Browse = onOff = "ON"
         ' other SET options (ANSI_NULLS, DATEFORMAT, NO_BROWSETABLE, TRANSACTION ISOLATION LEVEL...) change nothing here
     End Sub
 

@@ -5,6 +5,8 @@
 Public Class Translator
     Private ReadOnly S As Session
     Private Uniq As Integer
+    ''' <summary>Declared type of the identity column last read by ColumnDef.</summary>
+    Public IdentityType As String
 
     Public Sub New(sess As Session)
         S = sess
@@ -377,6 +379,7 @@ Public Class Translator
             End If
         End While
         If identity Then
+            IdentityType = t.ToString()
             If forAlter Then Throw New SqlErr(50000, "Adding an IDENTITY column with ALTER TABLE is not supported by this server.")
             For Each c In cons
                 If c.XType = "PK" AndAlso c.Cols = name Then c.OnIdentity = True

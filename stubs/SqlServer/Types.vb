@@ -248,7 +248,7 @@ End Class
 
 ''' <summary>A result column: name and the SQL Server type the client receives.</summary>
 Public Class ColDef
-    Public Name As String, Type As SqlType, Table As String, Nullable As Boolean = True
+    Public Name As String, Type As SqlType, Table As String, Origin As String, Nullable As Boolean = True
     Public Sub New(n As String, t As SqlType)
         Name = n : Type = t
     End Sub
