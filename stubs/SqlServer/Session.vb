@@ -98,6 +98,12 @@ Partial Public Class Session
         Return a
     End Function
 
+    ''' <summary>True when some table of the database has a text column of this name (for + as concatenation).</summary>
+    Public Function IsTextColumn(name As String) As Boolean
+        Dim rs = Exec("SELECT count(*) FROM syscolumns WHERE name = " & Translator.Lit(name) & " AND xtype IN (231, 167, 239, 175, 99, 35)")
+        Return SqlType.ToLong(rs.Rows(0)(0)) > 0
+    End Function
+
     Public Function FindVar(name As String) As VarSlot
         Dim v As VarSlot = Nothing
         Fr.Vars.TryGetValue(name, v)
@@ -446,8 +452,8 @@ Partial Public Class Session
             Dim q As New List(Of Tok)(t.GetRange(0, r.Item2)) : q.AddRange(rest.GetRange(i, rest.Count - i))
             Dim rs = Exec(Tr.Sql(q))
             Dim cols = rs.Cols.Select(Function(c) Translator.Q(c.Name) & " " & c.Type.SqliteDecl().Replace("INTEGER", "int")).ToList()
-            Exec("CREATE TABLE " & Translator.Q(name) & " (" & String.Join(", ", cols) & ")")
-            RecordObject(name, "U", Nothing, Nothing, s.Src)
+            Exec("CREATE " & If(name.StartsWith("#"), "TEMP ", "") & "TABLE " & Translator.Q(name) & " (" & String.Join(", ", cols) & ")")
+            If Not name.StartsWith("#") Then RecordObject(name, "U", Nothing, Nothing, s.Src)
             InsertRows(name, rs)
             RowCount = rs.Rows.Count
             Done(&HC1, rs.Rows.Count, True)

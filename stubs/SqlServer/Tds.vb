@@ -81,11 +81,18 @@ Public Class TdsWriter
             U32(0) : U16(If(c.Nullable, 1, 0) Or 8 Or If(c.Type.Identity, &H10, 0)) : TypeInfo(c.Type) : BVarChar(c.Name)
         Next
     End Sub
+    ''' <summary>Writes a ROW; a value that cannot be converted leaves nothing of the row behind.</summary>
     Public Sub Row(cols As List(Of ColDef), vals As Object())
-        B(&HD1)
-        For i = 0 To cols.Count - 1
-            Value(cols(i).Type, vals(i))
-        Next
+        Dim at = Ms.Position
+        Try
+            B(&HD1)
+            For i = 0 To cols.Count - 1
+                Value(cols(i).Type, vals(i))
+            Next
+        Catch
+            Ms.SetLength(at)
+            Throw
+        End Try
     End Sub
 
     Private Shared Function IsMax(t As SqlType) As Boolean

@@ -177,6 +177,10 @@ Public Class Translator
             Dim v = S.FindVar(t.Text)
             Return v IsNot Nothing AndAlso v.Type IsNot Nothing AndAlso v.Type.IsChar
         End If
+        While t.IsName AndAlso k + 2 < toks.Count AndAlso toks(k + 1).IsOp(".") AndAlso toks(k + 2).IsName
+            k += 2 : t = toks(k)
+        End While
+        If t.IsName AndAlso Not (k + 1 < toks.Count AndAlso toks(k + 1).IsOp("(")) AndAlso Not t.Is_("NULL") Then Return S.IsTextColumn(t.Text)
         ' a CAST(... AS nvarchar) or a string function just before/after
         If t.IsOp(")") Then
             Dim d = 0
