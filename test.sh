@@ -7,6 +7,8 @@ cd "$(dirname "$0")"
 dotnet build -nologo -v:q -clp:ErrorsOnly tests/Tests.vbproj
 export MONO_IOMAP=all
 RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+stubs/SqlServer/run.sh start
+trap 'stubs/SqlServer/run.sh stop' EXIT
 set +e
 xvfb-run -a mono "$RUNNER" out/tests/Tests.dll -noshadow -parallel none "$@" | tee out/tests.log
 rc=${PIPESTATUS[0]}
