@@ -185,10 +185,11 @@ Partial Public Class CLS_Main
     End Function
 
     Public Shared Sub MWait(ByVal Show_Splash_Screen As Boolean, Optional ByVal TimeToWait As Integer = 100, Optional ByVal ShowError As Boolean = True)
-        Dim sp As New SplashScreen1()
+        Static sp As SplashScreen1
         If Show_Splash_Screen = True Then
+            sp = New SplashScreen1()
             sp.Show()
-        Else
+        ElseIf sp IsNot Nothing Then
             sp.Close()
             sp.Dispose()
         End If

@@ -24,7 +24,7 @@ Public Class Frm_Change_Password
                     Pass = CLS_Main.CLSHash.Encrypt(Pass, "Pas5pr@se", "s@1tValue", "SHA1", 2, "@1B2c3D4e5F6g7H8", 256)
 
                     If Return_Sql = Pass Then
-                        sql = "update " & CLS_Main.REC_USER.UserR_TbRamz & " set " & CLS_Main.REC_USER.UserR_FieldRamz & "='" & CLS_Main.CLSHash.Encrypt(t_ramz_jadid.Text, "Pas5pr@se", "s@1tValue", "SHA1", 2, "@1B2c3D4e5F6g7H8", 256) & "' where " & CLS_Main.REC_USER.UserR_FieldNameKarbar & "='" & Replace(CLS_Main.REC_USER.User_Code, "'", "''") & "' "
+                        sql = "update " & CLS_Main.REC_USER.UserR_TbRamz & " set " & CLS_Main.REC_USER.UserR_FieldRamz & "='" & CLS_Main.CLSHash.Encrypt(t_ramz_jadid.Text, "Pas5pr@se", "s@1tValue", "SHA1", 2, "@1B2c3D4e5F6g7H8", 256) & "' where " & CLS_Main.REC_USER.UserR_FieldNameKarbar & "='" & Replace(CLS_Main.REC_USER.User_Code, "'", "''") & "' " & CLS_Main.REC_USER.UserR_ShartUpdate
                         CLS_Main.Run_Sql(sql, True, True)
                         MsgBox("تغيير رمز عبور با موفقيت انجام شد", MsgBoxStyle.Information, "")
                         Call cmd_cancel_Click(sender, New System.EventArgs)

@@ -199,7 +199,7 @@ Partial Class Frm_GetRamz
         Me.t_date.InsertKeyMode = System.Windows.Forms.InsertKeyMode.Overwrite
         Me.t_date.Location = New System.Drawing.Point(366, 97)
         Me.t_date.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.t_date.Mask = "1399/99/99"
+        Me.t_date.Mask = "9999/99/99"
         Me.t_date.Name = "t_date"
         Me.t_date.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.t_date.Size = New System.Drawing.Size(80, 23)

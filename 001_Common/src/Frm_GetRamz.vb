@@ -134,7 +134,7 @@ Public Class Frm_GetRamz
             myReader1 = CLS_Main.Run_Sql_Reader("select idvahed from T_USERS where code='" & t_code.Text.Replace("'", "''") & "'", True)
             If myReader1.HasRows = True Then
                 myReader1.read()
-                CLS_Main.REC_USER.User_IdVahed = myReader1.Item("idvahed")
+                CLS_Main.REC_USER.User_IdVahed = myReader1.Item("idvahed").ToString
                 If CLS_Main.ChangeDB.Exist_Col_Len("T_CODING", "id", "8", False) = True Then
 
                     CLS_Main.REC_USER.User_NameVahed = CLS_Main.Get_return_Sql("select isnull(name1,'') from T_CODING where id='" & CLS_Main.REC_USER.User_IdVahed & "'", True, True)
