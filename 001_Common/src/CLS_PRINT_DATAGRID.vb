@@ -719,7 +719,7 @@ Public Class CLS_PRINT_DATAGRID
     Private Sub Set_Dgv_To_Dgv()
         'تمام ستون های حذفی را از دیتا گرید حذف مینماید
 
-        DGV = New DataGridView
+        DGV = New DataGridView With {.AllowUserToAddRows = False}
         ' With no rows or no visible columns, the source grid is printed unchanged.
         If DGV_TMP.RowCount = 0 Or DGV_TMP.ColumnCount - Get_Num_Visible_DGV(DGV_TMP, False) = 0 Then
             DGV = DGV_TMP : Exit Sub

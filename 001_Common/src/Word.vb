@@ -32,7 +32,7 @@ Partial Public Class CLS_Main
                 MsgBox("خطا در باز کردن فایل ورد" + vbCr + ex.Message, MsgBoxStyle.Exclamation, "WordOpenFile")
                 Return False
             End Try
-
+            Return True
         End Function
         Public Shared Function WordShowFile() As Boolean
             Try
@@ -79,6 +79,7 @@ Partial Public Class CLS_Main
                 If System.Runtime.InteropServices.Marshal.IsComObject(oWord) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oWord)
                 oDoc = Nothing
                 oWord = Nothing
+                System.Threading.Thread.CurrentThread.CurrentCulture = prevCulture
 
                 If PKillProcess Then
                     Dim Processes As System.Diagnostics.Process() = System.Diagnostics.Process.GetProcessesByName("WINWORD")
