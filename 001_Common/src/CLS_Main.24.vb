@@ -332,6 +332,7 @@ Partial Public Class CLS_Main
                             xResponse = DirectCast(xRequest.GetResponse(), System.Net.HttpWebResponse)
                         Catch ex As Exception
                             MessageBox.Show("An error occurred while downloading file. Possibe causes:" & vbCrLf & "1) File doesn't exist" & vbCrLf & "2) Remote server error", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            Return Nothing
                         End Try
                         ' ContentLength is -1 when the server sends no length, which makes the
                         ' size comparison in UpdateNeed give False.

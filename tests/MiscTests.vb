@@ -1,0 +1,218 @@
+Imports System.Reflection
+Imports Common
+Imports Common.CLS_Main
+
+' Issue 19: RSS reader, update check, help, INI settings, licence check, date/number/text helpers.
+Public Class MiscTests
+
+    ''' <summary>
+    ''' While alive, closes each modal window the code opens (its messages and error dialogs) and
+    ''' keeps "caption|message" of each; Mono's file dialog gets SaveAs typed in and Save pressed.
+    ''' </summary>
+    Private NotInheritable Class Modals
+        Implements IDisposable
+        Public ReadOnly Seen As New List(Of String)
+        Public SaveAs As String
+        Private ReadOnly Done As New HashSet(Of Form)
+        Private WithEvents T As New Timer With {.Interval = 20}
+        Sub New()
+            T.Start()
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            T.Dispose()
+        End Sub
+        Private Shared Function AllText(C As Control) As String
+            Return C.Text & String.Concat(C.Controls.Cast(Of Control).Select(Function(K) "|" & AllText(K)))
+        End Function
+        Private Sub T_Tick(sender As Object, e As EventArgs) Handles T.Tick
+            For Each F In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Modal AndAlso Not Done.Contains(X)).ToList
+                Done.Add(F)
+                If F.GetType.Name = "DialogForm" AndAlso SaveAs IsNot Nothing Then
+                    F.Controls.OfType(Of ComboBox).Where(Function(X) X.GetType Is GetType(ComboBox)).OrderBy(Function(X) X.TabIndex).First.Text = SaveAs
+                    F.Controls.OfType(Of Button).First(Function(X) X.Text = "Save").PerformClick()
+                    Continue For
+                End If
+                Dim Box = F.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Seen.Add(If(Box Is Nothing, AllText(F), F.Text & "|" & CStr(Box.GetValue(F))))
+                F.Close()
+            Next
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' Serves Files (path to bytes) on 127.0.0.1 for at most 20 requests; disposing stops it.
+    ''' </summary>
+    Private NotInheritable Class Server
+        Implements IDisposable
+        Public ReadOnly Url As String = "http://127.0.0.1:" & FreePort() & "/"
+        Private ReadOnly L As New Net.HttpListener
+        Sub New(Files As Dictionary(Of String, Byte()))
+            L.Prefixes.Add(Url)
+            L.Start()
+            Dim Th As New Threading.Thread(
+                Sub()
+                    Try
+                        For I = 1 To 20
+                            Dim C = L.GetContext(), B As Byte() = Nothing
+                            If Files.TryGetValue(C.Request.Url.AbsolutePath, B) Then
+                                C.Response.ContentLength64 = B.Length
+                                C.Response.OutputStream.Write(B, 0, B.Length)
+                            Else
+                                C.Response.StatusCode = 404
+                            End If
+                            C.Response.Close()
+                        Next
+                        L.Close()
+                    Catch ' closed
+                    End Try
+                End Sub) With {.IsBackground = True}
+            Th.Start()
+        End Sub
+        Public Shared Function FreePort() As Integer
+            Dim T As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            T.Start()
+            FreePort = CType(T.LocalEndpoint, Net.IPEndPoint).Port
+            T.Stop()
+        End Function
+        Public Sub Dispose() Implements IDisposable.Dispose
+            L.Close()
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub RSS_Go_loads_feed_titles_with_links_and_a_dead_address_leaves_tree_empty()
+        Dim Feed = Text.Encoding.UTF8.GetBytes("<?xml version=""1.0""?><rss><channel><title>T</title>" &
+            "<item><title> One" & vbLf & "</title><link>http://a/1</link></item><item><title>Two</title><link>http://a/2</link></item></channel></rss>")
+        Using M As New Modals, S As New Server(New Dictionary(Of String, Byte()) From {{"/feed.xml", Feed}}), F As New Frm_RSS
+            Dim Bar = CType(F.Controls.Find("toolStrip1", True)(0), ToolStrip), Tree = CType(F.Controls.Find("TR1", True)(0), TreeView)
+            Bar.Items("tsRssLocation").Text = S.Url & "feed.xml"
+            Bar.Items("tsRssGo").PerformClick()
+            Assert.Equal({"One", "Two"}, Tree.Nodes.Cast(Of TreeNode).Select(Function(N) N.Text))
+            Assert.Equal("http://a/2", Tree.Nodes(1).Nodes(0).Text)
+            Assert.Empty(M.Seen)
+            Bar.Items("tsRssLocation").Text = "http://127.0.0.1:" & Server.FreePort() & "/feed.xml"
+            Bar.Items("tsRssGo").PerformClick()
+            Assert.Equal(0, Tree.Nodes.Count)
+            Assert.Single(M.Seen)   ' the error dialog of ShowError_Handle
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Update_sees_larger_served_file_and_a_dead_address_is_no_update()
+        Dim Old = IO.Path.GetTempFileName(), Dest = Old & ".new"
+        IO.File.WriteAllText(Old, "old")
+        Using M As New Modals With {.SaveAs = Dest}, S As New Server(New Dictionary(Of String, Byte()) From {{"/new.exe", New Byte(999) {}}})
+            [Update].OldFile = Old
+            [Update].NewFile = S.Url & "new.exe"
+            Assert.True([Update].PathIsWeb([Update].NewFile))
+            Assert.True([Update].UpdateNeed())
+            Assert.Equal(1000, [Update].NewFileLength)
+            Assert.Empty(M.Seen)
+            ' Mono's VB runtime can't show DownloadFile's progress dialog (its constructor throws), so
+            ' the download takes Do_Update's own "aborted" message and returns False.
+            Assert.False([Update].Do_Update([Update].NewFile))
+            Assert.Equal(Dest, [Update].PathToSaveFile)
+            Assert.StartsWith("Aborted|دانلود قطع شد", M.Seen.Single)
+            M.Seen.Clear()
+            [Update].NewFile = "http://127.0.0.1:" & Server.FreePort() & "/new.exe"
+            Assert.False([Update].UpdateNeed())
+            Assert.StartsWith("Error|An error occurred while downloading file", M.Seen.Single)
+        End Using
+        IO.File.Delete(Old) : IO.File.Delete(Dest)
+    End Sub
+
+    <Fact>
+    Public Sub Help_looks_for_module_chm_beside_program_and_says_when_missing()
+        Dim Dir = IO.Path.GetDirectoryName(GetType(CLS_Main).Assembly.Location), Chm = IO.Path.Combine(Dir, "HelpTestMod.chm")
+        IO.File.Delete(Chm)
+        Using M As New Modals
+            Dim H As New Frm_Help With {.Tag = "HelpTestMod|Frm_X|x.dll"}
+            H.Show()
+            Assert.True(H.IsDisposed)
+            Assert.Equal("|فایل زیر پیدا نشد" & vbCr & vbCr & Dir & "\HelpTestMod.chm", M.Seen.Single)
+            IO.File.WriteAllText(Chm, "")
+            Call New Frm_Help With {.Tag = "HelpTestMod"}.Show()   ' found: Help.ShowHelp (does nothing under Mono)
+            Assert.Single(M.Seen)
+        End Using
+        IO.File.Delete(Chm)
+    End Sub
+
+    <Fact>
+    Public Sub INI_read_and_write_take_their_error_path_without_kernel32()
+        Dim Ini = IO.Path.GetTempFileName(), V As String = "x"
+        IO.File.WriteAllText(Ini, "[Lock]" & vbCrLf & "Key=1" & vbCrLf)
+        Using M As New Modals
+            Assert.False(Read_INI_File(Noe_Part_INI.Lock, Noe_Key_INI.Key, V, Ini))
+            Assert.Equal("", V)
+            Assert.False(Write_INI_File(Noe_Part_INI.Lock, Noe_Key_INI.Key, "2", Ini))
+            Assert.All(M.Seen, Sub(S) Assert.Contains("kernel32", S))
+            Assert.Equal(2, M.Seen.Count)
+            M.Seen.Clear()
+            Lock.CreateINI()
+            Assert.False(IO.File.Exists(Lock.Ini_Path))
+            Assert.Equal(21, M.Seen.Where(Function(S) S.Contains("kernel32")).Count)
+            Assert.Contains("سريال هارد", M.Seen.Single(Function(S) Not S.Contains("kernel32")))   ' WMI: not implemented
+        End Using
+        IO.File.Delete(Ini)
+    End Sub
+
+    <Fact>
+    Public Sub Licence_C_L_3_refuses_unlicensed_and_missing_Setting_ini()
+        Dim Ini = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(Ini, "[Lock]" & vbCrLf & "Key=1234-ABCDWD-123" & vbCrLf & "Serial=0" & vbCrLf & "Chek_Sum=0" & vbCrLf)
+        Using M As New Modals
+            Assert.False(C_L_3(Ini & ".none", Noe_HashMethod.MD5))
+            Assert.Empty(M.Seen)
+            Assert.False(C_L_3(Ini, Noe_HashMethod.MD5))
+            Assert.Equal("قفل نرم افزار S |بروز خطای داخلی در اجرای برنامه", M.Seen.Last)
+            Assert.False(Lock.ExistProgram(Noe_Program.MSA, False))
+        End Using
+        IO.File.Delete(Ini)
+    End Sub
+
+    <Fact>
+    Public Sub Jalali_date_helpers_of_both_parts()
+        Dim Pc As New Globalization.PersianCalendar, D = Now
+        Dim Today = Pc.GetYear(D) & "/" & Pc.GetMonth(D).ToString("00") & "/" & Pc.GetDayOfMonth(D).ToString("00")
+        Assert.Equal(Today, f_date(False, True))
+        Assert.Equal(Today, CLS_Main.Date.GetDateShamsi(False, True, True))
+        Assert.Equal(Today.Substring(2), GALVANIX.CLS_FUNCTIONS.f_date(False))
+        Assert.Matches("^\d\d:\d\d:\d\d$", CLS_Main.Date.Gettime(True, False))
+        For Each Check As Func(Of String, Boolean) In {Function(S) is_date(S), Function(S) GALVANIX.CLS_FUNCTIONS.is_date(S), Function(S) GALVANIX.CLS_F1.is_date(S)}
+            Assert.True(Check("05/06/31") And Check("05/12/30") And Check("  /  /  "))
+            Assert.False(Check("05/13/01") Or Check("05/07/31") Or Check("05/00/10") Or Check("00/01/01"))
+        Next
+        Assert.True(IS_FREE_DATE("  /  /  "))
+        Assert.Equal("05/01/03", SET_OK_DATE(" 5/ 1/ 3"))
+        Assert.Equal("", SET_OK_DATE("05/13/03"))
+    End Sub
+
+    <Fact>
+    Public Sub Number_and_text_helpers_of_both_parts()
+        For Each Fmt As Func(Of String, String) In {Function(S) MyFormat(S), Function(S) GALVANIX.CLS_FUNCTIONS.MyFormat(S), Function(S) GALVANIX.CLS_F1.MyFormat(S)}
+            Assert.Equal({"1,234,567", "1,234,568", ""}, {Fmt("1234567"), Fmt("1,234,567.6"), Fmt("abc")})
+        Next
+        Assert.Equal({"1234567", "1234567", "1234567"}, {MyVal("1,234,567"), GALVANIX.CLS_FUNCTIONS.MyVal("1,234,567"), GALVANIX.CLS_F1.MyVal("1,234,567")})
+        ' Key filters: True = key swallowed. Common's drops "." and "-", GALVANIX's CLS_FUNCTIONS lets them through.
+        Dim Keys = Function(F As Func(Of KeyPressEventArgs, Object)) String.Concat("5a.".Select(Function(C) If(CBool(F(New KeyPressEventArgs(C))), "1", "0")))
+        Assert.Equal("011", Keys(Function(E) Is_number(E)))
+        Assert.Equal("010", Keys(Function(E) GALVANIX.CLS_FUNCTIONS.Is_number(E)))
+        Assert.Equal("011", Keys(Function(E) GALVANIX.CLS_F1.Is_number(E)))
+        Dim GKey = GetType(GALVANIX.CLS_FUNCTIONS).Assembly.GetType("GALVANIX.Module1").GetMethod("Fun_Get_Key")
+        Assert.Equal({"25", "", "Mod", "25"}, {Fun_Get_Key(1, "10-25-300"), Fun_Get_Key(3, "10-25-300"), Fun_Get_Key(0, "Mod|Frm", "|"), GKey.Invoke(Nothing, {1, "10-25-300", "-"})})
+        Assert.Equal({3, 2}, {Fun_Get_Tedad_Level2("10-25-300"), Fun_Get_Tedad_Level2("Mod|Frm", "|")})
+        Assert.Equal({"0-MD5", "1-SHA1", "2-SHA384"}, GetEnumName(GetType(Noe_HashMethod), Noe_GetEnumName.نام_و_مقدار).Cast(Of String))
+    End Sub
+
+    <Fact>
+    Public Sub Password_hash_and_IsNumeric_with_allowed_characters()
+        Dim Enc = Function(Text As String, Pass As String) CLSHash.Encrypt(Text, Pass, "s@1tValue", "SHA1", 2, "@1B2c3D4e5F6g7H8", 256)
+        Assert.Equal(Enc("secret", "Pas5pr@se"), Enc("secret", "Pas5pr@se"))
+        Assert.NotEqual(Enc("secret", "Pas5pr@se"), Enc("secret", "other"))
+        Assert.NotEqual(Enc("secret", "Pas5pr@se"), Enc("secret2", "Pas5pr@se"))
+        Assert.True(CLS_Main.IsNumeric("12-3", "1234567890-. "))
+        Assert.False(CLS_Main.IsNumeric("12a", "1234567890-. "))
+        Assert.False(CLS_Main.IsNumeric("", "1234567890-. "))
+    End Sub
+
+End Class
