@@ -7,6 +7,14 @@ cd "$(dirname "$0")"
 dotnet build -nologo -v:q -clp:ErrorsOnly tests/Tests.vbproj
 export MONO_IOMAP=all
 RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+# The PDF printer (cups-pdf) as the default printer, when CUPS is installed.
+if command -v cupsd >/dev/null; then
+  running() { lpstat -r 2>/dev/null | grep -qx 'scheduler is running'; }
+  running || service cups start >/dev/null
+  for i in $(seq 30); do running && break; sleep 0.5; done
+  lpstat -v 2>/dev/null | grep -q 'cups-pdf:/' || lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd
+  lpadmin -d PDF
+fi
 stubs/SqlServer/run.sh start
 trap 'stubs/SqlServer/run.sh stop' EXIT
 set +e
