@@ -2,9 +2,10 @@
 ' computed from SQLite's own catalog, its built-in functions, and the system procedures the code calls.
 
 Partial Public Class Session
-    Private Const CatalogVersion As Integer = 5
+    Private Const CatalogVersion As Integer = 6
     Private Shared ReadOnly CatalogViews As String() = {"sysobjects", "syscolumns", "sys_objects", "sys_tables", "sys_views", "sys_procedures",
-        "sys_columns", "sys_schemas", "INFORMATION_SCHEMA_TABLES", "INFORMATION_SCHEMA_COLUMNS", "INFORMATION_SCHEMA_ROUTINES", "INFORMATION_SCHEMA_VIEWS"}
+        "sys_columns", "sys_schemas", "INFORMATION_SCHEMA_TABLES", "INFORMATION_SCHEMA_COLUMNS", "INFORMATION_SCHEMA_ROUTINES", "INFORMATION_SCHEMA_VIEWS",
+        "INFORMATION_SCHEMA_TABLE_CONSTRAINTS", "INFORMATION_SCHEMA_CHECK_CONSTRAINTS"}
 
     ''' <summary>Creates the catalog table and views in a database file (again when their version changed).</summary>
     Public Shared Sub EnsureCatalog(cn As SqliteConnection)
@@ -58,6 +59,11 @@ Partial Public Class Session
             sb.Append("CREATE VIEW INFORMATION_SCHEMA_VIEWS AS SELECT t_db_name() AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, m.name AS TABLE_NAME, " &
                 "substr(coalesce((SELECT o.src FROM __objs o WHERE o.name = m.name), m.sql), 1, 4000) AS VIEW_DEFINITION, 'NONE' AS CHECK_OPTION, 'NO' AS IS_UPDATABLE " &
                 "FROM sqlite_master m WHERE m.type = 'view' AND " & user & ";")
+            sb.Append("CREATE VIEW INFORMATION_SCHEMA_TABLE_CONSTRAINTS AS SELECT t_db_name() AS CONSTRAINT_CATALOG, 'dbo' AS CONSTRAINT_SCHEMA, name AS CONSTRAINT_NAME, " &
+                "t_db_name() AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, tbl AS TABLE_NAME, CASE xtype WHEN 'PK' THEN 'PRIMARY KEY' WHEN 'UQ' THEN 'UNIQUE' WHEN 'F' THEN 'FOREIGN KEY' " &
+                "ELSE 'CHECK' END AS CONSTRAINT_TYPE, 'NO' AS IS_DEFERRABLE, 'NO' AS INITIALLY_DEFERRED FROM __objs WHERE xtype IN ('PK','UQ','F','C');")
+            sb.Append("CREATE VIEW INFORMATION_SCHEMA_CHECK_CONSTRAINTS AS SELECT t_db_name() AS CONSTRAINT_CATALOG, 'dbo' AS CONSTRAINT_SCHEMA, name AS CONSTRAINT_NAME, " &
+                "trim(substr(src, 6)) AS CHECK_CLAUSE FROM __objs WHERE xtype = 'C';")
             sb.Append("PRAGMA user_version = " & CatalogVersion & ";COMMIT;")
             cmd.CommandText = sb.ToString()
             cmd.ExecuteNonQuery()
@@ -70,7 +76,7 @@ Partial Public Class Session
             cmd.CommandText = "CREATE TEMP TABLE IF NOT EXISTS sysdatabases (name nvarchar(128) COLLATE NOCASE, dbid smallint, sid varbinary(85), mode smallint, status int, status2 int, crdate datetime, " &
                 "reserved datetime, category int, cmptlevel tinyint, filename nvarchar(260), version smallint);" &
                 "CREATE TEMP TABLE IF NOT EXISTS sys_databases (name nvarchar(128) COLLATE NOCASE, database_id int, source_database_id int, owner_sid varbinary(85), create_date datetime, " &
-                "compatibility_level tinyint, collation_name nvarchar(128), state tinyint, state_desc nvarchar(60), physical_database_name nvarchar(260));" &
+                "compatibility_level tinyint, collation_name nvarchar(128), state tinyint, state_desc nvarchar(60), physical_database_name nvarchar(260), is_broker_enabled bit);" &
                 "DELETE FROM temp.sysdatabases; DELETE FROM temp.sys_databases;"
             cmd.ExecuteNonQuery()
             Dim id = 0
@@ -78,7 +84,7 @@ Partial Public Class Session
                 id += 1
                 Dim f = DbFile(n), cr = File.GetCreationTime(f).ToString(SqlType.DateFmt, SqlType.Inv)
                 cmd.CommandText = "INSERT INTO temp.sysdatabases VALUES ($n, $id, x'01', 0, 16, 0, $cr, '1900-01-01 00:00:00.000', 0, 100, $f, 661);" &
-                    "INSERT INTO temp.sys_databases VALUES ($n, $id, NULL, x'01', $cr, 100, 'SQL_Latin1_General_CP1_CI_AS', 0, 'ONLINE', $f)"
+                    "INSERT INTO temp.sys_databases VALUES ($n, $id, NULL, x'01', $cr, 100, 'SQL_Latin1_General_CP1_CI_AS', 0, 'ONLINE', $f, 0)" ' no Service Broker here
                 cmd.Parameters.Clear()
                 cmd.Parameters.AddWithValue("$n", n) : cmd.Parameters.AddWithValue("$id", id)
                 cmd.Parameters.AddWithValue("$cr", cr) : cmd.Parameters.AddWithValue("$f", f)
@@ -387,6 +393,27 @@ Partial Public Class Session
                 Dim q = Exec("SELECT name, xtype FROM sysobjects WHERE xtype IN ('U','V','S') AND name LIKE " & L(pat) & " ORDER BY CASE xtype WHEN 'S' THEN 0 WHEN 'U' THEN 1 ELSE 2 END, name")
                 For Each r In q.Rows
                     rs.Add(Db, If(CStr(r(1)) = "S", "sys", "dbo"), r(0), If(CStr(r(1)) = "U", "TABLE", If(CStr(r(1)) = "V", "VIEW", "SYSTEM TABLE")), Nothing)
+                Next
+                SendResult(rs)
+            Case "sp_fkeys" ' the recorded keys: [FOREIGN KEY (cols)] REFERENCES table [(cols)] [ON UPDATE|DELETE CASCADE|NO ACTION|SET NULL|SET DEFAULT]
+                Dim rs = ResultSet.Make("PKTABLE_QUALIFIER:nvarchar(128)", "PKTABLE_OWNER:nvarchar(128)", "PKTABLE_NAME:nvarchar(128)", "PKCOLUMN_NAME:nvarchar(128)",
+                    "FKTABLE_QUALIFIER:nvarchar(128)", "FKTABLE_OWNER:nvarchar(128)", "FKTABLE_NAME:nvarchar(128)", "FKCOLUMN_NAME:nvarchar(128)", "KEY_SEQ:smallint",
+                    "UPDATE_RULE:smallint", "DELETE_RULE:smallint", "FK_NAME:nvarchar(128)", "PK_NAME:nvarchar(128)", "DEFERRABILITY:smallint")
+                Dim pkT = ObjName(Arg(args, 0, "@pktable_name")), fkT = ObjName(Arg(args, 3, "@fktable_name"))
+                For Each r In Exec("SELECT name, tbl, cols, src FROM __objs WHERE xtype = 'F' ORDER BY tbl, name").Rows
+                    Dim tk = Lexer.Tokenize(CStr(r(3))), k = tk.FindIndex(Function(x) x.Is_("REFERENCES")) + 1
+                    Dim ref = Lexer.ReadName(tk, k).Last()
+                    If (pkT IsNot Nothing AndAlso Not ref.Equals(pkT, StringComparison.OrdinalIgnoreCase)) OrElse (fkT IsNot Nothing AndAlso Not CStr(r(1)).Equals(fkT, StringComparison.OrdinalIgnoreCase)) Then Continue For
+                    Dim fkCols = CStr(r(2)).Split(","c).Select(Function(x) x.Trim()).ToList()
+                    Dim pkCols = If(k < tk.Count AndAlso tk(k).IsOp("("), Lexer.SplitCommas(tk, k + 1, Lexer.Close(tk, k)).Select(Function(x) x(0).Text).ToList(), fkCols)
+                    Dim rule = Function(what As String) As Long
+                                   Dim j = tk.FindIndex(Function(x) x.Is_(what))
+                                   If j < 0 OrElse j + 1 >= tk.Count Then Return 1
+                                   Return If(tk(j + 1).Is_("CASCADE"), 0, If(tk(j + 1).Is_("SET"), If(j + 2 < tk.Count AndAlso tk(j + 2).Is_("NULL"), 2, 3), 1))
+                               End Function
+                    For n = 0 To fkCols.Count - 1
+                        rs.Add(Db, "dbo", ref, pkCols(Math.Min(n, pkCols.Count - 1)), Db, "dbo", r(1), fkCols(n), CLng(n + 1), rule("UPDATE"), rule("DELETE"), r(0), Nothing, 7L)
+                    Next
                 Next
                 SendResult(rs)
             Case "sp_databases"

@@ -70,7 +70,7 @@ Partial Public Class Session
         Next
         Exec("CREATE " & If(temp, "TEMP ", "") & "TABLE " & Q(name) & " (" & String.Join(", ", defs) & ")")
         If temp Then Return
-        RecordObject(name, "U", Nothing, identType, Nothing)
+        RecordObject(name, "U", Nothing, identType, If(identCol Is Nothing, Nothing, seed.ToString())) ' src: the identity seed
         For Each c In cons
             RecordObject(c.Name, c.XType, name, c.Cols, c.Src)
         Next
@@ -143,11 +143,14 @@ Partial Public Class Session
                             If c.XType = "PK" AndAlso SqlType.ToLong(Exec("SELECT count(*) FROM sysobjects WHERE xtype = 'PK' AND parent_obj = t_objid(" & L(table) & ")").Rows(0)(0)) > 0 Then
                                 Throw New SqlErr(1779, "Table '" & table & "' already has a primary key defined on it.")
                             End If
-                            Try
-                                Exec("CREATE UNIQUE INDEX " & Q(c.Name) & " ON " & Q(table) & " (" & String.Join(", ", c.Cols.Split(","c).Select(Function(x) Q(x.Trim().Replace("(-)", "")))) & ")")
-                            Catch e As SqlErr When e.Number = 2627
-                                Throw New SqlErr(1505, "The CREATE UNIQUE INDEX statement terminated because a duplicate key was found for the object name 'dbo." & table & "'.")
-                            End Try
+                            ' a key on the identity column alone is SQLite's rowid, unique already
+                            If Not Columns(table).Any(Function(x) x.Type.Identity AndAlso x.Col.Equals(c.Cols, StringComparison.OrdinalIgnoreCase)) Then
+                                Try
+                                    Exec("CREATE UNIQUE INDEX " & Q(c.Name) & " ON " & Q(table) & " (" & String.Join(", ", c.Cols.Split(","c).Select(Function(x) Q(x.Trim().Replace("(-)", "")))) & ")")
+                                Catch e As SqlErr When e.Number = 2627
+                                    Throw New SqlErr(1505, "The CREATE UNIQUE INDEX statement terminated because a duplicate key was found for the object name 'dbo." & table & "'.")
+                                End Try
+                            End If
                         End If
                         RecordObject(c.Name, c.XType, table, c.Cols, c.Src)
                     Else

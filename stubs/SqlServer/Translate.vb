@@ -278,10 +278,17 @@ Public Class Translator
                     Case "OWNERID" : Return "1"
                     Case Else : Throw New SqlErr(50000, "OBJECTPROPERTY property '" & prop & "' is not supported by this server.")
                 End Select
+                ' the id is read in the caller's scope (OBJECTPROPERTY(id, ...) over sysobjects), before the alias is named
+                Dim objId = ea(0)
                 Uniq += 1
-                Return "(SELECT count(*) FROM sysobjects o__" & Uniq & " WHERE o__" & Uniq & ".id = (" & ea(0) & ") AND o__" & Uniq & ".xtype IN (" & types & "))"
+                Return "(CASE WHEN (" & objId & ") IN (SELECT o__" & Uniq & ".id FROM sysobjects o__" & Uniq & " WHERE o__" & Uniq & ".xtype IN (" & types & ")) THEN 1 ELSE 0 END)"
             Case "IDENT_CURRENT"
                 Return "(SELECT seq FROM sqlite_sequence WHERE name = t_objname(" & ea(0) & ") COLLATE NOCASE)"
+            Case "IDENT_SEED", "IDENT_INCR" ' the seed kept with the table; identities here (AUTOINCREMENT) step by 1
+                Dim tbl = ea(0)
+                Uniq += 1
+                Return "(SELECT " & If(name.Equals("IDENT_SEED", StringComparison.OrdinalIgnoreCase), "CAST(o__" & Uniq & ".src AS integer)", "1") & " FROM __objs o__" & Uniq &
+                    " WHERE o__" & Uniq & ".name = t_objname(" & tbl & ") COLLATE NOCASE AND o__" & Uniq & ".xtype = 'U' AND o__" & Uniq & ".src IS NOT NULL)"
             Case "DATEADD", "DATEDIFF", "DATEPART", "DATENAME"
                 Dim rest = New List(Of String)
                 For i = 1 To args.Count - 1 : rest.Add(ea(i)) : Next
