@@ -61,6 +61,10 @@ Partial Public Class CLS_Main
                 Dim precision As String = REC.Item("PRECISION")
                 Dim length As String = REC.Item("LENGTH")
                 Is_NULL = IIf(REC.Item("IS_NULLABLE") = "YES", True, False)
+                ' sp_columns names an identity column's type "int identity"; the type is written bare
+                ' and IDENTITY after it.
+                Dim Is_Identity As Boolean = Type_Colum_tbl.EndsWith(" identity")
+                If Is_Identity Then Type_Colum_tbl = Left(Type_Colum_tbl, Len(Type_Colum_tbl) - 9)
 
                 ' Only these three types get a length and a collation. Every other type is written
                 ' bare.
@@ -70,7 +74,7 @@ Partial Public Class CLS_Main
                     Like_Collates = False
                 End If
 
-                Proti = Proti & "[" & Name_Colum_tbl & "] [" & Type_Colum_tbl & "] "
+                Proti = Proti & "[" & Name_Colum_tbl & "] [" & Type_Colum_tbl & "] " & IIf(Is_Identity, "IDENTITY ", "")
 
                 If Type_Colum_tbl = "image" Then
                     Proti += "     " & IIf(Is_NULL, _NULL_NAME, _NOT_NULL_NAME) & " , " & vbCr & Chr(9)
@@ -258,9 +262,8 @@ Partial Public Class CLS_Main
 
         ' Only_DB returns the drop and create database text and no tables.
         If Only_DB Then Return Proti & " use master "
-        ' From here the result holds only the USE line and the table scripts. The CREATE DATABASE
-        ' text built above is returned only when Only_DB is set.
-        Proti = " use " & _Sql_Name(New_Name) & vbCr & IIf(Insert_GO, " GO ", "") & vbCr
+        ' The USE line and the table scripts follow the CREATE DATABASE text.
+        Proti &= " use " & _Sql_Name(New_Name) & vbCr & IIf(Insert_GO, " GO ", "") & vbCr
 
         ' The table layout is read from Database, while the tables are created in New_Name.
         Proti &= _Get_Script_For_All_Table(Database, Set_COLLATE, COLLATE, Insert_GO, Run_Script)
@@ -286,6 +289,8 @@ Partial Public Class CLS_Main
         Proti &= " FILENAME = N'" & _Sql_Text(Path & New_Name) & ".LDF' ) " & vbCr & "   "
 
         Run_Sql(Proti, False, True)
+        ' Run_Sql leaves SQL_CONNECTION closed; the procedure call needs it open.
+        SQL_CONNECTION.Open()
         Run_Sql_Store_Procedure("SP_DROP_DB", 0, True)
         Return Proti
     End Function

@@ -348,6 +348,7 @@ lbl_String:
                 End If
                 mServer = New Microsoft.SqlServer.Management.Smo.Server(con)
                 db = mServer.Databases(pDatabase)
+                Return True
             Catch ex As Exception
                 ShowError_Handle(ex, True)
             End Try

@@ -168,7 +168,7 @@ Partial Public Class CLS_Main
 
                 ' ROUTINE_DEFINITION in INFORMATION_SCHEMA holds at most the first 4000 characters
                 ' of the body.
-                SQL1 = SQL1 & DR_PUBLIC.Item("ROUTINE_DEFINITION").ToString
+                SQL1 = SQL1 & DR_PUBLIC.Item("ROUTINE_DEFINITION").ToString & vbCr
                 _SCRIPT_SCRIPT_PROCEDURE.Add(SQL1)
 
                 n = n + 1

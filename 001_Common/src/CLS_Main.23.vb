@@ -483,6 +483,7 @@ Partial Public Class CLS_Main
             ' the same batch then marks the constraint as enforced.
             PStr = PStr & " ALTER TABLE " & pOwner1 & "[" & pTableName & "] CHECK CONSTRAINT [" & pNameConstraint & "] "
             Run_Sql(PStr, True, True)
+            Return True
 
         End Function
 
@@ -504,9 +505,11 @@ Partial Public Class CLS_Main
             " ADD " & pNameCol & " " & _
             pNoeName & pTol2 & " " & pCollate2
 
-            ' A result of -1 from Run_Sql counts as failure. The follow-up update runs only when
-            ' both pWhereUpdate and pValueUpdate are given.
-            If Run_Sql(PStr, True, True) <> -1 Then
+            ' ALTER TABLE affects no rows, so Run_Sql gives -1 on success too; only an error leaves
+            ' its message. The follow-up update runs only when both pWhereUpdate and pValueUpdate
+            ' are given.
+            _LastErrorMessage = ""
+            If Run_Sql(PStr, True, True) <> -1 Or _LastErrorMessage = "" Then
                 If pWhereUpdate.Trim <> "" And pValueUpdate IsNot Nothing Then
                     ' pWhereUpdate is appended as is, so it must include the where keyword. The
                     ' value is written as quoted text.

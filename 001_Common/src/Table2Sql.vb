@@ -86,6 +86,7 @@ Partial Public Class CLS_Main
 
         Public Shared Function SQLServerBulkCopy(pDataTable As DataTable, pTableName As String) As Boolean
             Try
+                If SQL_CONNECTION.State <> ConnectionState.Open Then SQL_CONNECTION.Open()
                 Using bulkCopy As New SqlClient.SqlBulkCopy(SQL_CONNECTION)
                     bulkCopy.DestinationTableName = pTableName
                     For Each col As DataColumn In pDataTable.Columns

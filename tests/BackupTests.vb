@@ -1,0 +1,227 @@
+Imports System.IO
+Imports Common
+
+' Database jobs on the SQL Server stand-in: back up (Frm_Backup_DataBase), restore at the next start
+' (Frm_Restore_Database, CLS_Main.Do_Restore_If_Need), scripting, schema helpers, copying a DataTable,
+' watching a query.
+Public Class BackupTests
+
+    ''' <summary>Runs act while a timer answers each modal window that opens (message boxes and the error
+    ''' dialog: Yes/OK; others to onForm), and returns the texts they showed.</summary>
+    Private Shared Function Dialogs(act As Action, Optional onForm As Action(Of Form) = Nothing) As String
+        Dim said As New Text.StringBuilder, seen As New List(Of Form)
+        Using t As New Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso Not seen.Contains(x)).ToList
+                                       seen.Add(f)
+                                       said.Append(f.GetType.Name & ": " & String.Join("|", f.GetType.GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) x.GetValue(f)).Concat(All(f).Select(Function(c) c.Text))) & vbLf)
+                                       If onForm IsNot Nothing AndAlso f.GetType.Name <> "MessageBoxForm" AndAlso f.GetType.Name <> "Frm_Show_Error" Then onForm(f) Else f.DialogResult = DialogResult.Yes
+                                   Next
+                               End Sub
+            t.Start()
+            act()
+        End Using
+        Return said.ToString
+    End Function
+
+    Private Shared Function All(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(All(x)))
+    End Function
+
+    Private Shared Function C(f As Form, name As String) As Control
+        Return f.Controls.Find(name, True)(0)
+    End Function
+
+    Private Shared Sub Click(f As Form, name As String)
+        CType(C(f, name), Button).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub Backup_by_BACKUP_DATABASE_and_by_SQLDMO_writes_the_file_to_the_folder_and_reports_it()
+        Dim name = Db.Connect()
+        Dim proposed = "/" & name & "_BACKUP"
+        Try
+            Using f As New Frm_Backup_DataBase
+                f.Show()
+                ' Load proposes <root of the program's drive>\<db>_BACKUP\<db>_<date>_<time> and makes the folder.
+                Dim t1 = C(f, "t1")
+                Assert.StartsWith(proposed & "\" & name & "_", t1.Text)
+                Assert.Contains("موفقيت", Dialogs(Sub() Click(f, "c_run")))
+                Assert.True(File.Exists(t1.Text.Replace("\", "/")))
+                ' c_save: the folder dialog (its root, the desktop, chosen) gives <folder>\<db>_<date>_<time>.
+                Dialogs(Sub() Click(f, "c_save"), Sub(d)
+                                                      Dim tv = All(d).OfType(Of TreeView).First
+                                                      tv.SelectedNode = tv.Nodes(0)
+                                                      All(d).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                                  End Sub)
+                Assert.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory) & "\" & name & "_", t1.Text)
+                ' Method 2 (SQL-DMO) reports its progress; a missing folder is refused before any backup.
+                CType(C(f, "rdo2"), RadioButton).Checked = True
+                t1.Text = proposed & "\m2.bak"
+                Assert.Contains("موفقيت", Dialogs(Sub() Click(f, "c_run")))
+                Assert.True(File.Exists(proposed & "/m2.bak"))
+                Assert.Equal("100 %", C(f, "l_prog").Text)
+                t1.Text = proposed & "/nosuch\m3.bak"
+                Assert.Contains("وجود ندارد", Dialogs(Sub() Click(f, "c_run")))
+                Assert.False(File.Exists(proposed & "/nosuch/m3.bak"))
+            End Using
+        Finally
+            If Directory.Exists(proposed) Then Directory.Delete(proposed, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Restore_is_queued_and_done_at_the_next_start_the_same_day_only()
+        Dim name = Db.Connect()
+        Dim file = Path.Combine(Path.GetTempPath(), name & ".bak")
+        CLS_Main.Run_Sql("insert into T_CODING (code, noe, name1) values ('1', 1, N'kept')", True, False)
+        CLS_Main.Run_Sql("BACKUP DATABASE [" & name & "] TO Disk = '" & file & "'", True, False)
+        CLS_Main.Run_Sql("delete from T_CODING", True, False)
+        Dim reg = Function(v As String) Microsoft.Win32.Registry.GetValue(CLS_Main.REC_USER.REG_MAIN_KEY, v, Nothing)
+        ' The server as named on its own machine: "127.0.0.1,port" counts as a client, and the form closes.
+        Using f As New Frm_Restore_Database
+            Assert.Contains("کلاینت", Dialogs(Sub() f.Show()))
+        End Using
+        CLS_Main.REC_USER.Server = Environment.MachineName
+        Using f As New Frm_Restore_Database
+            f.Show()
+            Assert.Contains("ابتدا فایل", Dialogs(Sub() Click(f, "c_ok")))
+            ' The file is chosen in the open-file dialog (c_brows).
+            Dialogs(Sub() Click(f, "c_brows"), Sub(d)
+                                                   All(d).OfType(Of ComboBox).First(Function(x) x.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                                   All(d).OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
+                                               End Sub)
+            Assert.Equal(file, C(f, "T_Path").Text)
+            Assert.Contains("ذخیره شد", Dialogs(Sub() Click(f, "c_ok")))
+            Assert.True(CLS_Main.REC_USER.RESTORE_Should_Exit_Program)
+        End Using
+        Assert.Equal(file, reg(CLS_Main.REC_USER.REG_Path_Restore))
+        Assert.Equal(name, reg(CLS_Main.REC_USER.REG_DataBase_Name))
+        ' The next start: the program's sessions are gone; the queue is read, cleared and restored.
+        Data.SqlClient.SqlConnection.ClearAllPools()
+        Dim m As New CLS_Main("", Db.Server, name, Db.User, Db.Password, False, OpenConnection:=False, pShowError:=False)
+        Dim done As Boolean
+        Assert.Contains("با موفقیت", Dialogs(Sub() done = CLS_Main.Do_Restore_If_Need()))
+        Assert.True(done)
+        Assert.Equal("", reg(CLS_Main.REC_USER.REG_Path_Restore))
+        Assert.Equal("1", CLS_Main.Get_return_Sql("select count(*) from T_CODING where name1 = N'kept'").ToString())
+        ' A restore queued on another day is not done, and the queue is cleared.
+        For Each v As String() In {({CLS_Main.REC_USER.REG_Path_Restore, file}), ({CLS_Main.REC_USER.REG_DataBase_Name, name}), ({CLS_Main.REC_USER.REG_Date_Restore, "00/01/01"})}
+            Microsoft.Win32.Registry.SetValue(CLS_Main.REC_USER.REG_MAIN_KEY, v(0), v(1))
+        Next
+        Assert.Contains("00/01/01", Dialogs(Sub() done = CLS_Main.Do_Restore_If_Need()))
+        Assert.False(done)
+        Assert.Equal("", reg(CLS_Main.REC_USER.REG_DataBase_Name))
+        File.Delete(file)
+    End Sub
+
+    ''' <summary>The columns of a table as sp_columns gives them, and its indexes as sp_helpindex does.</summary>
+    Private Shared Function Shape(table As String) As String
+        Dim cols = CLS_Main.Get_DataTable("sp_columns " & table).Rows.Cast(Of DataRow).Select(Function(r) r("COLUMN_NAME") & " " & r("TYPE_NAME") & "(" & r("PRECISION") & ") " & r("IS_NULLABLE"))
+        Dim ixs = CLS_Main.Get_DataTable("sp_helpindex " & table).Rows.Cast(Of DataRow).Select(Function(r) r("index_name") & "(" & r("index_keys") & ")")
+        Return String.Join(", ", cols) & " / " & String.Join(", ", ixs.OrderBy(Function(x) x))
+    End Function
+
+    <Fact>
+    Public Sub Script_tables_by_SMO_and_by_sp_columns_to_make_them_again()
+        Assert.Equal("", Dialogs(AddressOf ScriptBody))
+    End Sub
+
+    Private Sub ScriptBody()
+        Dim name = Db.Connect()
+        CLS_Main.Run_Sql("create table T_S (id int identity(1,1) not null primary key, name nvarchar(50) not null, amount float null)", True, True)
+        CLS_Main.Run_Sql("create index IX_S_name on T_S (name desc)", True, True)
+        Dim before = Shape("T_S")
+        Assert.True(CLS_Main.Server.ConnectSmo("", name, "", ""))
+        Dim table = CLS_Main.Server.GetScriptTables("T_S"), indexes = CLS_Main.Server.GetScriptIndexes("T_S")
+        CLS_Main.Run_Sql("drop table T_S", True, True)
+        CLS_Main.Run_Sql(table, True, True)
+        CLS_Main.Run_Sql(indexes, True, True)
+        Assert.Equal(before, Shape("T_S"))
+        ' CLS_Main.15's scripter, one batch (no GO): its own drop, the table, its key and index.
+        CLS_Main.Run_Sql(CLS_Main._Get_Script_Table("T_S", Insert_GO:=False), True, True)
+        Assert.Equal(before, Shape("T_S"))
+        Assert.Equal("", CLS_Main._Get_Script_Table("T_NO"))
+        ' The whole database under a new name: CREATE DATABASE with its files, then the tables, procedures, views.
+        For Each s In {CLS_Main.Server._Ret_Script_Database(name, "N_" & name, "/data/"), CLS_Main._Ret_Script_Database(name, "N_" & name, "/data")}
+            Assert.Contains("CREATE DATABASE [N_" & name & "]  ON (NAME = N'N_" & name & "',  FILENAME = N'/data", s)
+            Assert.Contains("N_" & name & ".MDF'", s)
+            Assert.Matches("CREATE TABLE (\[dbo\]\.\[)?T_S", s)
+        Next
+        Assert.Contains(vbCr & "IF EXISTS (SELECT name FROM sysobjects WHERE name = 'SP_T_CODING2'", CLS_Main.Server._Ret_Script_Database(name, "N_" & name, "/data/"))
+    End Sub
+
+    <Fact>
+    Public Sub Exist_Add_and_Delete_helpers_do_what_they_name()
+        Dim name = Db.Connect()
+        CLS_Main.Run_Sql("create table T_A (id int not null primary key, name nvarchar(20))", True, True)
+        CLS_Main.Run_Sql("insert into T_A (id, name) values (1, N'a')", True, True)
+        Dim ok As Boolean
+        Assert.Equal({True, False}, {CLS_Main.ChangeDB.Exist_Table("T_A"), CLS_Main.ChangeDB.Exist_Table("T_NO")})
+        Assert.Equal({True, False}, {CLS_Main.ChangeDB.Exist_View("V_Acc_List_T_CODING2"), CLS_Main.ChangeDB.Exist_View("V_NO")})
+        Assert.Equal({True, False}, {CLS_Main.ChangeDB.Exist_SP("SP_T_CODING"), CLS_Main.ChangeDB.Exist_SP("SP_NO")})
+        Assert.Equal({True, False}, {CLS_Main.ChangeDB.Exist_Col_Type("T_A", "name", "nvarchar"), CLS_Main.ChangeDB.Exist_Col_Type("T_A", "name", "int")})
+        Assert.Equal({True, False}, {CLS_Main.ChangeDB.Exist_Col_Len("T_A", "name", "20"), CLS_Main.ChangeDB.Exist_Col_Len("T_A", "name", "30")})
+        Assert.True(CLS_Main.ChangeDB.Exist_DataBase_Change(name))
+        Assert.Contains("پيدا نشد", Dialogs(Sub() ok = CLS_Main.ChangeDB.Exist_DataBase_Change("NO_DB")))
+        Assert.False(ok)
+        ' A new column, set on the rows asked for; a missing table is reported.
+        Assert.True(CLS_Main.ChangeDB.AddCol2Table("T_A", "ref", "bigint", "", "", "where id = 1", 7))
+        Assert.Equal("7", CLS_Main.Get_return_Sql("select ref from T_A").ToString())
+        Assert.Contains("T_NO", Dialogs(Sub() ok = CLS_Main.ChangeDB.AddCol2Table("T_NO", "x", "int")))
+        Assert.False(ok)
+        Assert.True(CLS_Main.ChangeDB.AddForignKey2Table("T_A", "T_CODING", "FK_A", {"ref"}, {"id"}, "dbo"))
+        CLS_Main.Server.ConnectSmo("", name, "", "")
+        Assert.Contains("[FK_A] FOREIGN KEY([ref])" & vbCrLf & "REFERENCES [dbo].[T_CODING] ([id])", CLS_Main.Server.GetScriptIndexes("T_A"))
+        ' Delete_*: gone afterwards; a name that isn't there is passed over.
+        CLS_Main.Server.Delete_View(name, "V_Acc_List_T_CODING2")
+        CLS_Main.Server.Delete_Procedure(name, "SP_T_CODING2")
+        CLS_Main.Server.Delete_Table(name, "T_A")
+        Assert.Equal("", Dialogs(Sub() CLS_Main.Server.Delete_Function(name, "F_NO")))
+        Assert.Equal({False, False, False}, {CLS_Main.ChangeDB.Exist_View("V_Acc_List_T_CODING2"), CLS_Main.ChangeDB.Exist_SP("SP_T_CODING2"), CLS_Main.ChangeDB.Exist_Table("T_A")})
+    End Sub
+
+    <Fact>
+    Public Sub Databases_are_made_listed_and_dropped()
+        Dim name = Db.Connect()
+        CLS_Main.Drop_Database("N_" & name, "/data/")
+        Assert.True(CLS_Main.Exist_DataBase("N_" & name, False, False))
+        Dim cb As New ComboBox
+        Assert.True(CLS_Main.Server.Fill2Combobox(cb, CLS_Main.Server.GetNameDatabase(), True, "N_" & name))
+        Assert.Equal("N_" & name, cb.Text)
+        Assert.DoesNotContain("master", cb.Items.Cast(Of String))
+        Assert.Contains("Delete ok", Dialogs(Sub() CLS_Main.Delete_Database("N_" & name, True)))
+        Assert.False(CLS_Main.Exist_DataBase("N_" & name, False, False))
+        ' These log in as the Windows user (Integrated Security, SQL-DMO's LoginSecure), which Mono's SqlClient
+        ' can't: each fails into its own catch and reports nothing.
+        Assert.Empty(CLS_Main.Server.GetNameDataBasesSP(Db.Server))
+        Assert.Empty(CLS_Main.Server.GetNameDataBasesDMO(Db.Server))
+        Assert.False(CLS_Main.Server.DetachDB(Db.Server, name))
+        ' Servers: this computer, and those whose SQL Server Browser answers (the stand-in runs none).
+        Assert.Equal(Environment.MachineName, CLS_Main.Server.GetNameServers()(0))
+    End Sub
+
+    <Fact>
+    Public Sub DataTable_is_copied_into_a_new_table()
+        Db.Connect()
+        Dim dt As New DataTable
+        dt.Columns.Add("a", GetType(String)) : dt.Columns.Add("n", GetType(Integer)) : dt.Columns.Add("d-x", GetType(Double))
+        dt.Rows.Add("x", 1, 2.5) : dt.Rows.Add("y", 2, 3.5)
+        Assert.Equal("", CLS_Main.Table2Sql.CreateCopyTableDataSQLServer(dt, "T_COPY", CLS_Main.CONNECTION_STRING))
+        Assert.Equal("6", CLS_Main.Get_return_Sql("select sum(d_x) from T_COPY").ToString())
+        ' Rows appended to it on the program's connection, by column name.
+        dt.Columns.Remove("d-x")
+        Assert.True(CLS_Main.Table2Sql.SQLServerBulkCopy(dt, "T_COPY"))
+        Assert.Equal("6", CLS_Main.Get_return_Sql("select sum(n) from T_COPY").ToString())
+        Assert.Contains("zero (0) rows", CLS_Main.Table2Sql.CreateCopyTableDataSQLServer(dt.Clone(), "T_COPY2", CLS_Main.CONNECTION_STRING))
+        Assert.False(CLS_Main.ChangeDB.Exist_Table("T_COPY2"))
+    End Sub
+
+    <Fact>
+    Public Sub Watching_a_query_needs_Service_Broker_which_the_stand_in_has_not()
+        Db.Connect()
+        Dim ex = Assert.ThrowsAny(Of Exception)(Function() New CLS_Main.MonitorDataBase)
+        Assert.Contains("Service Broker", ex.Message)
+    End Sub
+
+End Class
