@@ -112,7 +112,7 @@ Public Class BackupTests
         Assert.Contains("00/01/01", Dialogs(Sub() done = CLS_Main.Do_Restore_If_Need()))
         Assert.False(done)
         Assert.Equal("", reg(CLS_Main.REC_USER.REG_DataBase_Name))
-        File.Delete(file)
+        IO.File.Delete(file)
     End Sub
 
     ''' <summary>The columns of a table as sp_columns gives them, and its indexes as sp_helpindex does.</summary>
