@@ -13,6 +13,7 @@ Public Class MiscTests
         Implements IDisposable
         Public ReadOnly Seen As New List(Of String)
         Public SaveAs As String
+        Public Answer As String
         Private ReadOnly Done As New HashSet(Of Form)
         Private WithEvents T As New Timer With {.Interval = 20}
         Sub New()
@@ -30,6 +31,11 @@ Public Class MiscTests
                 If F.GetType.Name = "DialogForm" AndAlso SaveAs IsNot Nothing Then
                     F.Controls.OfType(Of ComboBox).Where(Function(X) X.GetType Is GetType(ComboBox)).OrderBy(Function(X) X.TabIndex).First.Text = SaveAs
                     F.Controls.OfType(Of Button).First(Function(X) X.Text = "Save").PerformClick()
+                    Continue For
+                End If
+                If Answer IsNot Nothing AndAlso F.Controls.OfType(Of TextBox).Any Then
+                    F.Controls.OfType(Of TextBox).First.Text = Answer
+                    F.AcceptButton.PerformClick()
                     Continue For
                 End If
                 Dim Box = F.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
@@ -94,6 +100,21 @@ Public Class MiscTests
             Bar.Items("tsRssGo").PerformClick()
             Assert.Equal(0, Tree.Nodes.Count)
             Assert.Single(M.Seen)   ' the error dialog of ShowError_Handle
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RSS_feeds_are_added_to_T_CODING_listed_and_deleted()
+        Db.Connect()
+        Using M As New Modals With {.Answer = "http://a/f'1"}, F As New Frm_RSS
+            Dim Bar = CType(F.Controls.Find("toolStrip1", True)(0), ToolStrip), Feeds = CType(Bar.Items("tsCboFeeds"), ToolStripComboBox)
+            F.InsertItem()
+            M.Answer = "  "
+            F.InsertItem()
+            Assert.Equal({"http://a/f'1"}, Feeds.Items.Cast(Of String))
+            Assert.Equal(CStr(Noe_Record.RSS.GetHashCode), Get_return_Sql("select noe from T_CODING where name1 = 'http://a/f''1'"))
+            Assert.True(RSS.DeleteRss("http://a/f'1"))
+            Assert.Equal("0", Get_return_Sql("select count(*) from T_CODING where noe = " & Noe_Record.RSS.GetHashCode & " and deleted = 0"))
         End Using
     End Sub
 
