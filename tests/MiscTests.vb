@@ -119,6 +119,18 @@ Public Class MiscTests
     End Sub
 
     <Fact>
+    Public Sub Licence_Is_Run_refuses_an_empty_and_a_tampered_syslock()
+        Db.Connect()
+        Using M As New Modals
+            Assert.False(Is_Run())
+            Run_Sql("insert into syslock (r, l, cn, cntr, x, p1) values ('r', 'l', 'cn', 'cntr', 5, 'p1')", True, True)
+            Assert.False(Is_Run())
+            Assert.Single(M.Seen)   ' the tampering message
+            Assert.Equal("cntr", Get_return_Sql("select cntr from syslock"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Update_sees_larger_served_file_and_a_dead_address_is_no_update()
         Dim Old = IO.Path.GetTempFileName(), Dest = Old & ".new"
         IO.File.WriteAllText(Old, "old")
