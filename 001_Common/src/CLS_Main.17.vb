@@ -123,7 +123,7 @@ lbl_String:
                     ' pAdd_Record is a one-shot flag: clearing it stops a second blank row
                     ' until Save(pGrid, ...) sets it back to True.
                     pAdd_Record = False
-                    bs.AddNew()
+                    bs.Position = bs.IndexOf(bs.AddNew())
                     ' The code is drawn as the next number for mNoeRecord when the row is
                     ' created, before it is saved.
                     bs.Current.Item("code") = T_CODING.Get_Max_Number_T_CODING(mNoeRecord, "", Nothing, "")
@@ -185,6 +185,7 @@ lbl_String:
         End Function
         Public Function Save() As Boolean
             Try
+                bs.EndEdit()
                 If __WebService_Enable = False Then
                     ' Direct mode updates dt through adp; web-service mode sends all of ds and
                     ' replaces ds with the returned set.

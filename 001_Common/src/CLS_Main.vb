@@ -309,19 +309,18 @@ Partial Public Class CLS_Main
 
         If Access_File <> "" And System.IO.File.Exists(Access_File) = True Then
             CONNECTION_STRING = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Access_File
-            OLE_CONNECTION = New OleDbConnection(CONNECTION_STRING)
-            OLE_CONNECTION1 = New OleDbConnection(CONNECTION_STRING)
+            Try
+                OLE_CONNECTION = New OleDbConnection(CONNECTION_STRING)
+                OLE_CONNECTION1 = New OleDbConnection(CONNECTION_STRING)
 
-            If OpenConnection = True Then
-                Try
+                If OpenConnection = True Then
                     OLE_CONNECTION.Open()
                     OLE_CONNECTION1.Open()
-
-                Catch ex As Exception
-                    Call ShowError_Handle(ex, ShowError)
-                    Return False
-                End Try
-            End If
+                End If
+            Catch ex As Exception
+                Call ShowError_Handle(ex, ShowError)
+                Return False
+            End Try
         Else
             Return False
         End If

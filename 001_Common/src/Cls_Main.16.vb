@@ -215,7 +215,7 @@ Partial Public Class CLS_Main
                 If Not Me.TableName.ToUpper = "T_CODING" Then Exit Sub
                 If Not pAdd_Record Then Exit Sub
                 pAdd_Record = False
-                Me.bs.AddNew()
+                Me.bs.Position = Me.bs.IndexOf(Me.bs.AddNew())
                 ' The new code is the next number Get_Max_Number_T_CODING returns for this record
                 ' type (mNoeRecord).
                 Me.bs.Current.Item("code") = T_CODING.Get_Max_Number_T_CODING(Me.mNoeRecord, "", Nothing, "")

@@ -12,7 +12,7 @@ start)
   if [ ! -f $DLL ] || [ -n "$(find stubs/SqlServer -name '*.vb*' -newer $DLL)" ]; then
     dotnet build -nologo -v:q -clp:ErrorsOnly stubs/SqlServer/SqlServer.vbproj >&2
   fi
-  mkdir -p $OUT; rm -f $OUT/sqlserver.port
+  mkdir -p $OUT; rm -f $OUT/sqlserver.port $OUT/sqlserver.log
   nohup dotnet $DLL --settings "$INI" > $OUT/sqlserver.log 2>&1 &
   echo $! > $OUT/sqlserver.pid
   for i in $(seq 1 100); do
