@@ -12,7 +12,7 @@ Public Class RecordsTests
         Private WithEvents T As New Timer With {.Interval = 50, .Enabled = True}
         Private Sub T_Tick(s As Object, e As EventArgs) Handles T.Tick
             For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                Seen.Add(If(TypeOf f Is Frm_Show_Error, f.Controls.Find("t_message", True)(0).Text, String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text))))
+                Seen.Add(If(TypeOf f Is Frm_Show_Error, f.Controls.Find("t_message", True)(0).Text & f.Controls.Find("t_stack_trac", True)(0).Text, f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f)?.ToString()))
                 f.Close()
             Next
         End Sub
@@ -50,7 +50,7 @@ Public Class RecordsTests
             CLS_Main._Set_Connction("", Db.Server, name, Db.User, Db.Password, False, False, mdb)
             Assert.True(CLS_Main.REC_CONNECTION.Connect_OLE)
             Assert.Equal("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & mdb, CLS_Main.CONNECTION_STRING)
-            Assert.Equal({"OleDb is not implemented."}, m.Seen)
+            Assert.StartsWith("OleDb is not implemented.", Assert.Single(m.Seen))
             Assert.Equal(0, CLS_Main.Get_DataTable("select * from T_CODING").Rows.Count)
             IO.File.Delete(mdb)
         End Using
@@ -116,6 +116,135 @@ Public Class RecordsTests
             Assert.False(CLS_Main.Run_Sql_Store_Procedure_End(f, "SP_NONE", 0, False))
             Assert.Empty(m.Seen)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Common_records_listed_numbered_saved_loaded_and_deleted()
+        Db.Connect()
+        CLS_Main.Common.AddWhere4Tables(CLS_Main.Noe_NameTable.T_CODING, "where code='#'", "and noe='@'", "order by id", "code", "where noe='#'")
+        CLS_Main.Run_Sql("insert into T_CODING (code, noe, name1) values ('7', -60, N'a')")
+        Dim f As New Form, g As New MyDataGrid, nav As New RALDATEC_Nevigator, bs As New BindingSource
+        f.Controls.AddRange({g, nav})
+        Dim tid = Box(Of RALDATEC_TextBox)(f, "id"), tcode = Box(Of RALDATEC_TextBox)(f, "code"), tname = Box(Of RALDATEC_TextBox)(f, "name1", "x")
+        tname.U_Ejbari = True
+        f.Show()
+        Assert.Equal(1, CLS_Main.Common.GetDataTarif("-60", bs, CLS_Main.Noe_NameTable.T_CODING, g, nav, tcode, f).Rows.Count)
+        Assert.Equal({1, 1}, {bs.Count, g.bs.Count})
+        Assert.Same(bs, nav.BindingNavigator1.BindingSource)
+        Assert.Equal({"8", ""}, {tcode.Text, tname.Text})
+        Using m As New Modals
+            ' An empty required box stops the save.
+            Assert.False(CLS_Main.Common.SaveForm(tcode, Noe, f, CLS_Main.Noe_NameTable.T_CODING, tcode))
+            tname.Text = "b"
+            Assert.True(CLS_Main.Common.SaveForm(tcode, Noe, f, CLS_Main.Noe_NameTable.T_CODING, tcode))
+            Assert.Equal({"مقدار نمی تواند خالی باشد"}, m.Seen.Select(Function(x) x.Trim()))
+        End Using
+        Assert.Equal("7,a;8,b", Rows("select code, name1 from T_CODING where noe = -60 order by id"))
+        Assert.Equal("9", CLS_Main.Common.Get_Max_Number(CLS_Main.Noe_NameTable.T_CODING, "-60"))
+        Dim add = True
+        CLS_Main.Common.GetDataTarif("-60", bs, CLS_Main.Noe_NameTable.T_CODING, g, nav, Nothing, f)
+        tcode.Text = "8"
+        CLS_Main.Common.LeaveControl(tcode, CLS_Main.Noe_NameTable.T_CODING, "-60", f, add, bs)
+        Assert.Equal({"False", "2", "b", "1"}, {add.ToString(), tid.Text, tname.Text, bs.Position.ToString()})
+        tname.Text = "c"
+        Assert.True(CLS_Main.Common.SaveForm(tcode, Noe, f, CLS_Main.Noe_NameTable.T_CODING, tcode, False))
+        Assert.Equal("7,a;8,c", Rows("select code, name1 from T_CODING where noe = -60 order by id"))
+        Assert.Equal(1, CLS_Main.Common.Delete(CLS_Main.Noe_NameTable.T_CODING, "-60", tid.Text, "", False, False))
+        Assert.Equal("7", Rows("select code from T_CODING"))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub T_CODING_and_T_CODING2_records()
+        Db.Connect()
+        Dim f As New Form, g As New MyDataGrid, nav As New RALDATEC_Nevigator, bs As New BindingSource
+        f.Controls.AddRange({g, nav})
+        Dim tid = Box(Of RALDATEC_TextBox)(f, "id"), tcode = Box(Of RALDATEC_TextBox)(f, "code"), tname = Box(Of RALDATEC_TextBox)(f, "name1")
+        f.Show()
+        Using m As New Modals
+            CLS_Main.T_CODING.GetDataTarif(Noe, bs, g, nav, tcode, f)
+            Assert.Equal("1", tcode.Text)
+            Assert.False(CLS_Main.T_CODING.SaveForm(tcode, Noe, f, tname))
+            tname.Text = "a"
+            Assert.True(CLS_Main.T_CODING.SaveForm(tcode, Noe, f, tname))
+            Assert.Equal(1, CLS_Main._LastIdentity)
+            CLS_Main.T_CODING.GetDataTarif(Noe, bs, g, nav, tcode, f)
+            Assert.Equal({"2", "1"}, {tcode.Text, bs.Count.ToString()})
+            tcode.Text = "1"
+            Dim add As Boolean
+            CLS_Main.T_CODING.LeaveControl(tcode, Noe, f, add, bs, True, True, "code")
+            Assert.Equal({"False", "1", "a"}, {add.ToString(), tid.Text, tname.Text})
+            Assert.True(CLS_Main.T_CODING.Update_T_CODING_FieldByID("1", "z", "name2"))
+            Assert.Equal("1,-60,a,z,", Rows("select code, noe, name1, name2, id_parent from T_CODING"))
+            Assert.Equal(1, CLS_Main.T_CODING.Delete_T_CODING(Noe, "1", Nothing, False, False))
+            ' T_CODING2 reads through its view, by id.
+            tname.Text = "b" : tid.Text = ""
+            Assert.True(CLS_Main.T_CODING2.SaveForm(tcode, Noe, f, tname))
+            Assert.Equal("2", CLS_Main.T_CODING2.Get_Max_Number_T_CODING(Noe))
+            tid.Text = "1" : tname.Text = "" : tcode.Text = ""
+            CLS_Main.T_CODING2.LeaveControl(tid, Noe, f, add, bs)
+            Assert.Equal({"False", "1", "b"}, {add.ToString(), tcode.Text, tname.Text})
+            tname.Text = "c"
+            Assert.True(CLS_Main.T_CODING2.SaveForm(tcode, Noe, f, tname, False))
+            Assert.True(CLS_Main.T_CODING2.Update_T_CODING_FieldByID("1", "y", "name2"))
+            Assert.Equal("1,c,y", Rows("select code, name1, name2 from T_CODING2"))
+            Assert.Equal(1, CLS_Main.T_CODING2.Delete_T_CODINGByID("1", Nothing, False, False, pDeleted:=True))
+            Assert.Equal(0, CLS_Main.T_CODING2.GetDataTarif(Noe, bs, g, nav, Nothing, f, PWhere:="and isnull(deleted, 0) = 0").Rows.Count)
+            Assert.Equal({"اطلاعات تكميل نيست"}, m.Seen.Select(Function(x) x.Trim()))
+        End Using
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DBase_and_DBaseNEW_on_a_grid_and_navigator()
+        Db.Connect()
+        CLS_Main.Run_Sql("insert into T_CODING (code, noe, name1) values ('1', -60, N'a')")
+        Dim f As New Form, g As New MyDataGrid, nav As New RALDATEC_Nevigator, t As New TextBox
+        g.Dgv.Columns.Add(New DataGridViewTextBoxColumn With {.Name = "code", .DataPropertyName = "code"})
+        f.Controls.AddRange({g, nav, t})
+        f.Show()
+        Dim d As New CLS_Main.DBase("select * from T_CODING where noe = -60", "-60", "T_CODING")
+        g.Dgv_SetData(g.Dgv, d.dt)
+        nav.BindingNavigator1.BindingSource = d.bs
+        nav.U_Field = "code" : nav.U_Control = t
+        Dim add = True
+        d.NewRecord(add)
+        Assert.Equal({"False", "2", "-60"}, {add.ToString(), d.GetItem("code").ToString(), d.GetItem("noe").ToString()})
+        d.bs.Current.Item("name1") = "b"
+        Assert.True(d.Save(g, add, False))
+        Assert.True(add)
+        Assert.Equal("1,a;2,b", Rows("select code, name1 from T_CODING order by id"))
+        d.bs.MoveLast()
+        Assert.Equal("2", t.Text)
+        Assert.Equal("", d.GetItem("none", False))
+        g.bs.Position = 0
+        Assert.True(d.Delete(g, False))
+        Assert.Equal("2", Rows("select code from T_CODING"))
+        ' DBaseNEW writes through its own commands; Delete saves the row the grid removed.
+        Dim n As New CLS_Main.DBaseNEW("select * from T_CODING where noe = -60", "-60", "T_CODING", "id", "id", "id")
+        g.Dgv_SetData(g.Dgv, n.dt)
+        nav.BindingNavigator1.BindingSource = n.bs
+        n.NewRecord(add)
+        n.bs.Current.Item("name1") = "c"
+        Assert.True(n.Save(g, add, False))
+        Assert.Equal("2,b;3,c", Rows("select code, name1 from T_CODING order by id"))
+        CLS_Main.Run_Sql("update T_CODING set name1 = N'd' where code = '2'")
+        CLS_Main.Run_Sql("insert into T_CODING (code, noe, name1) values ('4', -60, N'e')")
+        n.RefreshData()
+        Assert.Equal("d,c,e", String.Join(",", n.dt.Rows.Cast(Of DataRow).Select(Function(r) r("name1"))))
+        g.Dgv.CurrentCell = g.Dgv.Rows(0).Cells(0)
+        g.bs.RemoveCurrent()
+        Assert.True(n.Delete(g, False))
+        Assert.Equal("3,4", Rows("select code from T_CODING order by id").Replace(";", ","))
+        ' A column dropped under it: the save fails through its error path.
+        Using m As New Modals
+            CLS_Main.Run_Sql("alter table T_CODING drop column name16")
+            n.bs.Position = 0
+            n.bs.Current.Item("code") = "5"
+            Assert.False(n.Save())
+            Assert.Contains("name16", Assert.Single(m.Seen))
+        End Using
+        f.Close()
     End Sub
 
 End Class

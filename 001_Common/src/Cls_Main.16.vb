@@ -464,6 +464,7 @@ Partial Public Class CLS_Main
         Public Sub RefreshData()
 
             adp = New SqlClient.SqlDataAdapter(mSelectSql, con)
+            ds.Clear()
             adp.Fill(ds, TableName)
             dt = ds.Tables(TableName)
             SetUpdateCommand(adp)
