@@ -247,4 +247,126 @@ Public Class RecordsTests
         f.Close()
     End Sub
 
+    Private Shared Sub Key(c As Control, k As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New KeyEventArgs(k)})
+    End Sub
+
+    <Fact>
+    Public Sub Record_loaded_into_form_fields_by_name_and_saved_back()
+        Db.Connect()
+        CLS_Main.Run_Sql("insert into T_CODING2 (code, noe, name1) values ('21', 5, N'Tehran')")
+        CLS_Main.Run_Sql("insert into T_CODING2 (code, noe, name1) values ('22', 5, N'Qom')")
+        CLS_Main.Run_Sql("insert into T_CODING (code, noe, name1, id_parent, name2, deleted) values ('1', -60, N'a', 2, '21', 1)")
+        Dim f As New Form
+        Dim tcode = Box(Of TextBox)(f, "code"), tname = Box(Of RALDATEC_TextBox)(f, "name1"), chk = Box(Of CheckBox)(f, "deleted")
+        Dim cmb = Box(Of RALDATEC_ComboBox)(f, "id_parent"), exc = Box(Of RALDATEC_TextBoxExc)(f, "name2")
+        Box(Of TextBox)(f, "id")
+        f.Show()
+        cmb._Excute_Sql1("select id, code, name1 from T_CODING2 order by id", "name1", "id-code")
+        cmb.U_SaveField = "id"
+        exc.U_SetColumns("select code, name1 from T_CODING2 where name1 like N'%#%'", "code,name1", "code,name", "Auto", "code", "name1", 180, "code")
+        Assert.True(CLS_Main.Get_Value_From_Sql_Data_Reader(f, CLS_Main.Run_Sql_Reader("select * from T_CODING")))
+        Assert.Equal({"1", "a", "True", "Qom", "21"}, {tcode.Text, tname.Text, chk.Checked.ToString(), cmb.Text, exc.Text})
+        Assert.Equal("Tehran", exc.U_GetItem("name1"))
+        Assert.Equal(2L, cmb.U_GetItem("id"))
+        ' Changed in the form and saved back by name through SP_T_CODING.
+        tname.Text = "b" : chk.Checked = False : cmb._Set_Item("1", "id") : exc.U_SetItem("code", "22")
+        CLS_Main.Clear_Field_And_Value_Store_Procedure()
+        CLS_Main.Fill_Store_Procedure(0, "action", "update")
+        Assert.True(CLS_Main.Fill_Store_Procedure_Auto(f, "T_CODING", "SP_T_CODING", False))
+        Assert.Equal("1,b,1,22,False", Rows("select code, name1, id_parent, name2, deleted from T_CODING"))
+        ' Loaded again from a DataTable.
+        Reset_and_load(f, CLS_Main.Get_DataTable("select * from T_CODING"))
+        Assert.Equal({"1", "b", "Tehran", "22"}, {tcode.Text, tname.Text, cmb.Text, exc.Text})
+        ' A name the record lacks: that box's load takes its error path, the others still load.
+        Using m As New Modals
+            tname.Tag = "none"
+            CLS_Main.Get_Value_From_Sql_Data_Reader(f, CLS_Main.Run_Sql_Reader("select * from T_CODING"))
+            Assert.Contains("none", Assert.Single(m.Seen))
+        End Using
+        f.Close()
+    End Sub
+
+    Private Shared Sub Reset_and_load(f As Control, dt As DataTable)
+        CLS_Main.Reset_Control(f)
+        Assert.True(CLS_Main.Get_Value_From_Sql_Data_Reader(f, dt))
+    End Sub
+
+    <Fact>
+    Public Sub Picture_saved_as_bytes_and_loaded_back()
+        Db.Connect()
+        Assert.True(CLS_Main.Create_Store_Procedure("ITITLE", "SP_ITITLE", "where joz=@joz", "where joz=@joz", False, "", False))
+        Dim f As New Form, pic As New RALDATEC_PictureBox With {.Tag = "pic"}
+        Box(Of TextBox)(f, "joz", "j1")
+        f.Controls.Add(pic)
+        Dim bmp As New Bitmap(20, 10)
+        bmp.SetPixel(3, 4, Color.Red)
+        Dim ms As New IO.MemoryStream
+        bmp.Save(ms, Imaging.ImageFormat.Png)
+        pic.U_Picture.Image = Image.FromStream(ms)
+        CLS_Main.Clear_Field_And_Value_Store_Procedure()
+        CLS_Main.Fill_Store_Procedure(0, "action", "insert")
+        Assert.True(CLS_Main.Fill_Store_Procedure_Auto(f, "ITITLE", "SP_ITITLE", False))
+        pic.DeletePicture()
+        Assert.True(CLS_Main.Get_Value_From_Sql_Data_Reader(f, CLS_Main.Run_Sql_Reader("select * from ITITLE")))
+        Assert.Equal(New Size(20, 10), pic.U_Picture.Image.Size)
+        Assert.Equal(Color.Red.ToArgb(), CType(pic.U_Picture.Image, Bitmap).GetPixel(3, 4).ToArgb())
+    End Sub
+
+    <Fact>
+    Public Sub Lookup_box_filters_as_typed_and_picks_with_enter()
+        Db.Connect()
+        For Each r In {"21,Tehran", "22,Qom", "23,Tabriz"}
+            CLS_Main.Run_Sql($"insert into T_CODING2 (code, noe, name1) values ('{r.Split(","c)(0)}', 5, N'{r.Split(","c)(1)}')")
+        Next
+        Dim f As New Form, exc As New RALDATEC_TextBoxExc, lbl As New Label
+        f.Controls.AddRange({exc, lbl})
+        f.Show()
+        exc.U_SetColumns("select code, name1 from T_CODING2 where name1 like N'%#%' order by code", "code,name1", "code,name", "Auto", "code", "name1", 180, "code")
+        exc.U_NameControl4Fill = lbl : exc.U_NameFields4Fill = "name1"
+        Assert.Equal(3, exc.U_DataTable.Rows.Count)
+        exc.Focus()
+        exc.Text = "T"
+        Assert.Equal("Tehran,Tabriz", String.Join(",", exc.U_DataTable.Rows.Cast(Of DataRow).Select(Function(r) r("name1"))))
+        Key(exc, Keys.Down) : Key(exc, Keys.Down) : Key(exc, Keys.Enter)
+        Assert.Equal({"23", "Tabriz", "Tabriz"}, {exc.Text, exc.U_GetItem("name1").ToString(), lbl.Text})
+        exc.U_SetItem("code", "21")
+        Assert.Equal({"21", "Tehran"}, {exc.Text, exc.U_GetItem("name1").ToString()})
+        ' A value not in the list, typed or set.
+        exc.Text = "Shiraz"
+        Assert.Equal(0, exc.U_DataTable.Rows.Count)
+        Assert.Equal("", exc.U_GetItem("name1"))
+        exc.U_GetItemCanNull = True
+        Assert.Equal(DBNull.Value, exc.U_GetItem("code"))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Combo_fills_from_sql_sets_and_gets_by_field()
+        Db.Connect()
+        CLS_Main.Run_Sql("insert into T_CODING2 (code, noe, name1) values ('21', 5, N'Tehran')")
+        CLS_Main.Run_Sql("insert into T_CODING2 (code, noe, name1) values ('22', 5, N'Qom')")
+        Dim f As New Form, cmb As New RALDATEC_ComboBox
+        f.Controls.Add(cmb)
+        f.Show()
+        cmb._Excute_Sql1("select id, code, name1 from T_CODING2 order by id", "code-name1", "id-code", "--", True, " ")
+        Assert.Equal({"--", "21 Tehran", "22 Qom"}, cmb.Items.Cast(Of Object).Select(Function(x) x.ToString()))
+        cmb._Set_Item("22", "code")
+        Assert.Equal({"22 Qom", "Qom", "2"}, {cmb.Text, cmb.U_GetItem("name1").ToString(), cmb.U_GetItem("id").ToString()})
+        cmb._Set_Item("1", "id")
+        Assert.Equal("Tehran", cmb.U_GetItem("name1"))
+        cmb.SelectedIndex = 0
+        Assert.Equal(DBNull.Value, cmb.U_GetItem("id", True))
+        ' A value not in the list clears the choice; SQL that fails marks the combo.
+        cmb._Set_Item("99", "code")
+        Assert.Equal(-1, cmb.SelectedIndex)
+        Assert.Equal(DBNull.Value, cmb.U_GetItem("id", True))
+        Using m As New Modals
+            cmb._Excute_Sql1("select id from T_NONE", "id", "id")
+            Assert.True(cmb.U___Error)
+            Assert.Equal(3, cmb.Items.Count)
+        End Using
+        f.Close()
+    End Sub
+
 End Class
