@@ -1,5 +1,5 @@
 #!/bin/bash
-# Builds everything (build.sh), starts the stand-in servers, runs the Visual Basic tests under Mono
+# Builds everything (build.sh), starts the stand-in servers (SQL Server, then the web service on it), runs the Visual Basic tests under Mono
 # (xvfb-run for the forms), stops the servers.  Exit code: that of the test run.
 set -e
 cd "$(dirname "$0")"
@@ -9,6 +9,8 @@ export MONO_IOMAP=all
 RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 stubs/SqlServer/run.sh start
 trap 'stubs/SqlServer/run.sh stop' EXIT
+stubs/WebService/run.sh start
+trap 'stubs/WebService/run.sh stop; stubs/SqlServer/run.sh stop' EXIT
 set +e
 xvfb-run -a mono "$RUNNER" out/tests/Tests.dll -noshadow -parallel none "$@" | tee out/tests.log
 rc=${PIPESTATUS[0]}
