@@ -19,6 +19,8 @@ stubs/SqlServer/run.sh start
 trap 'stubs/SqlServer/run.sh stop' EXIT
 stubs/WebService/run.sh start
 trap 'stubs/WebService/run.sh stop; stubs/SqlServer/run.sh stop' EXIT
+# Mono's file dialogs remember their last folders and files here; a folder since removed hangs them.
+rm -f ~/.mono/mwf_config
 set +e
 xvfb-run -a mono "$RUNNER" out/tests/Tests.dll -noshadow -parallel none "$@" | tee out/tests.log
 rc=${PIPESTATUS[0]}

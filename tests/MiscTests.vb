@@ -132,7 +132,9 @@ Public Class MiscTests
 
     <Fact>
     Public Sub Update_sees_larger_served_file_and_a_dead_address_is_no_update()
-        Dim Old = IO.Path.GetTempFileName(), Dest = Old & ".new"
+        ' In a folder of its own: Mono's file dialog lists (and draws) what the folder holds.
+        Dim Dir = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N"))).FullName
+        Dim Old = IO.Path.Combine(Dir, "old.exe"), Dest = Old & ".new"
         IO.File.WriteAllText(Old, "old")
         Using M As New Modals With {.SaveAs = Dest}, S As New Server(New Dictionary(Of String, Byte()) From {{"/new.exe", New Byte(999) {}}})
             [Update].OldFile = Old
@@ -151,7 +153,7 @@ Public Class MiscTests
             Assert.False([Update].UpdateNeed())
             Assert.StartsWith("Error|An error occurred while downloading file", M.Seen.Single)
         End Using
-        IO.File.Delete(Old) : IO.File.Delete(Dest)
+        IO.Directory.Delete(Dir, True)
     End Sub
 
     <Fact>
