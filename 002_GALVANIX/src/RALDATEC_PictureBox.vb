@@ -412,8 +412,9 @@ Public Class RALDATEC_PictureBox
 
     Private Sub ZoomInToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomInToolStripMenuItem.Click
         If Not HasImage() Then Exit Sub
-        Me.SetMode(PictureBoxSizeMode.AutoSize, New Object)
-        Fit()
+        If U_Picture.Dock <> DockStyle.None OrElse U_Picture.SizeMode <> PictureBoxSizeMode.StretchImage Then Me.SetMode(PictureBoxSizeMode.AutoSize, New Object) : Fit()
+        ' AutoSize holds the box at the picture's size, so the zoomed box stretches the picture to its own size.
+        U_Picture.SizeMode = PictureBoxSizeMode.StretchImage
         ' Width and Height are integers, so each step rounds. Example: 353 * 1.25 = 441.25 becomes
         ' 441.
         Me.U_Picture.Width *= 1.25
@@ -441,8 +442,8 @@ Public Class RALDATEC_PictureBox
     End Function
     Private Sub ZoomOutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomOutToolStripMenuItem.Click
         If Not HasImage() Then Exit Sub
-        Me.SetMode(PictureBoxSizeMode.AutoSize, New Object)
-        Fit()
+        If U_Picture.Dock <> DockStyle.None OrElse U_Picture.SizeMode <> PictureBoxSizeMode.StretchImage Then Me.SetMode(PictureBoxSizeMode.AutoSize, New Object) : Fit()
+        U_Picture.SizeMode = PictureBoxSizeMode.StretchImage
         ' Example: 441 / 1.25 = 352.8 becomes 353, so zooming in and then out lands back on 353.
         Me.U_Picture.Width /= 1.25
         Me.U_Picture.Height /= 1.25
