@@ -187,10 +187,8 @@ Partial Public Class MyDataGrid
 
         p1.Value = 0
 
-        GetSumIn()
-
-
         MCalcSumIn = True
+        GetSumIn()
 
     End Sub
 
@@ -250,7 +248,7 @@ Partial Public Class MyDataGrid
             Ar_Sum.Add(0)
             Ar_SumIn.Add(0)
             Ar_Avg.Add(0)
-            Ar_Min.Add(0)
+            Ar_Min.Add(Double.MaxValue)
             Ar_Max.Add(0)
             Ar_AvgIn.Add(0)
             Ar_MaxIn.Add(0)
@@ -280,6 +278,8 @@ Partial Public Class MyDataGrid
                     End If
                     ' The full sum covers all rows, whatever the current row is.
                     Ar_Sum(ColIdx) = Val(Ar_Sum(ColIdx)) + CellVal
+                    If CellVal > Ar_Max(ColIdx) Then Ar_Max(ColIdx) = CellVal
+                    If CellVal < Ar_Min(ColIdx) Then Ar_Min(ColIdx) = CellVal
                     ' Running figures include the current row: with CurRow 2, rows 0, 1 and 2 are
                     ' counted.
                     If RowIdx <= CurRow Then
@@ -297,7 +297,8 @@ Partial Public Class MyDataGrid
                 Try
                     ' The divisor is the number of rows up to and including the current one, so
                     ' null cells count as zeros in the average.
-                    AvgVal = Val(Ar_SumIn(j)) \ (CurRow + 1)
+                    AvgVal = Val(Ar_SumIn(j)) / (CurRow + 1)
+                    If Dgv.RowCount > 0 Then Ar_Avg(j) = Val(Ar_Sum(j)) / Dgv.RowCount
                 Catch ex As Exception
                 End Try
                 If Not Double.IsNaN(AvgVal) Then
@@ -307,6 +308,7 @@ Partial Public Class MyDataGrid
                 End If
                 ' When no row was reached, 0 is shown instead of Double.MaxValue.
                 If Ar_MinIn(j) = Double.MaxValue Then Ar_MinIn(j) = 0
+                If Ar_Min(j) = Double.MaxValue Then Ar_Min(j) = 0
                 ' Row_SumIn shows the chosen statistic; any value not listed falls back to the
                 ' full column sum.
                 Select Case LastRowCalc

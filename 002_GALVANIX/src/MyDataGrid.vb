@@ -69,23 +69,19 @@ Partial Public Class MyDataGrid
     Private CRow As Integer
     Private Mheader As Boolean
     Private MCalcSumIn As Boolean
-    ''' <summary>
-    ''' The aggregate lists below share the untyped ArrayList rule. Each one is Nothing until it is
-    ''' assigned.
-    ''' </summary>
-    Private Ar_Sum As System.Collections.ArrayList
-    Private Ar_SumIn As System.Collections.ArrayList
-    Private Ar_Avg As System.Collections.ArrayList
-    Private Ar_Min As System.Collections.ArrayList
-    Private Ar_Max As System.Collections.ArrayList
-    Private Ar_MaxIn As System.Collections.ArrayList
-    Private Ar_MinIn As System.Collections.ArrayList
-    Private Ar_AvgIn As System.Collections.ArrayList
-    Private MStrRowPostPaint As String
+    Private Ar_Sum As New System.Collections.ArrayList
+    Private Ar_SumIn As New System.Collections.ArrayList
+    Private Ar_Avg As New System.Collections.ArrayList
+    Private Ar_Min As New System.Collections.ArrayList
+    Private Ar_Max As New System.Collections.ArrayList
+    Private Ar_MaxIn As New System.Collections.ArrayList
+    Private Ar_MinIn As New System.Collections.ArrayList
+    Private Ar_AvgIn As New System.Collections.ArrayList
+    Private MStrRowPostPaint As String = "Sum,Avg"
     Private LastRowCalc As Noe_Calc
     Private _DoCalc As Boolean
     Private Row_Sum As Integer
-    Private Row_SumIn As Integer
+    Private Row_SumIn As Integer = 1
     Private Row_Avg As Integer
     Private Row_Max As Integer
     Private Row_Min As Integer
