@@ -171,6 +171,10 @@ Public Class FrmFastReportList
         AddHandler ClsReportDesigner.EnvironmentSettings1.CustomSaveReport, AddressOf SaveReport_Saving
 
     End Sub
+    ' The handler is shared by every list opened, so a closed list lets go of it.
+    Private Sub FrmFastReportList_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        RemoveHandler ClsReportDesigner.EnvironmentSettings1.CustomSaveReport, AddressOf SaveReport_Saving
+    End Sub
     Private Sub SaveReport_Saving(ByVal sender As Object, ByVal e As FastReport.Design.OpenSaveReportEventArgs)
         Dim report As String = e.Report.SaveToString()
         ' Quotes are doubled so the report text stays inside the SQL string literal.
