@@ -19,8 +19,10 @@ stubs/SqlServer/run.sh start
 trap 'stubs/SqlServer/run.sh stop' EXIT
 stubs/WebService/run.sh start
 trap 'stubs/WebService/run.sh stop; stubs/SqlServer/run.sh stop' EXIT
-# Mono's file dialogs remember their last folders and files here; a folder since removed hangs them.
-rm -f ~/.mono/mwf_config
+# Mono's file dialogs remember their last folders and files in ~/.mono/mwf_config, and a folder a test has
+# since removed hangs the next dialog: a folder in its place keeps them from remembering during the run.
+rm -rf ~/.mono/mwf_config; mkdir -p ~/.mono/mwf_config
+trap 'stubs/SqlServer/run.sh stop; stubs/WebService/run.sh stop; rmdir ~/.mono/mwf_config' EXIT
 set +e
 xvfb-run -a mono "$RUNNER" out/tests/Tests.dll -noshadow -parallel none "$@" | tee out/tests.log
 rc=${PIPESTATUS[0]}
