@@ -12,3 +12,4 @@ $B $G -p:Pass=ref
 $B $C -p:Pass=ref -p:OtherPart=$PWD/out/ref/GALVANIX.dll
 $B $G -p:OtherPart=$PWD/out/ref/Common.dll
 $B $C -p:OtherPart=$PWD/out/bin/GALVANIX.dll
+$B start/Start.vbproj

@@ -346,7 +346,7 @@ Partial Public Class CLS_Main
             ShowError_Handle(ex, ShowError)
             Return False
         End Try
-        MessageBox.Show("کاربر 1 با رمز عبور 1 به سیستم اضافه شد", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        If ShowMsg Then MessageBox.Show("کاربر 1 با رمز عبور 1 به سیستم اضافه شد", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Return True
     End Function
     Public Shared Function Replicate(ByVal S As String, ByVal Ted As Integer) As String

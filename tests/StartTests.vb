@@ -1,0 +1,50 @@
+Imports Common
+
+' The program's start (start/): a new database made from Schema.sql and given its first user, then
+' the routine behind the licence check: the login, the main window with the menu rows.
+Public Class StartTests
+
+    ''' <summary>Fills the login Frm_GetRamz (code, password, its sum question) and presses OK.</summary>
+    Public Shared Sub LogIn(L As Frm_GetRamz, pCode As String, pPassword As String)
+        L.t_code.Text = pCode
+        L.t_code_Leave(L, EventArgs.Empty)
+        L.t_ramz.Text = pPassword
+        L.t_ans.Text = GetType(Frm_GetRamz).GetField("mAnsCap", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(L).ToString()
+        L.c_ok.PerformClick()
+    End Sub
+
+    ''' <summary>Closes the main window the start returned, with its desk.</summary>
+    Public Shared Sub Close(F As Start.Frm_Main)
+        F.Close()
+        F.Dispose()
+        CLS_Main.FrmMain = Nothing
+    End Sub
+
+    <Fact>
+    Public Sub New_database_then_login_reaches_main_window_with_the_menu_rows()
+        Dim Name = $"S_{Process.GetCurrentProcess().Id}_{Now.Ticks}"
+        Assert.True(Start.Program.Connect(Db.Server, Name, Db.User, Db.Password))
+        ' The first user, as CLS_Main.Add_One_User stores it.
+        Assert.Equal("1", CLS_Main.Get_return_Sql("select count(*) from T_CODING where noe = 2 and name1 = '1'"))
+        Dim F = Start.Program.Run(Sub(L) LogIn(L, "1", "1"), False)
+        Try
+            Assert.Same(F, CLS_Main.FrmMain)
+            Assert.Equal("1", CLS_Main.REC_USER.User_Code)
+            Dim Rows = CLS_Main.Get_DataTable("select id, id_parent, name from T_MENUS where noe = 0")
+            Assert.Equal(8, Rows.Rows.Count)
+            For Each R As DataRow In Rows.Rows
+                Dim N = F.Tree.Nodes.Find(R("id"), True).Single()
+                Assert.Equal({R("name"), R("id_parent")}, {N.Text, N.Parent.Name})
+                Assert.NotEqual(Color.Silver, N.ForeColor)
+            Next
+            Assert.Equal({"سیستم", "ابزار"}, F.Menu.Items.Cast(Of ToolStripItem).Select(Function(I) I.Text))
+            Assert.Equal(3, CType(F.Menu.Items(1), ToolStripMenuItem).DropDownItems.Count)
+            Assert.Equal(8, F.Grid.Dgv.Rows.Count)
+            Application.DoEvents()
+            Assert.True(F.Desk.Visible)
+        Finally
+            Close(F)
+        End Try
+    End Sub
+
+End Class
