@@ -68,17 +68,17 @@ Partial Public Class CLS_Main
 
         ''' <summary>
         ''' Stores one row with noe '0', the only kind Load_Menu2Tree reads. The first three "|"
-        ''' fields of pTag are split into their own columns. Returns False only when Run_Sql throws.
+        ''' fields of pTag (file|ext|class, Noe_TreeTag) are split into their own columns. Returns False only when Run_Sql throws.
         ''' </summary>
         Public Shared Function Add_Menu2TableNew(ByVal pId As String, ByVal pId_Parent As String, ByVal pName As String, Optional ByVal pTag As String = "", Optional ByVal pSort As String = "", Optional ByVal pP1 As String = "", Optional ByVal pP2 As String = "", Optional ByVal pP3 As String = "", Optional ByVal pP4 As String = "", Optional ByVal pP5 As String = "") As Boolean
 
             Try
                 Dim FileName, ClassName, Ext As String
 
-                Ext = Fun_Get_Key(0, pTag, "|", True)
-                ClassName = Fun_Get_Key(1, pTag, "|", True)
-                FileName = Fun_Get_Key(2, pTag, "|", True)
-                Run_Sql("insert into T_MENUS (noe,id, id_parent,code,name,tag,filename, classname, ext,sort,p1,p2,p3,p4,p5) values ('0','" & SqlText(pId) & "','" & SqlText(pId_Parent) & "','','" & SqlText(pName) & "','" & SqlText(pTag) & "','" & SqlText(Ext) & "','" & SqlText(ClassName) & "','" & SqlText(FileName) & "','" & SqlText(pSort) & "','" & SqlText(pP1) & "','" & SqlText(pP2) & "','" & SqlText(pP3) & "','" & SqlText(pP4) & "','" & SqlText(pP5) & "' )", True, True)
+                FileName = Fun_Get_Key(Noe_TreeTag.FileName, pTag, "|", True)
+                Ext = Fun_Get_Key(Noe_TreeTag.Ext, pTag, "|", True)
+                ClassName = Fun_Get_Key(Noe_TreeTag.ClassName, pTag, "|", True)
+                Run_Sql("insert into T_MENUS (noe,id, id_parent,code,name,tag,filename, classname, ext,sort,p1,p2,p3,p4,p5) values ('0','" & SqlText(pId) & "','" & SqlText(pId_Parent) & "','','" & SqlText(pName) & "','" & SqlText(pTag) & "','" & SqlText(FileName) & "','" & SqlText(ClassName) & "','" & SqlText(Ext) & "','" & SqlText(pSort) & "','" & SqlText(pP1) & "','" & SqlText(pP2) & "','" & SqlText(pP3) & "','" & SqlText(pP4) & "','" & SqlText(pP5) & "' )", True, True)
 
             Catch ex As Exception
                 Return False
@@ -108,8 +108,9 @@ Partial Public Class CLS_Main
             Dim S As String = ""
             ' An empty string also equals vbNullString in VB, so "" falls back to MyApp as well.
             If PPath = vbNullString Then PPath = MyApp
-            ' The form enum concatenates as its number. With Index 3 the result is PPath & name &
-            ' "|form|3|" & Parent.GetHashCode; Add_Menu2Table then adds the id as field 4.
+            ' The form enum concatenates as its number. With MyApp "Common|dll|" and Index 3 the
+            ' result is "Common|dll|" & name & "|form|3|" & Parent.GetHashCode; Add_Menu2Table then
+            ' adds the id as field 6, the layout FGetMenu reads (Noe_TreeTag).
             S = PPath & Ar_Menu(Index, 2) & SEP & NoeFrm & SEP & Index & SEP & Parent.GetHashCode
             Return S
         End Function
@@ -417,8 +418,8 @@ Partial Public Class CLS_Main
         Public Shared Function Add_Handler_Menu(ByRef Mnu As ToolStripMenuItem, Optional ByVal ShowError As Boolean = True) As Boolean
             Try
 
-                ' Only items with a non-empty tag field 2, the index CreateTag writes, get a click
-                ' handler; their children are still walked.
+                ' Only items with a non-empty tag field 2, the class name, get a click handler;
+                ' their children are still walked.
                 If Fun_Get_Key(2, Mnu.Tag, "|", True) <> "" Then
                     AddHandler Mnu.Click, AddressOf Menu_Click
                 End If

@@ -41,7 +41,7 @@ Partial Public Class CLS_Main
                 frm = Nothing
                 Select Case noeForm
                     Case CLS_Main.Noe_Form.Form
-                        frm = asm.CreateInstance(dllName & "." & className, True)
+                        frm = asm.CreateInstance(dllName & "." & className, True, System.Reflection.BindingFlags.OptionalParamBinding, Nothing, args, System.Globalization.CultureInfo.CurrentCulture, Nothing)
                         frm = CType(frm, Form)
                     Case CLS_Main.Noe_Form.Krypton
                         If hasArgs Then
@@ -145,7 +145,7 @@ Partial Public Class CLS_Main
             If CLS_Main.REC_USER.User_Id_App = "-1" Then Return True
             Dim PKeyName As Integer
 
-            PKeyName = Val(CLS_Main.Fun_Get_Key(4, PForm.Tag, "-", True))
+            PKeyName = Val(CLS_Main.Fun_Get_Key(4, PForm.Tag, "|", True))
             PFormStr = GetAccess(CLS_Main.REC_USER.Mojavez_Forms, PKeyName)
             Select Case PNoeAccess
                 Case CLS_Main.Noe_MSA_Mojavez.فرم

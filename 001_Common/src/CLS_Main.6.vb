@@ -352,7 +352,7 @@ Partial Public Class CLS_Main
             Dim Value_Field As String
 
             Try
-                ' SQL_CONNECTION is used as it stands and must already be open.
+                If SQL_CONNECTION.State <> ConnectionState.Open Then SQL_CONNECTION.Open()
                 Dim Cmd As New SqlClient.SqlCommand(Store_Procedure_Name, SQL_CONNECTION)
                 Cmd.CommandType = System.Data.CommandType.StoredProcedure
 

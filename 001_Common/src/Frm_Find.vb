@@ -24,7 +24,7 @@ Public Class Frm_Find
     End Sub
 
     ''' <summary>
-    ''' Only root-level nodes are compared; children are not visited by this loop.
+    ''' Compares the root-level nodes here and their children, at every depth, in FindSubNode.
     ''' </summary>
     Sub FindNode(ByRef pTree As TreeView, ByVal pKeyFind As String)
         Dim i As Integer
@@ -45,6 +45,9 @@ Public Class Frm_Find
                     If chk_open.Checked Then pTree.Nodes(i).EnsureVisible()
                 End If
             End If
+            For Each Sub_Node As TreeNode In pTree.Nodes(i).Nodes
+                FindSubNode(Sub_Node, pKeyFind)
+            Next
         Next
 
     End Sub
