@@ -1,13 +1,21 @@
 #!/bin/bash
-# Starts the program: the SQL Server stand-in (stubs/SqlServer/run.sh start), then out/bin/Start.exe
-# under Mono (settings: out/bin/Start.exe.config, from start/App.config).  Builds first when
-# Start.exe is missing.  With no display (as here): xvfb-run -a ./start.sh.  Exit code: the program's.
+# Starts the program: the SQL Server stand-in (stubs/SqlServer/run.sh start; the web-service
+# stand-in too when Start.exe.config sets WebService), then out/bin/Start.exe under Mono (settings:
+# out/bin/Start.exe.config, from start/App.config).  Builds first when Start.exe is missing.  With
+# no display (as here): xvfb-run -a ./start.sh.  Exit code: the program's.
 set -e
 cd "$(dirname "$0")"
 [ -f out/bin/Start.exe ] || ./build.sh
-# Stop the stand-in afterwards only if this script started it.
-[ -f out/sqlserver.pid ] && kill -0 "$(cat out/sqlserver.pid)" 2>/dev/null || trap 'stubs/SqlServer/run.sh stop' EXIT
+# Stands-ins this script starts are stopped when it ends.
+running() { [ -f out/$1.pid ] && kill -0 "$(cat out/$1.pid)" 2>/dev/null; }
+STOP=""
+trap 'eval "$STOP"' EXIT
+running sqlserver || STOP="stubs/SqlServer/run.sh stop"
 stubs/SqlServer/run.sh start
+if grep -q '<add key="WebService" value="[^"]' out/bin/Start.exe.config; then
+  running webservice || STOP="stubs/WebService/run.sh stop; $STOP"
+  stubs/WebService/run.sh start
+fi
 set +e
 MONO_IOMAP=all mono out/bin/Start.exe "$@"
 rc=$?

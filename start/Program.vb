@@ -14,11 +14,12 @@ Public Class Program
         Dim Port As String = S("Port")
         If Val(Port) = 0 Then Port = IO.File.ReadAllText(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Program).Assembly.Location), S("PortFile"))).Trim()
         Dim Server As String = S("Server") & "," & Port
+        Dim Where As String = If(S("WebService") <> "", "the web service " & S("WebService"), "database " & S("DataBase") & " on " & Server)
         If Not Connect(Server, S("DataBase"), S("User"), S("Password"), S("WebService")) Then
-            Console.Error.WriteLine("Start: no connection to database " & S("DataBase") & " on " & Server & ".")
+            Console.Error.WriteLine("Start: no connection to " & Where & ".")
             Return 1
         End If
-        Console.WriteLine("Start: connected to database " & S("DataBase") & " on " & Server & ".")
+        Console.WriteLine("Start: connected to " & Where & ".")
         ' The library's licence check, on the program's Setting.ini, hashed as Lock.Add_Counter does.
         If Not CLS_Main.C_L_3(CLS_Main.Lock.Ini_Path, Noe_HashMethod.MD5) Then
             Console.Error.WriteLine("Start: the licence check (CLS_Main.C_L_3 on " & CLS_Main.Lock.Ini_Path & ") refused; the program ends.")

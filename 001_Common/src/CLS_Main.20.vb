@@ -68,7 +68,8 @@ Partial Public Class CLS_Main
 
         ''' <summary>
         ''' Stores one row with noe '0', the only kind Load_Menu2Tree reads. The first three "|"
-        ''' fields of pTag (file|ext|class, Noe_TreeTag) are split into their own columns. Returns False only when Run_Sql throws.
+        ''' fields of pTag (file|ext|class, Noe_TreeTag) are split into their own columns. Returns
+        ''' False only when Run_Sql throws.
         ''' </summary>
         Public Shared Function Add_Menu2TableNew(ByVal pId As String, ByVal pId_Parent As String, ByVal pName As String, Optional ByVal pTag As String = "", Optional ByVal pSort As String = "", Optional ByVal pP1 As String = "", Optional ByVal pP2 As String = "", Optional ByVal pP3 As String = "", Optional ByVal pP4 As String = "", Optional ByVal pP5 As String = "") As Boolean
 
