@@ -38,7 +38,10 @@ Public Class Program
         Dim IsNew As Boolean = pWebService = "" AndAlso CreateDataBase(pServer, pDataBase, pUser, pPassword)
         Dim M As New CLS_Main("", pServer, pDataBase, pUser, pPassword, False, pWebService:=pWebService)
         If Val(CLS_Main._LastErrorCode) <> 0 Then Return False
-        If IsNew Then AddFirstUser()
+        If IsNew Then
+            AddFirstUser()
+            Console.WriteLine("Start: database " & pDataBase & " made from Schema.sql, with user 1 (password 1).")
+        End If
         Return True
     End Function
 
