@@ -377,16 +377,13 @@ Namespace Microsoft.SqlServer.Management.Smo
         End Function
     End Class
 
+    ''' <summary>Scripted like a check: its stored ALTER TABLE text.</summary>
     Public Class ForeignKey
-        Friend ReadOnly Text As String
+        Inherits Check
 
         Friend Sub New(ByVal s As String)
-            Text = s
+            MyBase.New(s)
         End Sub
-
-        Public Function Script(ByVal options As ScriptingOptions) As StringCollection
-            Return Database.One(Text)
-        End Function
     End Class
 
     Public Class Trigger
