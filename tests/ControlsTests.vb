@@ -239,7 +239,7 @@ Public Class ControlsTests
             Assert.Equal("", pic.U_PathPicture)
         End Using
         pic.FindForm().Close()
-        IO.Directory.Delete(PicturesDir, True)
+        Array.ForEach(IO.Directory.GetFiles(PicturesDir), AddressOf IO.File.Delete)   ' the folder stays: Mono's file dialog remembers it, and a removed one hangs the next dialog
     End Sub
 
     ' Moves a slider of an adjust dialog as the user does (value, then its Scroll handler).
@@ -317,7 +317,7 @@ Public Class ControlsTests
             Assert.Equal({"DialogForm", "frmBrightnessContrast", "frmBrightnessContrast", "frmAdjustColors", "frmAdjustGamma"}, d.Seen.Select(Function(x) x.Split(":"c)(0)))
         End Using
         pic.FindForm().Close()
-        IO.Directory.Delete(PicturesDir, True)
+        Array.ForEach(IO.Directory.GetFiles(PicturesDir), AddressOf IO.File.Delete)   ' the folder stays: Mono's file dialog remembers it, and a removed one hangs the next dialog
     End Sub
 
     <Fact>

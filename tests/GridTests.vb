@@ -315,7 +315,7 @@ Public Class GridTests
         ' a cancelled dialog writes nothing
         Answering(Sub(f) f.Close(), Sub() Click(x, "c_ok"))
         Assert.Equal(3, IO.Directory.GetFiles(dir).Length)
-        IO.Directory.Delete(dir, True)
+        Array.ForEach(IO.Directory.GetFiles(dir), AddressOf IO.File.Delete)   ' the folder stays: Mono's file dialog remembers it, and a removed one hangs the next dialog
         x.Close()
         g.FindForm.Close()
     End Sub

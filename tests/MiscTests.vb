@@ -153,7 +153,7 @@ Public Class MiscTests
             Assert.False([Update].UpdateNeed())
             Assert.StartsWith("Error|An error occurred while downloading file", M.Seen.Single)
         End Using
-        IO.Directory.Delete(Dir, True)
+        Array.ForEach(IO.Directory.GetFiles(Dir), AddressOf IO.File.Delete)   ' the folder stays: Mono's file dialog remembers it, and a removed one hangs the next dialog
     End Sub
 
     <Fact>
