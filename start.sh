@@ -10,6 +10,8 @@ cd "$(dirname "$0")"
 running() { [ -f out/$1.pid ] && kill -0 "$(cat out/$1.pid)" 2>/dev/null; }
 STOP=""
 trap 'eval "$STOP"' EXIT
+# The Windows user (Integrated Security logins, through gss-ntlmssp; the SQL Server stand-in checks it too).
+export NTLM_USER_FILE=$PWD/stubs/WindowsUser.txt
 running sqlserver || STOP="stubs/SqlServer/run.sh stop"
 stubs/SqlServer/run.sh start
 if grep -q '<add key="WebService" value="[^"]' out/bin/Start.exe.config; then

@@ -6,6 +6,8 @@ cd "$(dirname "$0")"
 ./build.sh
 dotnet build -nologo -v:q -clp:ErrorsOnly tests/Tests.vbproj
 export MONO_IOMAP=all
+# The Windows user (Integrated Security logins, through gss-ntlmssp; the SQL Server stand-in checks it too).
+export NTLM_USER_FILE=$PWD/stubs/WindowsUser.txt
 RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 # The PDF printer (cups-pdf) as the default printer, when CUPS is installed.
 if command -v cupsd >/dev/null; then

@@ -462,9 +462,11 @@ Public Class TdsConn
             pw(i) = CByte(((x << 4) Or (x >> 4)) And &HFF)
         Next
         Dim pass = Encoding.Unicode.GetString(pw)
+        ' fIntSecurity: the Windows user, signed in through SSPI (Sspi.vb)
+        Dim signedIn = If((m(25) And &H80) <> 0, WindowsLogin(m, user), user.Equals(Program.User, StringComparison.OrdinalIgnoreCase) AndAlso pass = Program.Password)
         SyncLock Program.Lock
             Dim fail As String = Nothing
-            If Not user.Equals(Program.User, StringComparison.OrdinalIgnoreCase) OrElse pass <> Program.Password Then
+            If Not signedIn Then
                 fail = "Login failed for user '" & user & "'."
             Else
                 If db = "" Then db = "master"
