@@ -122,12 +122,12 @@ Namespace SQLDMO
     Public Class Databases
         Private ReadOnly List As New List(Of _Database)
 
-        ''' <summary>Reads name, primary file and id of each database; ids 1 to 4 (master, tempdb, model, msdb) are the system ones.</summary>
+        ''' <summary>Reads name and primary file of each database; master, tempdb, model and msdb are the system ones (by name: the SQL Server stand-in has only master, and numbers the others from 2).</summary>
         Friend Sub New(ByVal c As SqlConnection)
             Using cmd As New SqlCommand("select name, filename, dbid from master.dbo.sysdatabases order by name", c)
                 Using r As SqlDataReader = cmd.ExecuteReader
                     While r.Read
-                        List.Add(New _Database(r("name").ToString, r("filename").ToString.Trim, CInt(r("dbid")) <= 4))
+                        List.Add(New _Database(r("name").ToString, r("filename").ToString.Trim, {"master", "tempdb", "model", "msdb"}.Contains(r("name").ToString.ToLowerInvariant)))
                     End While
                 End Using
             End Using
