@@ -192,11 +192,14 @@ Public Class BackupTests
         Assert.DoesNotContain("master", cb.Items.Cast(Of String))
         Assert.Contains("Delete ok", Dialogs(Sub() CLS_Main.Delete_Database("N_" & name, True)))
         Assert.False(CLS_Main.Exist_DataBase("N_" & name, False, False))
-        ' These log in as the Windows user (Integrated Security, SQL-DMO's LoginSecure), which Mono's SqlClient
-        ' can't: each fails into its own catch and reports nothing.
-        Assert.Empty(CLS_Main.Server.GetNameDataBasesSP(Db.Server))
-        Assert.Empty(CLS_Main.Server.GetNameDataBasesDMO(Db.Server))
-        Assert.False(CLS_Main.Server.DetachDB(Db.Server, name))
+        ' By Windows login (Integrated Security, SQL-DMO's LoginSecure): all databases, the user ones with their
+        ' folder; then one detached.
+        Dim all = CLS_Main.Server.GetNameDataBasesSP(Db.Server).Cast(Of String).ToList()
+        Assert.Contains(name, all)
+        Assert.Equal(all.Where(Function(n) n <> "master").OrderBy(Function(n) n), CLS_Main.Server.GetNameDataBasesDMO(Db.Server).Cast(Of String).OrderBy(Function(n) n))
+        Assert.Contains(IO.Path.Combine(Db.Root, "out", "sqlserver", "data"), CLS_Main.Server.GetPathDataBasesDMO(Db.Server).Cast(Of String))
+        Assert.True(CLS_Main.Server.DetachDB(Db.Server, name))
+        Assert.DoesNotContain(name, CLS_Main.Server.GetNameDataBasesSP(Db.Server).Cast(Of String))
         ' Servers: this computer, and those whose SQL Server Browser answers (the stand-in runs none).
         Assert.Equal(Environment.MachineName, CLS_Main.Server.GetNameServers()(0))
     End Sub

@@ -108,17 +108,13 @@ Public Class GridTests
     End Sub
 
     <Fact>
-    Public Sub Query_overload_signs_in_with_windows_so_it_takes_its_error_path_here()
+    Public Sub Query_overload_shows_its_query_from_CALDAVO_DB_as_the_windows_user()
         Dim g = Host()
-        Dim msg = ""
-        Dim seen = Answering(Sub(f)
-                                 msg = Own(Of String)(f, "msgbox_text")
-                                 f.Close()
-                             End Sub, Sub() g.Dgv_SetData(g.Dgv, "select code from T_CODING", {New RALDATECTextBoxColumn("code", "code")}, Db.Server))
-        Assert.Equal({"MessageBoxForm"}, seen)
-        Assert.StartsWith("Error in Get_DataTable", msg)
-        Assert.Equal(1, g.Dgv.ColumnCount)
-        Assert.Equal(0, g.Dgv.RowCount)
+        Db.Create("CALDAVO_DB")
+        CLS_Main.Run_Sql("insert into CALDAVO_DB.dbo.T_CODING (code, noe, name1, code_p) values ('7', 1, N'dal', 70)", True, True)
+        Assert.Empty(Answering(Sub(f) f.Close(), Sub() g.Dgv_SetData(g.Dgv, "select code, name1 from T_CODING", {New RALDATECTextBoxColumn("code", "code"), New RALDATECTextBoxColumn("name1", "name")}, Db.Server)))
+        Assert.Equal(1, g.Dgv.RowCount)
+        Assert.Equal({"7", "dal"}, {g.Dgv(0, 0).Value, g.Dgv(1, 0).Value})
         g.FindForm.Close()
     End Sub
 
