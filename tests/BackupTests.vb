@@ -173,11 +173,11 @@ Public Class BackupTests
         Assert.True(CLS_Main.ChangeDB.AddForignKey2Table("T_A", "T_CODING", "FK_A", {"ref"}, {"id"}, "dbo"))
         CLS_Main.Server.ConnectSmo("", name, "", "")
         Assert.Contains("[FK_A] FOREIGN KEY([ref])" & vbCrLf & "REFERENCES [dbo].[T_CODING] ([id])", CLS_Main.Server.GetScriptIndexes("T_A"))
-        ' Delete_*: gone afterwards; a name that isn't there is passed over.
-        CLS_Main.Server.Delete_View(name, "V_Acc_List_T_CODING2")
-        CLS_Main.Server.Delete_Procedure(name, "SP_T_CODING2")
-        CLS_Main.Server.Delete_Table(name, "T_A")
+        ' Delete_*: True and gone afterwards; a name that isn't there is passed over; a missing database fails.
+        Assert.Equal({True, True, True}, {CLS_Main.Server.Delete_View(name, "V_Acc_List_T_CODING2"), CLS_Main.Server.Delete_Procedure(name, "SP_T_CODING2"), CLS_Main.Server.Delete_Table(name, "T_A")})
         Assert.Equal("", Dialogs(Sub() CLS_Main.Server.Delete_Function(name, "F_NO")))
+        Assert.Contains("NO_DB", Dialogs(Sub() ok = CLS_Main.Server.Delete_Table("NO_DB", "T_A")))
+        Assert.False(ok)
         Assert.Equal({False, False, False}, {CLS_Main.ChangeDB.Exist_View("V_Acc_List_T_CODING2"), CLS_Main.ChangeDB.Exist_SP("SP_T_CODING2"), CLS_Main.ChangeDB.Exist_Table("T_A")})
     End Sub
 

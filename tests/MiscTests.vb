@@ -113,7 +113,10 @@ Public Class MiscTests
             F.InsertItem()
             Assert.Equal({"http://a/f'1"}, Feeds.Items.Cast(Of String))
             Assert.Equal(CStr(Noe_Record.RSS.GetHashCode), Get_return_Sql("select noe from T_CODING where name1 = 'http://a/f''1'"))
-            Assert.True(RSS.DeleteRss("http://a/f'1"))
+            ' Ctrl+Delete on the list (its question closed, not answered No): the last feed leaves T_CODING and the list.
+            Feeds.SelectedIndex = 0
+            F.GetType.GetMethod("tsCboFeeds_KeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, {Feeds, New KeyEventArgs(Keys.Control Or Keys.Delete)})
+            Assert.Empty(Feeds.Items)
             Assert.Equal("0", Get_return_Sql("select count(*) from T_CODING where noe = " & Noe_Record.RSS.GetHashCode & " and deleted = 0"))
         End Using
     End Sub
@@ -212,6 +215,7 @@ Public Class MiscTests
         Assert.Equal(Today, f_date(False, True))
         Assert.Equal(Today, CLS_Main.Date.GetDateShamsi(False, True, True))
         Assert.Equal(Today.Substring(2), GALVANIX.CLS_FUNCTIONS.f_date(False))
+        Assert.Equal(GALVANIX.CLS_FUNCTIONS.d_o_w(Weekday(D, FirstDayOfWeek.Sunday)) & Today, GALVANIX.CLS_FUNCTIONS.f_date(True, True))
         Assert.Matches("^\d\d:\d\d:\d\d$", CLS_Main.Date.Gettime(True, False))
         For Each Check As Func(Of String, Boolean) In {Function(S) is_date(S), Function(S) GALVANIX.CLS_FUNCTIONS.is_date(S), Function(S) GALVANIX.CLS_F1.is_date(S)}
             Assert.True(Check("05/06/31") And Check("05/12/30") And Check("  /  /  "))

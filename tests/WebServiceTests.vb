@@ -50,10 +50,11 @@ Public Class WebServiceTests
         ' Records through GetDataSet and Update_T_CODING.
         Dim d As New CLS_Main.DBaseNEW_WEB("select * from T_CODING where noe = -60 order by id", "-60", "T_CODING", "id", "id", "id")
         Assert.Equal(2, d.dt.Rows.Count)
+        Assert.Equal("7", d.GetItem("code").ToString())
         d.dt.Rows(0)("name1") = "a"
         d.dt.Rows(1).Delete()
         Dim add = True
-        d.Save(New GALVANIX.MyDataGrid, add, False)
+        Assert.True(d.Save(New GALVANIX.MyDataGrid, add, False))
         Assert.Equal("7,a", Rows("select code, name1 from T_CODING"))
         Dim n As New CLS_Main.DBaseNEW("select * from T_CODING where noe = -60 order by id", "-60", "T_CODING", "id", "id", "id")
         n.NewRecord(add)

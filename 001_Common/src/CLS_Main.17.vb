@@ -225,6 +225,7 @@ lbl_String:
         Public adp As SqlDataAdapter
         Public ds As New DataSet
         Public dt As New DataTable
+        Public bs As New BindingSource
         Public TableName As String
 
         Public mNoeRecord As String
@@ -258,18 +259,21 @@ lbl_String:
             ds = __WS.GetDataSet(WDS.CreateP_All(PSelectSQL), pNoeRecord, PTableName, pWhereDelete, pWhereUpdate, pExceptFields, pCols)
             ' dt points at the first table of the returned set, not at a copy.
             Me.dt = ds.Tables(0)
+            bs.DataSource = dt
         End Sub
 
 
         Public Function Save(ByVal pGrid As GALVANIX.MyDataGrid, ByRef pAddRecord As Boolean, Optional ByVal pShowMessageSave As Boolean = True) As Boolean
             pGrid.Dgv.EndEdit()
             ds = __WS.Update_T_CODING(ds, WDS.CreateP_All(Me.mSelectSql), Me.mNoeRecord, Me.TableName, Me.mWhereDelete, Me.mWhereUpdate, Me.mExceptFiels, Me.mCols)
+            Return True
         End Function
 
         Public Function GetItem(ByVal pFieldName As String, Optional ByVal GetItemCanNull As Boolean = True) As Object
             Dim drv As DataRowView
             Dim mItem As New Object
             Try
+                drv = bs.Current
                 mItem = drv(pFieldName)
             Catch ex As System.Exception
                 If GetItemCanNull = False Then

@@ -17,10 +17,12 @@ Partial Public Class CLS_Main
             ' exists. The name is escaped for the literal and bracketed for DROP.
             Dim Sql As String = "use " & QuoteName(pDataBase) & " IF EXISTS (SELECT name FROM sysobjects " & _
     "WHERE name = '" & QuoteLiteral(pTableName) & "' AND type = 'U')  DROP TABLE " & QuoteName(pTableName) & vbCr
+            _LastErrorMessage = ""
             Dim a As Integer = Global.Common.CLS_Main.Run_Sql(Sql, True, True)
 
-            ' Returns True only when Run_Sql reports a count above zero.
-            If a > 0 Then
+            ' DROP affects no rows, so Run_Sql gives -1 on success too; only an error leaves its
+            ' message, as in AddCol2Table.
+            If a <> -1 Or _LastErrorMessage = "" Then
                 Return True
             Else
                 Return False
@@ -69,10 +71,11 @@ Partial Public Class CLS_Main
             Dim Sql As String = "use " & QuoteName(pDataBase) & " IF EXISTS (SELECT name FROM sysobjects " & _
     "WHERE name = '" & QuoteLiteral(pProcName) & "' AND type = 'P')  DROP PROCEDURE " & _
            QuoteName(pProcName) & vbCr
+            _LastErrorMessage = ""
             Dim a As Integer = Global.Common.CLS_Main.Run_Sql(Sql, True, True)
 
 
-            If a > 0 Then
+            If a <> -1 Or _LastErrorMessage = "" Then
                 Return True
             Else
                 Return False
@@ -186,10 +189,11 @@ Partial Public Class CLS_Main
                   "AND type in (N'FN', N'IF', N'TF', N'FS', N'FT')) " & vbCr
 
             Sql = Sql & " DROP FUNCTION [dbo]." & QuoteName(pFunctionName) & vbCr
+            _LastErrorMessage = ""
             Dim a As Integer = Global.Common.CLS_Main.Run_Sql(Sql, True, True)
 
 
-            If a > 0 Then
+            If a <> -1 Or _LastErrorMessage = "" Then
                 Return True
             Else
                 Return False
@@ -250,9 +254,10 @@ Partial Public Class CLS_Main
             Sql = "use " & QuoteName(pDataBase) & _
                   " IF  EXISTS (SELECT * FROM sys.views WHERE object_id = OBJECT_ID(N'[dbo]." & QuoteLiteral(QuoteName(pViewName)) & "'))"
             Sql = Sql & " DROP VIEW [dbo]." & QuoteName(pViewName) & " " & vbCr
+            _LastErrorMessage = ""
             Dim a As Integer = Global.Common.CLS_Main.Run_Sql(Sql, True, True)
 
-            If a > 0 Then
+            If a <> -1 Or _LastErrorMessage = "" Then
                 Return True
             Else
                 Return False

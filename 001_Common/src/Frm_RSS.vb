@@ -32,9 +32,8 @@ Public Class Frm_RSS
         Dim reader
         sSql = RSS.GetSqlString("", "")
         reader = Run_Sql_Reader(sSql, True)
-        ' With no rows, the current list is left as it is.
+        tsCboFeeds.Items.Clear()
         If reader.HasRows = True Then
-            tsCboFeeds.Items.Clear()
             Do While reader.Read
                 tsCboFeeds.Items.Add(reader.Item("name1").ToString)
             Loop

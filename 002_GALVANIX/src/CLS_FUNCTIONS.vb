@@ -400,7 +400,7 @@ Public Class CLS_FUNCTIONS
 
         ' With Show_Sal_Kamel False only the last two digits of the Persian year are kept. Month
         ' and day are padded to two digits.
-        str = IIf(week = True, d_o_w(Weekday(Today, FirstDayOfWeek.Sunday)), "") + IIf(Show_Sal_Kamel = True, y, Right(y, 2)) + "/" + IIf(Len(Trim(M)) = 1, "0" & Trim(M), Trim(M)) + "/" + IIf(Len(Trim(D)) = 1, "0" & Trim(D), Trim(D))
+        str = IIf(week = True, d_o_w(Weekday(Today, FirstDayOfWeek.Sunday)), "") & IIf(Show_Sal_Kamel = True, y, Right(y, 2)) & "/" + IIf(Len(Trim(M)) = 1, "0" & Trim(M), Trim(M)) + "/" + IIf(Len(Trim(D)) = 1, "0" & Trim(D), Trim(D))
         Return str
 
     End Function
