@@ -248,13 +248,14 @@ Public Class ControlsTests
         tb.Value = v
         Run(dlg, bar & "_Scroll", tb, EventArgs.Empty)
     End Sub
-    ' Answers an adjust dialog: slider name and value pairs (a "chk" name ticks that box), then OK.
+    ' Answers an adjust dialog: slider name and value pairs (a "chk" name ticks that box), then OK (or the
+    ' button named last).
     Private Shared Function Adjust(ParamArray moves() As Object) As Action(Of Form)
         Return Sub(dlg)
-                   For i = 0 To moves.Length - 1 Step 2
+                   For i = 0 To moves.Length - 2 Step 2
                        If CStr(moves(i)).StartsWith("chk") Then CType(F(dlg, CStr(moves(i))), CheckBox).Checked = True Else Slide(dlg, CStr(moves(i)), CInt(moves(i + 1)))
                    Next
-                   CType(F(dlg, "cmdOK"), Button).PerformClick()
+                   CType(F(dlg, If(moves.Length Mod 2 = 1, CStr(moves.Last), "cmdOK")), Button).PerformClick()
                End Sub
     End Function
 
@@ -266,9 +267,13 @@ Public Class ControlsTests
         Using d As New Dialogs
             d.Answers.Enqueue(Dialogs.File(PictureFile(Color.FromArgb(40, 100, 200))))
             item("c_select_pic").PerformClick()
-            ' Rotation by an angle gives a picture the size of the turned bounds. (The quarter turns rotate the
-            ' shown picture in place: libgdiplus 6.1 frees memory twice rotating a bitmap it has drawn, and the
-            ' process dies, so they are not run here.)
+            Dim chosen As New Bitmap(pic.U_Picture.Image)
+            ' The chosen picture turns a quarter left and right; rotation by an angle gives a picture the size
+            ' of the turned bounds.
+            item("چرخشبهچپToolStripMenuItem").PerformClick()
+            Assert.Equal(New Size(20, 32), pic.U_Picture.Image.Size)
+            item("چرخشبهراستToolStripMenuItem").PerformClick()
+            Assert.Equal(New Size(32, 20), pic.U_Picture.Image.Size)
             Assert.Equal(New Size(106, 106), pic.RotateImg(New Bitmap(100, 50), 45).Size)
             ' Size modes, from the context menu and the toolbar menu.
             item("m_Zoom").PerformClick()
@@ -295,26 +300,23 @@ Public Class ControlsTests
             item("GrayscaleToolStripMenuItem").PerformClick()
             Dim grey = CInt(Math.Round(0.299 * 215 + 0.587 * 155 + 0.114 * 55))
             Assert.Equal({grey, grey, grey}, px())
-            ' Brightness through its dialog starts again from the picture as read from the file.
-            d.Answers.Enqueue(Adjust("tb", 30))
-            item("BrightnessToolStripMenuItem").PerformClick()
-            Dim bright = px()
-            Assert.True(bright(0) >= 70 AndAlso bright(1) >= 130 AndAlso bright(2) >= 230, String.Join(",", bright))
-            ' Contrast beyond the -100..100 the filter takes leaves the picture as it is.
-            d.Answers.Enqueue(Adjust("tb", 150))
-            item("ContrastToolStripMenuItem").PerformClick()
-            Assert.Equal(bright, px())
-            ' Colours: red up and blue down reach the red and blue channels only.
-            d.Answers.Enqueue(Adjust("tbRed", 30, "tbBlue", -30))
-            item("AdjustColorsToolStripMenuItem").PerformClick()
-            Dim col = px()
-            Assert.True(col(0) > bright(0) AndAlso col(1) = bright(1) AndAlso col(2) < bright(2), String.Join(",", col))
-            ' Gamma with the sliders linked brightens every channel.
-            d.Answers.Enqueue(Adjust("chkLink", 1, "tbGreen", 10))
-            item("AdjustGammaToolStripMenuItem").PerformClick()
-            Dim gam = px()
-            Assert.True(gam(1) > col(1) AndAlso gam(2) > col(2) AndAlso gam(0) >= col(0), String.Join(",", gam))
-            Assert.Equal({"DialogForm", "frmBrightnessContrast", "frmBrightnessContrast", "frmAdjustColors", "frmAdjustGamma"}, d.Seen.Select(Function(x) x.Split(":"c)(0)))
+            ' Each adjust dialog on the chosen picture: two slider moves and OK change it once, by the last
+            ' values (brightness 30, contrast 40, red 30, gamma 2 linked; contrast 150 is beyond the filter's
+            ' -100..100); a move and Cancel leave it as it was.
+            For Each c In {("BrightnessToolStripMenuItem", Adjust("tb", 10, "tb", 30), {70, 130, 230}, "tb"),
+                           ("ContrastToolStripMenuItem", Adjust("tb", 10, "tb", 40), {0, 74, 255}, "tb"),
+                           ("ContrastToolStripMenuItem", Adjust("tb", 150), {40, 100, 200}, "tb"),
+                           ("AdjustColorsToolStripMenuItem", Adjust("tbRed", 10, "tbRed", 30), {70, 100, 200}, "tbRed"),
+                           ("AdjustGammaToolStripMenuItem", Adjust("chkLink", 1, "tbGreen", 5, "tbGreen", 10), {101, 160, 226}, "tbRed")}
+                pic.U_Picture.Image = New Bitmap(chosen)
+                d.Answers.Enqueue(c.Item2)
+                item(c.Item1).PerformClick()
+                Assert.Equal(c.Item3, px())
+                d.Answers.Enqueue(Adjust(c.Item4, 20, "cmdCancel"))
+                item(c.Item1).PerformClick()
+                Assert.Equal(c.Item3, px())
+            Next
+            Assert.Equal(11, d.Seen.Count)
         End Using
         pic.FindForm().Close()
         Array.ForEach(IO.Directory.GetFiles(PicturesDir), AddressOf IO.File.Delete)   ' the folder stays: Mono's file dialog remembers it, and a removed one hangs the next dialog
@@ -377,7 +379,7 @@ Public Class ControlsTests
         Assert.Null(g.BackgroundImage)
         g.FindForm().Close()
         ' RALDATEC_IconButton shows ImageNormal, ImageOn with focus, ImagePressed while pressed; releasing Enter
-        ' clicks it, other keys not.
+        ' clicks it, a Space press once, other keys not.
         Dim imgs = {New Bitmap(4, 4), New Bitmap(4, 4), New Bitmap(4, 4)}
         Dim ib = OnForm(New RALDATEC_IconButton With {.ImageNormal = imgs(0), .ImageOn = imgs(1), .ImagePressed = imgs(2)}, 60, 40)
         AddHandler ib.Click, Sub() clicks += 1
@@ -398,9 +400,17 @@ Public Class ControlsTests
         Assert.Equal(1, clicks)
         Run(ib, "OnKeyUp", New KeyEventArgs(Keys.Enter))
         Assert.Equal(2, clicks)
+        Run(ib, "OnKeyDown", New KeyEventArgs(Keys.Space))
+        Run(ib, "OnKeyUp", New KeyEventArgs(Keys.Space))
+        Assert.Equal(3, clicks)
         ib.FindForm().Close()
-        ' RALDATEC_ReflexButton: no gloss at rest, a white gloss on the top when hovered, a fainter one pressed.
+        ' RALDATEC_ReflexButton: no gloss at rest, a white gloss on the top when hovered, a fainter one pressed;
+        ' a Space press clicks it once.
         Dim rb = OnForm(New RALDATEC_ReflexButton(), 100, 30)
+        AddHandler rb.Click, Sub() clicks += 1
+        Run(rb, "OnKeyDown", New KeyEventArgs(Keys.Space))
+        Run(rb, "OnKeyUp", New KeyEventArgs(Keys.Space))
+        Assert.Equal(4, clicks)
         Dim gloss = Function() CType(rb.BackgroundImage, Bitmap).GetPixel(50, 4).A
         Assert.True(rb.Focused AndAlso gloss() > 0)
         other = New TextBox

@@ -104,8 +104,8 @@ Public Class RALDATEC_IconButton
             status = state.on
             Invalidate()
             MyBase.OnKeyUp(e)
-            ' Click is raised here on release of Enter or Space.
-            MyBase.OnClick(e)
+            ' Click is raised here on release of Enter; ButtonBase.OnKeyUp raises it for Space.
+            If e.KeyCode = Keys.Enter Then MyBase.OnClick(e)
         End If
     End Sub
 

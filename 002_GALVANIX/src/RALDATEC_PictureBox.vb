@@ -199,7 +199,7 @@ Public Class RALDATEC_PictureBox
         If CD.ShowDialog = Windows.Forms.DialogResult.OK Then
             Me.U_PathPicture = CD.FileName
             Try
-                U_Picture.Image = System.Drawing.Image.FromFile(Me.U_PathPicture)
+                U_Picture.Image = New Bitmap(System.Drawing.Image.FromFile(Me.U_PathPicture))
                 mpic = System.Drawing.Image.FromFile(Me.U_PathPicture)
                 U_Picture.Update()
             Catch ex As Exception
@@ -530,6 +530,7 @@ Public Class RALDATEC_PictureBox
         ' runs.
         On Error Resume Next
         If Not HasImage() Then Exit Sub
+        Dim pic = U_Picture.Image
         Dim dlg As New frmBrightnessContrast(Me)
         dlg.Text = "Brightness"
 
@@ -544,11 +545,12 @@ Public Class RALDATEC_PictureBox
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Cursor.Current = Cursors.WaitCursor
 
-            Filters.BrightnessFilter(frmBrightnessContrast.nBrightness, DirectCast(U_Picture.Image, Bitmap))
+            Filters.BrightnessFilter(frmBrightnessContrast.nBrightness, DirectCast(pic, Bitmap))
 
             U_Picture.Refresh()
             Cursor.Current = Cursors.Arrow
         End If
+        U_Picture.Image = pic
 
         dlg.Dispose()
     End Sub
@@ -556,6 +558,7 @@ Public Class RALDATEC_PictureBox
     Private Sub ContrastToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContrastToolStripMenuItem.Click
         On Error Resume Next
         If Not HasImage() Then Exit Sub
+        Dim pic = U_Picture.Image
         Dim dlg As New frmBrightnessContrast(Me)
         dlg.Text = "Contrast"
 
@@ -570,11 +573,12 @@ Public Class RALDATEC_PictureBox
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Cursor.Current = Cursors.WaitCursor
 
-            Filters.ContrastFilter(frmBrightnessContrast.nContrast, DirectCast(U_Picture.Image, Bitmap))
+            Filters.ContrastFilter(frmBrightnessContrast.nContrast, DirectCast(pic, Bitmap))
 
             U_Picture.Refresh()
             Cursor.Current = Cursors.Arrow
         End If
+        U_Picture.Image = pic
 
         dlg.Dispose()
     End Sub
@@ -582,34 +586,34 @@ Public Class RALDATEC_PictureBox
     Private Sub AdjustColorsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdjustColorsToolStripMenuItem.Click
         On Error Resume Next
         If Not HasImage() Then Exit Sub
+        Dim pic = U_Picture.Image
         Dim dlg As New frmAdjustColors(Me)
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Cursor.Current = Cursors.WaitCursor
 
-            Filters.AdjustColors(DirectCast(U_Picture.Image, Bitmap), frmAdjustColors.nRed, frmAdjustColors.nBlue, frmAdjustColors.nGreen)
+            Filters.AdjustColors(DirectCast(pic, Bitmap), frmAdjustColors.nRed, frmAdjustColors.nBlue, frmAdjustColors.nGreen)
 
             U_Picture.Refresh()
             Cursor.Current = Cursors.Arrow
         End If
+        U_Picture.Image = pic
         dlg.Dispose()
     End Sub
 
     Private Sub AdjustGammaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdjustGammaToolStripMenuItem.Click
         On Error Resume Next
         If Not HasImage() Then Exit Sub
-        Dim pic = Me
+        Dim pic = U_Picture.Image
         Dim dlg As New frmAdjustGamma(Me)
         If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Cursor.Current = Cursors.WaitCursor
 
-            Filters.AdjustGamma(DirectCast(U_Picture.Image, Bitmap), frmAdjustGamma.nRed, frmAdjustGamma.nGreen, frmAdjustGamma.nBlue)
+            Filters.AdjustGamma(DirectCast(pic, Bitmap), frmAdjustGamma.nRed, frmAdjustGamma.nGreen, frmAdjustGamma.nBlue)
 
             U_Picture.Refresh()
             Cursor.Current = Cursors.Arrow
-        Else
-            U_Picture.Image = pic.U_Picture.Image
-            U_Picture.Refresh()
         End If
+        U_Picture.Image = pic
         dlg.Dispose()
     End Sub
 

@@ -129,9 +129,9 @@ Public Class RALDATEC_ReflexButton
             Invalidate()
             draw()
             MyBase.OnKeyUp(e)
-            ' Releasing Return or Space raises Click here; other keys never reach the base
-            ' handlers.
-            MyBase.OnClick(e)
+            ' Releasing Return raises Click here, Space in ButtonBase.OnKeyUp; other keys never
+            ' reach the base handlers.
+            If e.KeyCode = Keys.Return Then MyBase.OnClick(e)
         End If
     End Sub
 

@@ -1,8 +1,10 @@
 Public Class frmAdjustColors
     Private _Pic As RALDATEC_PictureBox
+    Private _Base As Image
     Public Sub New(pPic As RALDATEC_PictureBox)
         InitializeComponent()
         _Pic = pPic
+        _Base = pPic.U_Picture.Image
     End Sub
 
     ''' <summary>
@@ -69,6 +71,8 @@ Public Class frmAdjustColors
     Public Sub OKK()
 
         Cursor.Current = Cursors.WaitCursor
+        ' Each move shows a copy of the picture as it was when the dialog opened, adjusted.
+        _Pic.U_Picture.Image = New Bitmap(_Base)
         Call Filters.AdjustColors(_Pic.U_Picture.Image, nRed, nBlue, nGreen)
         _Pic.U_Picture.Refresh()
         Cursor.Current = Cursors.Arrow

@@ -1,10 +1,12 @@
 Public Class frmAdjustGamma
 
     Dim _Pic As RALDATEC_PictureBox
+    Dim _Base As Image
 
     Public Sub New(ByVal pPic As RALDATEC_PictureBox)
         InitializeComponent()
         _Pic = pPic
+        _Base = pPic.U_Picture.Image
     End Sub
 
     ''' <summary>
@@ -77,6 +79,8 @@ Public Class frmAdjustGamma
 
     Public Sub OKK()
         Cursor.Current = Cursors.WaitCursor
+        ' Each move shows a copy of the picture as it was when the dialog opened, adjusted.
+        _Pic.U_Picture.Image = New Bitmap(_Base)
         Filters.AdjustGamma(_Pic.U_Picture.Image, nRed, nGreen, nBlue)
         _Pic.U_Picture.Refresh()
         Cursor.Current = Cursors.Arrow

@@ -1,9 +1,11 @@
 Public Class frmBrightnessContrast
 
     Dim _Pic As RALDATEC_PictureBox
+    Dim _Base As Image
     Public Sub New(ByVal pPictureBox As RALDATEC_PictureBox)
         InitializeComponent()
         _Pic = pPictureBox
+        _Base = pPictureBox.U_Picture.Image
     End Sub
 
     ''' <summary>
@@ -29,9 +31,9 @@ Public Class frmBrightnessContrast
 
         With _Pic
 
-            ' Each move starts from mpic, not from the shown image, and applies the absolute
-            ' slider value, from -100 to 100.
-            Dim picShow As Image = .mpic
+            ' Each move starts from a copy of the picture shown when the dialog opened and
+            ' applies the absolute slider value, from -100 to 100.
+            Dim picShow As Image = New Bitmap(_Base)
             If sText = "Brightness" Then
                 Cursor.Current = Cursors.WaitCursor
                 Filters.BrightnessFilter(nBrightness, picShow)
