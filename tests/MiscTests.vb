@@ -173,22 +173,24 @@ Public Class MiscTests
     End Sub
 
     <Fact>
-    Public Sub INI_read_and_write_take_their_error_path_without_kernel32()
-        Dim Ini = IO.Path.GetTempFileName(), V As String = "x"
-        IO.File.WriteAllText(Ini, "[Lock]" & vbCrLf & "Key=1" & vbCrLf)
+    Public Sub INI_write_then_read_round_trips_keys_in_two_sections_and_a_missing_key_gives_the_default()
+        ' Named as the code names it ("...\Setting.ini", which MONO_IOMAP maps); Write_INI_File writes beside the program unless the file exists.
+        Dim Dir = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N"))).FullName
+        Dim Ini = Dir & "\Setting.ini", V As String = ""
+        IO.File.WriteAllText(IO.Path.Combine(Dir, "Setting.ini"), "")
         Using M As New Modals
-            Assert.False(Read_INI_File(Noe_Part_INI.Lock, Noe_Key_INI.Key, V, Ini))
-            Assert.Equal("", V)
-            Assert.False(Write_INI_File(Noe_Part_INI.Lock, Noe_Key_INI.Key, "2", Ini))
-            Assert.All(M.Seen, Sub(S) Assert.Contains("kernel32", S))
-            Assert.Equal(2, M.Seen.Count)
-            M.Seen.Clear()
-            Lock.CreateINI()
-            Assert.False(IO.File.Exists(Lock.Ini_Path))
-            Assert.Equal(21, M.Seen.Where(Function(S) S.Contains("kernel32")).Count)
-            Assert.Contains("سريال هارد", M.Seen.Single(Function(S) Not S.Contains("kernel32")))   ' WMI: not implemented
+            Assert.True(Write_INI_File(Noe_Part_INI.DataBase, Noe_Key_INI.Server, "127.0.0.1", Ini))
+            Assert.True(Write_INI_File(Noe_Part_INI.Info, Noe_Key_INI.Name_Noe, "Galvan", Ini))
+            Assert.True(Write_INI_File(Noe_Part_INI.DataBase, Noe_Key_INI.Server, "127.0.0.1,1433", Ini))
+            Assert.True(Read_INI_File(Noe_Part_INI.DataBase, Noe_Key_INI.Server, V, Ini))
+            Assert.Equal("127.0.0.1,1433", V)
+            Assert.True(Read_INI_File(Noe_Part_INI.Info, Noe_Key_INI.Name_Noe, V, Ini))
+            Assert.Equal("Galvan", V)
+            Assert.True(Read_INI_File(Noe_Part_INI.Info, Noe_Key_INI.Server, V, Ini, "none"))
+            Assert.Equal("none", V)
+            Assert.Empty(M.Seen)
         End Using
-        IO.File.Delete(Ini)
+        IO.Directory.Delete(Dir, True)
     End Sub
 
     <Fact>
@@ -199,7 +201,7 @@ Public Class MiscTests
             Assert.False(C_L_3(Ini & ".none", Noe_HashMethod.MD5))
             Assert.Empty(M.Seen)
             Assert.False(C_L_3(Ini, Noe_HashMethod.MD5))
-            Assert.Equal("قفل نرم افزار S |بروز خطای داخلی در اجرای برنامه", M.Seen.Last)
+            Assert.Equal("قفل نرم افزار S |بروز خطای داخلی در اجرای برنامه", M.Seen.Single)   ' the serial read from the file is refused
             Assert.False(Lock.ExistProgram(Noe_Program.MSA, False))
         End Using
         IO.File.Delete(Ini)
