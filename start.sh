@@ -16,6 +16,8 @@ if grep -q '<add key="WebService" value="[^"]' out/bin/Start.exe.config; then
   running webservice || STOP="stubs/WebService/run.sh stop; $STOP"
   stubs/WebService/run.sh start
 fi
+# Windows Explorer's stand-in (stubs/Explorer), which Frm_Update runs.
+export PATH="$PWD/stubs/Explorer:$PATH"
 set +e
 MONO_IOMAP=all mono out/bin/Start.exe "$@"
 rc=$?

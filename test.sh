@@ -6,6 +6,8 @@ cd "$(dirname "$0")"
 ./build.sh
 dotnet build -nologo -v:q -clp:ErrorsOnly tests/Tests.vbproj
 export MONO_IOMAP=all
+# Windows Explorer's stand-in (stubs/Explorer), which Frm_Update runs.
+export PATH="$PWD/stubs/Explorer:$PATH"
 RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 # The PDF printer (cups-pdf) as the default printer, when CUPS is installed.
 if command -v cupsd >/dev/null; then

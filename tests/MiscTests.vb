@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports Common
 Imports Common.CLS_Main
 
-' Issue 19: RSS reader, update check, help, INI settings, licence check, date/number/text helpers.
+' Issue 19: RSS reader, update check and download, update page, help, INI settings, licence check, date/number/text helpers.
 Public Class MiscTests
 
     ''' <summary>
@@ -14,6 +14,7 @@ Public Class MiscTests
         Public ReadOnly Seen As New List(Of String)
         Public SaveAs As String
         Public Answer As String
+        Public Leave As String   ' the caption of a window that closes itself: recorded, left open
         Private ReadOnly Done As New HashSet(Of Form)
         Private WithEvents T As New Timer With {.Interval = 20}
         Sub New()
@@ -28,6 +29,7 @@ Public Class MiscTests
         Private Sub T_Tick(sender As Object, e As EventArgs) Handles T.Tick
             For Each F In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Modal AndAlso Not Done.Contains(X)).ToList
                 Done.Add(F)
+                If Leave IsNot Nothing AndAlso F.Text = Leave Then Seen.Add(F.Text) : Continue For
                 If F.GetType.Name = "DialogForm" AndAlso SaveAs IsNot Nothing Then
                     F.Controls.OfType(Of ComboBox).Where(Function(X) X.GetType Is GetType(ComboBox)).OrderBy(Function(X) X.TabIndex).First.Text = SaveAs
                     F.Controls.OfType(Of Button).First(Function(X) X.Text = "Save").PerformClick()
@@ -60,13 +62,16 @@ Public Class MiscTests
                     Try
                         For I = 1 To 20
                             Dim C = L.GetContext(), B As Byte() = Nothing
-                            If Files.TryGetValue(C.Request.Url.AbsolutePath, B) Then
-                                C.Response.ContentLength64 = B.Length
-                                C.Response.OutputStream.Write(B, 0, B.Length)
-                            Else
-                                C.Response.StatusCode = 404
-                            End If
-                            C.Response.Close()
+                            Try
+                                If Files.TryGetValue(C.Request.Url.AbsolutePath, B) Then
+                                    C.Response.ContentLength64 = B.Length
+                                    C.Response.OutputStream.Write(B, 0, B.Length)
+                                Else
+                                    C.Response.StatusCode = 404
+                                End If
+                                C.Response.Close()
+                            Catch ' the client left before the whole file (UpdateNeed reads only the length)
+                            End Try
                         Next
                         L.Close()
                     Catch ' closed
@@ -131,29 +136,48 @@ Public Class MiscTests
     End Sub
 
     <Fact>
-    Public Sub Update_sees_larger_served_file_and_a_dead_address_is_no_update()
+    Public Sub Update_downloads_a_larger_served_file_with_its_progress_window_and_a_dead_address_takes_the_error_paths()
         ' In a folder of its own: Mono's file dialog lists (and draws) what the folder holds.
         Dim Dir = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N"))).FullName
-        Dim Old = IO.Path.Combine(Dir, "old.exe"), Dest = Old & ".new"
+        Dim Old = IO.Path.Combine(Dir, "old.exe"), Dest = Old & ".new", NewExe(16000000) As Byte   ' large enough to see the window
+        Call New Random(1).NextBytes(NewExe)
         IO.File.WriteAllText(Old, "old")
-        Using M As New Modals With {.SaveAs = Dest}, S As New Server(New Dictionary(Of String, Byte()) From {{"/new.exe", New Byte(999) {}}})
+        Using M As New Modals With {.SaveAs = Dest, .Leave = "Downloading"}, S As New Server(New Dictionary(Of String, Byte()) From {{"/new.exe", NewExe}})
             [Update].OldFile = Old
             [Update].NewFile = S.Url & "new.exe"
+            [Update].PathToSaveFile = Nothing
             Assert.True([Update].PathIsWeb([Update].NewFile))
             Assert.True([Update].UpdateNeed())
-            Assert.Equal(1000, [Update].NewFileLength)
+            Assert.Equal(NewExe.Length, [Update].NewFileLength)
             Assert.Empty(M.Seen)
-            ' Mono's VB runtime can't show DownloadFile's progress dialog (its constructor throws), so
-            ' the download takes Do_Update's own "aborted" message and returns False.
-            Assert.False([Update].Do_Update([Update].NewFile))
+            Assert.True([Update].Do_Update([Update].NewFile))
             Assert.Equal(Dest, [Update].PathToSaveFile)
-            Assert.StartsWith("Aborted|دانلود قطع شد", M.Seen.Single)
+            Assert.True(NewExe.SequenceEqual(IO.File.ReadAllBytes(Dest)))
+            Assert.Equal({"Downloading", "...|دانلود با موفقیت انجام شد"}, M.Seen)   ' the progress window, closed by itself, then the code's message
+            Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(F) F.Text = "Downloading")
             M.Seen.Clear()
+            [Update].PathToSaveFile = Nothing   ' Do_Update downloads once per chosen path
+            M.SaveAs = Old & ".dead"
             [Update].NewFile = "http://127.0.0.1:" & Server.FreePort() & "/new.exe"
+            Assert.False([Update].Do_Update([Update].NewFile))
+            Assert.StartsWith("Aborted|دانلود قطع شد", M.Seen.Last)
             Assert.False([Update].UpdateNeed())
-            Assert.StartsWith("Error|An error occurred while downloading file", M.Seen.Single)
+            Assert.StartsWith("Error|An error occurred while downloading file", M.Seen.Last)
         End Using
         Array.ForEach(IO.Directory.GetFiles(Dir), AddressOf IO.File.Delete)   ' the folder stays: Mono's file dialog remembers it, and a removed one hangs the next dialog
+    End Sub
+
+    <Fact>
+    Public Sub Update_page_opens_and_hands_its_address_to_Explorer()
+        Dim Log = IO.Path.Combine(Db.Root, "out", "explorer.log"), Url = "http://127.0.0.1:1/update?v=" & Guid.NewGuid.ToString("N")
+        Using F As New Frm_Update(Url)
+            F.Show()
+            For I = 1 To 100
+                If IO.File.Exists(Log) AndAlso IO.File.ReadAllLines(Log).Contains(Url) Then Exit For
+                Threading.Thread.Sleep(50)
+            Next
+            Assert.Contains(Url, IO.File.ReadAllLines(Log))
+        End Using
     End Sub
 
     <Fact>
