@@ -138,11 +138,12 @@ Public Class PrintingTests
     End Function
 
     <Fact>
-    Public Sub Report_prints_on_the_named_printer_previews_without_one_and_refuses_an_unknown_printer()
-        Dim text = Run("pdftotext", """" & PrintedPdf(Sub() CLS_Main.Show_Report(Invoice, "", True, True, "PDF")) & """ -")
-        For Each s In {"name_sh = Galvan Co", "sh_fish = F-7781", "Zinc plate | 12", "Nickel bar | 3"}
+    Public Sub Report_prints_on_the_named_printer_previews_without_one_with_the_selected_rows_and_refuses_an_unknown_printer()
+        Dim text = Run("pdftotext", """" & PrintedPdf(Sub() CLS_Main.Show_Report(Invoice, "{IREPORT.mahsol} = 'Nickel bar' or not ({IREPORT.ted} > 2 and {IREPORT.ted} < 20)", True, True, "PDF")) & """ -")
+        For Each s In {"name_sh = Galvan Co", "sh_fish = F-7781", "Nickel bar | 3"}
             Assert.Contains(s, text)
         Next
+        Assert.DoesNotContain("Zinc plate | 12", text)
         ' Without a printer the report shows in Frm_Chap_Gozaresh. Closing that form deletes the user's
         ' temporary report rows on SQL Server, so the dialog is only hidden here.
         Dim shown As String = Nothing
@@ -152,6 +153,7 @@ Public Class PrintingTests
                     End Sub, Sub() CLS_Main.Show_Report(Invoice, "{IREPORT.ted} > 5"))
         Assert.Contains("Selection: {IREPORT.ted} > 5", shown)
         Assert.Contains("Zinc plate | 12", shown)
+        Assert.DoesNotContain("Nickel bar", shown)
         Dim said As String = Nothing
         WithDialogs(Sub(f)
                         said = MessageText(f)

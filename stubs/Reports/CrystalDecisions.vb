@@ -2,7 +2,7 @@
 ' .Windows.Forms): only the types and members Common calls (CLS_Main.11/.12 Show_Report and the report logon,
 ' CachedG_Factor, Frm_Chap_Gozaresh).  The report engine is not rebuilt: a report keeps the tables, sections
 ' and parameters its report file names, the logon, data source, parameter values and selection formula it is
-' given, and shows or prints them as plain text.
+' given, and shows or prints them as plain text, with the rows the selection formula selects (RecordSelection).
 '
 ' Report file (.rpt) read by Load(path) and by ReportClass from its embedded resource: plain UTF-8 text, one
 ' entry a line, "Kind=Name" with Kind one of Table, Section, Parameter, in report order; blank lines and lines
@@ -201,12 +201,16 @@ Namespace CrystalDecisions.CrystalReports.Engine
             End Using
         End Sub
 
-        ''' <summary>The plain rendering: report name, selection formula, tables with their logon, parameter values, data.</summary>
+        ''' <summary>
+        ''' The plain rendering: report name, selection formula, tables with their logon, parameter values, data; of the
+        ''' table the selection formula names, only the rows it selects.
+        ''' </summary>
         Friend Function ToText(Optional selectionFormula As String = Nothing) As String
             EnsureLoaded()
             Dim sb As New StringBuilder
             sb.AppendLine(mName)
             If selectionFormula Is Nothing Then selectionFormula = RecordSelectionFormula
+            Dim selection = If(selectionFormula <> "", New RecordSelection(selectionFormula), Nothing)
             If selectionFormula <> "" Then sb.AppendLine("Selection: " & selectionFormula)
             For Each t In mDatabase.Tables
                 sb.Append("Table: " & t.Name)
@@ -228,11 +232,12 @@ Namespace CrystalDecisions.CrystalReports.Engine
                     sb.AppendLine(Convert.ToString(item))
                 Next
             End If
+            If selection IsNot Nothing AndAlso mDataSource IsNot Nothing Then selection.CheckTable(tables)
             For Each dt In tables
                 sb.AppendLine()
                 If dt.TableName <> "" Then sb.AppendLine(dt.TableName)
                 sb.AppendLine(String.Join(" | ", dt.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName)))
-                For Each row As DataRow In dt.Rows
+                For Each row As DataRow In If(selection Is Nothing, dt.Rows.Cast(Of DataRow), selection.Rows(dt))
                     sb.AppendLine(String.Join(" | ", row.ItemArray.Select(Function(v) Convert.ToString(v))))
                 Next
             Next
@@ -270,6 +275,141 @@ Namespace CrystalDecisions.CrystalReports.Engine
                 l = r.ReadLine()
             Loop
         End Sub
+    End Class
+
+    ''' <summary>
+    ''' A record selection formula as the callers write it: {Table.Field} compared (=, &lt;&gt;, &lt;, &lt;=, &gt;, &gt;=) with a
+    ''' number, quoted text ("..." or '...') or another field of the same table, joined with and, or, not and
+    ''' parentheses. Anything else throws an exception that says so, so a report never shows unselected rows.
+    ''' A row whose field the formula names is empty (null) is not selected.
+    ''' </summary>
+    Friend NotInheritable Class RecordSelection
+        Private ReadOnly mText As String
+        Private ReadOnly mTokens As New List(Of String)
+        Private ReadOnly mFields As New List(Of String)
+        Private ReadOnly mTest As Func(Of DataRow, Boolean)
+        Private mPos As Integer
+        ''' <summary>The table the formula's fields belong to (Nothing when it names none).</summary>
+        Public ReadOnly Property Table As String
+
+        Public Sub New(text As String)
+            mText = text
+            For Each m As RegularExpressions.Match In RegularExpressions.Regex.Matches(text, "\s*(\{[^}]*\}|-?\d+(?:\.\d+)?|""(?:[^""]|"""")*""|'(?:[^']|'')*'|<>|<=|>=|[=<>()]|\w+|\S)")
+                mTokens.Add(m.Groups(1).Value)
+            Next
+            mTest = ParseOr()
+            If mPos < mTokens.Count Then Fail("'" & mTokens(mPos) & "' is not understood there")
+        End Sub
+
+        ''' <summary>Throws when the report's data has no table the formula names.</summary>
+        Public Sub CheckTable(tables As List(Of DataTable))
+            If Table IsNot Nothing AndAlso Not tables.Any(Function(t) IsTable(t)) Then Fail("the report's data has no table " & Table)
+        End Sub
+
+        ''' <summary>The rows of dt the formula selects; all of them when it is about another table.</summary>
+        Public Function Rows(dt As DataTable) As IEnumerable(Of DataRow)
+            If Table IsNot Nothing AndAlso Not IsTable(dt) Then Return dt.Rows.Cast(Of DataRow)
+            For Each f In mFields
+                If Not dt.Columns.Contains(f) Then Fail("table " & Table & " has no field " & f)
+            Next
+            Return dt.Rows.Cast(Of DataRow).Where(Function(r) mFields.All(Function(f) Not IsDBNull(r(f))) AndAlso mTest(r)).ToList()
+        End Function
+
+        Private Function IsTable(dt As DataTable) As Boolean
+            Return String.Equals(dt.TableName, Table, StringComparison.OrdinalIgnoreCase)
+        End Function
+
+        Private Sub Fail(why As String)
+            Throw New Exception("Selection formula " & mText & ": " & why & ". The report stand-in applies {Table.Field} compared with numbers or quoted text, joined with and, or, not.")
+        End Sub
+
+        Private Function Take(word As String) As Boolean
+            If mPos >= mTokens.Count OrElse Not String.Equals(mTokens(mPos), word, StringComparison.OrdinalIgnoreCase) Then Return False
+            mPos += 1
+            Return True
+        End Function
+
+        Private Function ParseOr() As Func(Of DataRow, Boolean)
+            Dim test = ParseAnd()
+            Do While Take("or")
+                Dim a = test, b = ParseAnd()
+                test = Function(r) a(r) OrElse b(r)
+            Loop
+            Return test
+        End Function
+
+        Private Function ParseAnd() As Func(Of DataRow, Boolean)
+            Dim test = ParseNot()
+            Do While Take("and")
+                Dim a = test, b = ParseNot()
+                test = Function(r) a(r) AndAlso b(r)
+            Loop
+            Return test
+        End Function
+
+        Private Function ParseNot() As Func(Of DataRow, Boolean)
+            If Take("not") Then
+                Dim a = ParseNot()
+                Return Function(r) Not a(r)
+            End If
+            If Take("(") Then
+                Dim a = ParseOr()
+                If Not Take(")") Then Fail("a closing parenthesis is missing")
+                Return a
+            End If
+            Dim left = Operand()
+            Dim op = If(mPos < mTokens.Count, mTokens(mPos), "")
+            If Not {"=", "<>", "<", "<=", ">", ">="}.Contains(op) Then Fail(If(op = "", "a comparison is missing at the end", "'" & op & "' is not a comparison"))
+            mPos += 1
+            Dim right = Operand()
+            Return Function(r) Compare(left(r), right(r), op)
+        End Function
+
+        Private Function Operand() As Func(Of DataRow, Object)
+            Dim t = If(mPos < mTokens.Count, mTokens(mPos), "")
+            mPos += 1
+            If t.StartsWith("{") Then
+                Dim parts = t.Trim("{"c, "}"c).Split("."c)
+                If parts.Length <> 2 OrElse parts.Any(Function(p) p.Trim() = "") Then Fail(t & " is not a {Table.Field}")
+                If Table IsNot Nothing AndAlso Not String.Equals(Table, parts(0).Trim(), StringComparison.OrdinalIgnoreCase) Then Fail("it names fields of more than one table")
+                _Table = parts(0).Trim()
+                Dim field = parts(1).Trim()
+                mFields.Add(field)
+                Return Function(r) r(field)
+            End If
+            Dim n As Double
+            If RegularExpressions.Regex.IsMatch(t, "^-?\d") AndAlso Double.TryParse(t, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, n) Then Return Function(r) n
+            If t.Length >= 2 AndAlso (t(0) = """"c OrElse t(0) = "'"c) AndAlso t(t.Length - 1) = t(0) Then
+                Dim text = t.Substring(1, t.Length - 2).Replace(t(0) & t(0), t(0))
+                Return Function(r) text
+            End If
+            Fail(If(t = "", "a value is missing at the end", "'" & t & "' is not a field, number or quoted text"))
+            Return Nothing
+        End Function
+
+        Private Function Compare(a As Object, b As Object, op As String) As Boolean
+            Dim c As Integer
+            If IsNumber(a) AndAlso IsNumber(b) Then
+                c = Convert.ToDouble(a).CompareTo(Convert.ToDouble(b))
+            ElseIf TypeOf a Is String AndAlso TypeOf b Is String Then
+                c = String.CompareOrdinal(DirectCast(a, String), DirectCast(b, String))
+            Else
+                Fail("a value of type " & a.GetType().Name & " can't be compared with one of type " & b.GetType().Name)
+            End If
+            Select Case op
+                Case "=" : Return c = 0
+                Case "<>" : Return c <> 0
+                Case "<" : Return c < 0
+                Case "<=" : Return c <= 0
+                Case ">" : Return c > 0
+                Case Else : Return c >= 0
+            End Select
+        End Function
+
+        Private Shared Function IsNumber(v As Object) As Boolean
+            Dim code = Type.GetTypeCode(v.GetType())
+            Return code >= TypeCode.SByte AndAlso code <= TypeCode.Decimal
+        End Function
     End Class
 
     ''' <summary>A report compiled into an assembly: reads the report file embedded under ResourceName.</summary>
