@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports Common
 Imports Common.CLS_Main
 
-' Issue 19: RSS reader, update check, help, INI settings, licence check, date/number/text helpers.
+' Issue 19: RSS reader, update check and download, update page, help, INI settings, licence check, date/number/text helpers.
 Public Class MiscTests
 
     ''' <summary>
@@ -14,6 +14,7 @@ Public Class MiscTests
         Public ReadOnly Seen As New List(Of String)
         Public SaveAs As String
         Public Answer As String
+        Public Leave As String   ' the caption of a window that closes itself: recorded, left open
         Private ReadOnly Done As New HashSet(Of Form)
         Private WithEvents T As New Timer With {.Interval = 20}
         Sub New()
@@ -28,6 +29,7 @@ Public Class MiscTests
         Private Sub T_Tick(sender As Object, e As EventArgs) Handles T.Tick
             For Each F In Application.OpenForms.Cast(Of Form).Where(Function(X) X.Modal AndAlso Not Done.Contains(X)).ToList
                 Done.Add(F)
+                If Leave IsNot Nothing AndAlso F.Text = Leave Then Seen.Add(F.Text) : Continue For
                 If F.GetType.Name = "DialogForm" AndAlso SaveAs IsNot Nothing Then
                     F.Controls.OfType(Of ComboBox).Where(Function(X) X.GetType Is GetType(ComboBox)).OrderBy(Function(X) X.TabIndex).First.Text = SaveAs
                     F.Controls.OfType(Of Button).First(Function(X) X.Text = "Save").PerformClick()
@@ -60,13 +62,16 @@ Public Class MiscTests
                     Try
                         For I = 1 To 20
                             Dim C = L.GetContext(), B As Byte() = Nothing
-                            If Files.TryGetValue(C.Request.Url.AbsolutePath, B) Then
-                                C.Response.ContentLength64 = B.Length
-                                C.Response.OutputStream.Write(B, 0, B.Length)
-                            Else
-                                C.Response.StatusCode = 404
-                            End If
-                            C.Response.Close()
+                            Try
+                                If Files.TryGetValue(C.Request.Url.AbsolutePath, B) Then
+                                    C.Response.ContentLength64 = B.Length
+                                    C.Response.OutputStream.Write(B, 0, B.Length)
+                                Else
+                                    C.Response.StatusCode = 404
+                                End If
+                                C.Response.Close()
+                            Catch ' the client left before the whole file (UpdateNeed reads only the length)
+                            End Try
                         Next
                         L.Close()
                     Catch ' closed
@@ -134,29 +139,48 @@ Public Class MiscTests
     End Sub
 
     <Fact>
-    Public Sub Update_sees_larger_served_file_and_a_dead_address_is_no_update()
+    Public Sub Update_downloads_a_larger_served_file_with_its_progress_window_and_a_dead_address_takes_the_error_paths()
         ' In a folder of its own: Mono's file dialog lists (and draws) what the folder holds.
         Dim Dir = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N"))).FullName
-        Dim Old = IO.Path.Combine(Dir, "old.exe"), Dest = Old & ".new"
+        Dim Old = IO.Path.Combine(Dir, "old.exe"), Dest = Old & ".new", NewExe(16000000) As Byte   ' large enough to see the window
+        Call New Random(1).NextBytes(NewExe)
         IO.File.WriteAllText(Old, "old")
-        Using M As New Modals With {.SaveAs = Dest}, S As New Server(New Dictionary(Of String, Byte()) From {{"/new.exe", New Byte(999) {}}})
+        Using M As New Modals With {.SaveAs = Dest, .Leave = "Downloading"}, S As New Server(New Dictionary(Of String, Byte()) From {{"/new.exe", NewExe}})
             [Update].OldFile = Old
             [Update].NewFile = S.Url & "new.exe"
+            [Update].PathToSaveFile = Nothing
             Assert.True([Update].PathIsWeb([Update].NewFile))
             Assert.True([Update].UpdateNeed())
-            Assert.Equal(1000, [Update].NewFileLength)
+            Assert.Equal(NewExe.Length, [Update].NewFileLength)
             Assert.Empty(M.Seen)
-            ' Mono's VB runtime can't show DownloadFile's progress dialog (its constructor throws), so
-            ' the download takes Do_Update's own "aborted" message and returns False.
-            Assert.False([Update].Do_Update([Update].NewFile))
+            Assert.True([Update].Do_Update([Update].NewFile))
             Assert.Equal(Dest, [Update].PathToSaveFile)
-            Assert.StartsWith("Aborted|دانلود قطع شد", M.Seen.Single)
+            Assert.True(NewExe.SequenceEqual(IO.File.ReadAllBytes(Dest)))
+            Assert.Equal({"Downloading", "...|دانلود با موفقیت انجام شد"}, M.Seen)   ' the progress window, closed by itself, then the code's message
+            Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(F) F.Text = "Downloading")
             M.Seen.Clear()
+            [Update].PathToSaveFile = Nothing   ' Do_Update downloads once per chosen path
+            M.SaveAs = Old & ".dead"
             [Update].NewFile = "http://127.0.0.1:" & Server.FreePort() & "/new.exe"
+            Assert.False([Update].Do_Update([Update].NewFile))
+            Assert.StartsWith("Aborted|دانلود قطع شد", M.Seen.Last)
             Assert.False([Update].UpdateNeed())
-            Assert.StartsWith("Error|An error occurred while downloading file", M.Seen.Single)
+            Assert.StartsWith("Error|An error occurred while downloading file", M.Seen.Last)
         End Using
         Array.ForEach(IO.Directory.GetFiles(Dir), AddressOf IO.File.Delete)   ' the folder stays: Mono's file dialog remembers it, and a removed one hangs the next dialog
+    End Sub
+
+    <Fact>
+    Public Sub Update_page_opens_and_hands_its_address_to_Explorer()
+        Dim Log = IO.Path.Combine(Db.Root, "out", "explorer.log"), Url = "http://127.0.0.1:1/update?v=" & Guid.NewGuid.ToString("N")
+        Using F As New Frm_Update(Url)
+            F.Show()
+            For I = 1 To 100
+                If IO.File.Exists(Log) AndAlso IO.File.ReadAllLines(Log).Contains(Url) Then Exit For
+                Threading.Thread.Sleep(50)
+            Next
+            Assert.Contains(Url, IO.File.ReadAllLines(Log))
+        End Using
     End Sub
 
     <Fact>
@@ -176,22 +200,24 @@ Public Class MiscTests
     End Sub
 
     <Fact>
-    Public Sub INI_read_and_write_take_their_error_path_without_kernel32()
-        Dim Ini = IO.Path.GetTempFileName(), V As String = "x"
-        IO.File.WriteAllText(Ini, "[Lock]" & vbCrLf & "Key=1" & vbCrLf)
+    Public Sub INI_write_then_read_round_trips_keys_in_two_sections_and_a_missing_key_gives_the_default()
+        ' Named as the code names it ("...\Setting.ini", which MONO_IOMAP maps); Write_INI_File writes beside the program unless the file exists.
+        Dim Dir = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N"))).FullName
+        Dim Ini = Dir & "\Setting.ini", V As String = ""
+        IO.File.WriteAllText(IO.Path.Combine(Dir, "Setting.ini"), "")
         Using M As New Modals
-            Assert.False(Read_INI_File(Noe_Part_INI.Lock, Noe_Key_INI.Key, V, Ini))
-            Assert.Equal("", V)
-            Assert.False(Write_INI_File(Noe_Part_INI.Lock, Noe_Key_INI.Key, "2", Ini))
-            Assert.All(M.Seen, Sub(S) Assert.Contains("kernel32", S))
-            Assert.Equal(2, M.Seen.Count)
-            M.Seen.Clear()
-            Lock.CreateINI()
-            Assert.False(IO.File.Exists(Lock.Ini_Path))
-            Assert.Equal(21, M.Seen.Where(Function(S) S.Contains("kernel32")).Count)
-            Assert.Contains("سريال هارد", M.Seen.Single(Function(S) Not S.Contains("kernel32")))   ' WMI: not implemented
+            Assert.True(Write_INI_File(Noe_Part_INI.DataBase, Noe_Key_INI.Server, "127.0.0.1", Ini))
+            Assert.True(Write_INI_File(Noe_Part_INI.Info, Noe_Key_INI.Name_Noe, "Galvan", Ini))
+            Assert.True(Write_INI_File(Noe_Part_INI.DataBase, Noe_Key_INI.Server, "127.0.0.1,1433", Ini))
+            Assert.True(Read_INI_File(Noe_Part_INI.DataBase, Noe_Key_INI.Server, V, Ini))
+            Assert.Equal("127.0.0.1,1433", V)
+            Assert.True(Read_INI_File(Noe_Part_INI.Info, Noe_Key_INI.Name_Noe, V, Ini))
+            Assert.Equal("Galvan", V)
+            Assert.True(Read_INI_File(Noe_Part_INI.Info, Noe_Key_INI.Server, V, Ini, "none"))
+            Assert.Equal("none", V)
+            Assert.Empty(M.Seen)
         End Using
-        IO.File.Delete(Ini)
+        IO.Directory.Delete(Dir, True)
     End Sub
 
     <Fact>
@@ -202,7 +228,7 @@ Public Class MiscTests
             Assert.False(C_L_3(Ini & ".none", Noe_HashMethod.MD5))
             Assert.Empty(M.Seen)
             Assert.False(C_L_3(Ini, Noe_HashMethod.MD5))
-            Assert.Equal("قفل نرم افزار S |بروز خطای داخلی در اجرای برنامه", M.Seen.Last)
+            Assert.Equal("قفل نرم افزار S |بروز خطای داخلی در اجرای برنامه", M.Seen.Single)   ' the serial read from the file is refused
             Assert.False(Lock.ExistProgram(Noe_Program.MSA, False))
         End Using
         IO.File.Delete(Ini)
