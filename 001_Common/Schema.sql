@@ -250,11 +250,12 @@ GO
 -- reads it (Noe_TreeTag): file and ext name the DLL beside the program, class the form in it, form
 -- 1 a Form or 2 a KryptonForm (Noe_Form), index the key of the user's rights (T_USERS f1),
 -- parent the program (Noe_Program, 100 = None), id the row (its p1 holds the form's arguments).
-INSERT INTO T_MENUS (noe, id, id_parent, code, name, tag, filename, classname, ext, sort) VALUES (0, '1', '0', '', N'سیستم', '||||1|100|1', '', '', '', 1)
+-- Names are written as the program stores text (CLS_Main.OKSTR): Arabic ي and ك, not Persian ی and ک.
+INSERT INTO T_MENUS (noe, id, id_parent, code, name, tag, filename, classname, ext, sort) VALUES (0, '1', '0', '', N'سيستم', '||||1|100|1', '', '', '', 1)
 INSERT INTO T_MENUS (noe, id, id_parent, code, name, tag, filename, classname, ext, sort) VALUES (0, '2', '0', '', N'ابزار', '||||2|100|2', '', '', '', 2)
-INSERT INTO T_MENUS (noe, id, id_parent, code, name, tag, filename, classname, ext, sort) VALUES (0, '11', '1', '', N'تغییر رمز عبور', 'Common|dll|Frm_Change_Password|2|11|100|11', 'Common', 'Frm_Change_Password', 'dll', 1)
-INSERT INTO T_MENUS (noe, id, id_parent, code, name, tag, filename, classname, ext, sort) VALUES (0, '12', '1', '', N'تغییر تاریخ کاری', 'Common|dll|Frm_Change_Date|1|12|100|12', 'Common', 'Frm_Change_Date', 'dll', 2)
+INSERT INTO T_MENUS (noe, id, id_parent, code, name, tag, filename, classname, ext, sort) VALUES (0, '11', '1', '', N'تغيير رمز عبور', 'Common|dll|Frm_Change_Password|2|11|100|11', 'Common', 'Frm_Change_Password', 'dll', 1)
+INSERT INTO T_MENUS (noe, id, id_parent, code, name, tag, filename, classname, ext, sort) VALUES (0, '12', '1', '', N'تغيير تاريخ كاري', 'Common|dll|Frm_Change_Date|1|12|100|12', 'Common', 'Frm_Change_Date', 'dll', 2)
 INSERT INTO T_MENUS (noe, id, id_parent, code, name, tag, filename, classname, ext, sort) VALUES (0, '13', '1', '', N'قفل صفحه', 'Common|dll|Frm_Lock|1|13|100|13', 'Common', 'Frm_Lock', 'dll', 3)
-INSERT INTO T_MENUS (noe, id, id_parent, code, name, tag, filename, classname, ext, sort) VALUES (0, '21', '2', '', N'پشتیبان گیری از اطلاعات', 'Common|dll|Frm_Backup_DataBase|2|21|100|21', 'Common', 'Frm_Backup_DataBase', 'dll', 1)
-INSERT INTO T_MENUS (noe, id, id_parent, code, name, tag, filename, classname, ext, sort) VALUES (0, '22', '2', '', N'بازیابی اطلاعات', 'Common|dll|Frm_Restore_Database|2|22|100|22', 'Common', 'Frm_Restore_Database', 'dll', 2)
+INSERT INTO T_MENUS (noe, id, id_parent, code, name, tag, filename, classname, ext, sort) VALUES (0, '21', '2', '', N'پشتيبان گيري از اطلاعات', 'Common|dll|Frm_Backup_DataBase|2|21|100|21', 'Common', 'Frm_Backup_DataBase', 'dll', 1)
+INSERT INTO T_MENUS (noe, id, id_parent, code, name, tag, filename, classname, ext, sort) VALUES (0, '22', '2', '', N'بازيابي اطلاعات', 'Common|dll|Frm_Restore_Database|2|22|100|22', 'Common', 'Frm_Restore_Database', 'dll', 2)
 INSERT INTO T_MENUS (noe, id, id_parent, code, name, tag, filename, classname, ext, sort) VALUES (0, '23', '2', '', N'اخبار (RSS)', 'Common|dll|Frm_RSS|2|23|100|23', 'Common', 'Frm_RSS', 'dll', 3)

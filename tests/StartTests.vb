@@ -37,11 +37,36 @@ Public Class StartTests
                 Assert.Equal({R("name"), R("id_parent")}, {N.Text, N.Parent.Name})
                 Assert.NotEqual(Color.Silver, N.ForeColor)
             Next
-            Assert.Equal({"سیستم", "ابزار"}, F.Menu.Items.Cast(Of ToolStripItem).Select(Function(I) I.Text))
+            ' The names as the program stores text (CLS_Main.OKSTR): Arabic ي and ك.
+            Assert.Equal({"سيستم", "ابزار"}, F.Menu.Items.Cast(Of ToolStripItem).Select(Function(I) I.Text))
             Assert.Equal(3, CType(F.Menu.Items(1), ToolStripMenuItem).DropDownItems.Count)
             Assert.Equal(8, F.Grid.Dgv.Rows.Count)
             Application.DoEvents()
             Assert.True(F.Desk.Visible)
+        Finally
+            Close(F)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Persian_words_typed_into_find_and_the_grids_search_boxes_find_the_menu_rows()
+        Assert.True(Start.Program.Connect(Db.Server, $"S_{Process.GetCurrentProcess().Id}_{Now.Ticks}", Db.User, Db.Password))
+        Dim F = Start.Program.Run(Sub(L) LogIn(L, "1", "1"), False)
+        Try
+            ' Ctrl+F finds in the tree; the words are typed with Persian ی and ک.
+            GetType(Form).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {New KeyEventArgs(Keys.Control Or Keys.F)})
+            Dim Find = F.OwnedForms.OfType(Of Frm_Find).Single()
+            Find.Controls.Find("txtSearchTerm", True)(0).Text = "تغییر"
+            CType(Find.Controls.Find("btnFind", True)(0), Button).PerformClick()
+            Assert.Equal({"11", "12"}, {"1", "2", "11", "12", "13", "21", "22", "23"}.Where(Function(K) F.Tree.Nodes.Find(K, True)(0).BackColor = Color.Pink))
+            ' The grid's search box on the name column, then the search box over that column.
+            Dim Ids = Function() F.Grid.Dgv.Rows.Cast(Of DataGridViewRow).Select(Function(R) CStr(R.Cells(0).Value))
+            CType(F.Grid.Controls.Find("cmb_Search", True)(0), ComboBox).SelectedIndex = 2
+            F.Grid.t_search.Text = "کاری"
+            Assert.Equal({"12"}, Ids())
+            F.Grid.t_search.Text = ""
+            F.Grid.Controls.Find("_txtname", True)(0).Text = "پشتیبان گیری"
+            Assert.Equal({"21"}, Ids())
         Finally
             Close(F)
         End Try
