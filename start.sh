@@ -17,6 +17,7 @@ if grep -q '<add key="WebService" value="[^"]' out/bin/Start.exe.config; then
   stubs/WebService/run.sh start
 fi
 set +e
-MONO_IOMAP=all mono out/bin/Start.exe "$@"
+# Under the Persian ANSI code page (1256) the code was written for; .ci/run generates the locale.
+MONO_IOMAP=all LANG=fa_IR.CP1256 LC_ALL=fa_IR.CP1256 mono out/bin/Start.exe "$@"
 rc=$?
 exit $rc

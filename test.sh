@@ -24,7 +24,8 @@ trap 'stubs/WebService/run.sh stop; stubs/SqlServer/run.sh stop' EXIT
 rm -rf ~/.mono/mwf_config; mkdir -p ~/.mono/mwf_config
 trap 'stubs/SqlServer/run.sh stop; stubs/WebService/run.sh stop; rmdir ~/.mono/mwf_config' EXIT
 set +e
-xvfb-run -a mono "$RUNNER" out/tests/Tests.dll -noshadow -parallel none "$@" | tee out/tests.log
+# The tests run under the Persian ANSI code page (1256) the code was written for (.ci/run generates the locale).
+xvfb-run -a env LANG=fa_IR.CP1256 LC_ALL=fa_IR.CP1256 mono "$RUNNER" out/tests/Tests.dll -noshadow -parallel none "$@" | tee out/tests.log
 rc=${PIPESTATUS[0]}
 # The plain closing line: N passed, N failed.
 tail -5 out/tests.log | sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/echo "tests: $((\1-\3-\4-\2)) passed, $((\3+\2)) failed, \4 skipped"/p' | sh

@@ -284,7 +284,7 @@ Public Class GridTests
                       Click(f, "c_run")
                   End Sub, Sub() Click(g, "m2_format_cells"))
         Assert.Equal("N2", g.Dgv(2, 0).Tag)
-        Assert.Equal("10.00", g.Dgv(2, 0).FormattedValue)
+        Assert.Equal(10.ToString("N2"), g.Dgv(2, 0).FormattedValue)
         g.Dgv.CurrentCell = g.Dgv(1, 0)
         Click(g, "m2_copy")
         g.Dgv.CurrentCell = g.Dgv(1, 2)
@@ -301,14 +301,19 @@ Public Class GridTests
         Own(Of CheckBox)(x, "ch_open").Checked = False
         Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "grid_export_" & Process.GetCurrentProcess().Id)
         IO.Directory.CreateDirectory(dir)
-        Dim lines = {"1,alef,10", "2,beh,35", "3,alef2,20"}
+        g.Dgv(1, 1).Value = "سلام"
+        Dim lines = {"1,alef,10", "2,سلام,35", "3,alef2,20"}
+        ' DOS text in code page 1256 (the locale test.sh runs under), laid out as shown right to left: ",35",
+        ' سلام by Win2Dos's table from its last letter (م Main 235, ا Midle 145, ل Midle 234, س First 189), "2,".
+        Dim nl = Text.Encoding.ASCII.GetBytes(Environment.NewLine)
+        Dim dos = Text.Encoding.ASCII.GetBytes(lines(0)).Concat(nl).Concat(New Byte() {44, 51, 53, 235, 145, 234, 189, 50, 44}).Concat(nl).Concat(Text.Encoding.ASCII.GetBytes(lines(2))).Concat(nl)
         For Each kind In {2, 3, 0}
             Own(Of ComboBox)(x, "cmb_noe").SelectedIndex = kind
             Dim file = IO.Path.Combine(dir, "e" & kind & If(kind = 0, ".xls", ".txt"))
             Assert.Equal({"DialogForm"}, Answering(Sub(f) SaveAs(f, file), Sub() Click(x, "c_ok")))
             Select Case kind
                 Case 2 : Assert.Equal(lines, IO.File.ReadAllLines(file, Text.Encoding.Unicode))
-                Case 3 : Assert.Equal(lines.Select(Function(l) CLS_Win2Dos.Win2Dos(l)), IO.File.ReadAllLines(file, Text.Encoding.Default))
+                Case 3 : Assert.Equal(dos, IO.File.ReadAllBytes(file))
                 Case 0 : Assert.Contains("alef2", IO.File.ReadAllText(file))
             End Select
         Next

@@ -13,7 +13,8 @@ start)
     dotnet build -nologo -v:q -clp:ErrorsOnly stubs/WebService/WebService.vbproj >&2
   fi
   mkdir -p $OUT; rm -f $OUT/webservice.log
-  nohup mono $EXE --settings "$INI" > $OUT/webservice.log 2>&1 &
+  # Under the program's locale: the unwrapping keys use Chr/Asc, which follow the ANSI code page as the client's do.
+  nohup env LANG=fa_IR.CP1256 LC_ALL=fa_IR.CP1256 mono $EXE --settings "$INI" > $OUT/webservice.log 2>&1 &
   echo $! > $OUT/webservice.pid
   for i in $(seq 1 100); do
     if grep -q '^WEBSERVICE READY' $OUT/webservice.log 2>/dev/null; then sed -n 's/^WEBSERVICE READY /Web service stand-in on /p' $OUT/webservice.log; exit 0; fi
