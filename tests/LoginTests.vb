@@ -118,20 +118,41 @@ Public Class LoginTests
     End Sub
 
     <Fact>
-    Public Sub Change_date_refuses_invalid_date_and_pads_a_good_one()
-        CLS_Main.REC_USER.Date_App = "04/05/12"
-        Dim f As New Frm_Change_Date()
-        f.Show()
-        Dim t = CType(C(f, "MaskedTextBox1"), MaskedTextBox)
-        Assert.Equal("04/05/12", t.Text)
-        t.Text = "04/13/05"
-        Click(f, "c_run")
-        Assert.False(f.IsDisposed)
-        Assert.Equal("04/05/12", CLS_Main.REC_USER.Date_App)
-        t.Text = "04/ 6/ 9"
-        Click(f, "c_run")
-        Assert.Equal("04/06/09", CLS_Main.REC_USER.Date_App)
-        Assert.True(f.IsDisposed)
+    Public Sub Change_date_from_the_menu_keeps_the_logins_format_refuses_an_invalid_date_and_pads_a_good_one()
+        Assert.True(Start.Program.Connect(Db.Server, $"S_{Process.GetCurrentProcess().Id}_{Now.Ticks}", Db.User, Db.Password))
+        Dim main = Start.Program.Run(Sub(l) StartTests.LogIn(l, "1", "1"), False)
+        Dim today = CLS_Main.REC_USER.Date_App
+        Dim open = Function()
+                       CType(main.Menu.Items("1"), ToolStripMenuItem).DropDownItems("12").PerformClick()
+                       Return main.OwnedForms.OfType(Of Frm_Change_Date).Last()
+                   End Function
+        Try
+            Using m As New RecordsTests.Modals
+                ' OK without a change keeps the date the login set (yyyy/mm/dd).
+                Dim f = open()
+                Assert.Equal(today, C(f, "MaskedTextBox1").Text)
+                Click(f, "c_run")
+                Assert.True(f.IsDisposed)
+                Assert.Equal(today, CLS_Main.REC_USER.Date_App)
+                ' An invalid month: the form's message when the box is left, and OK keeps the form and the date.
+                f = open()
+                Dim t = C(f, "MaskedTextBox1")
+                t.Text = "1405/13/01"
+                t.Focus()
+                C(f, "c_run").Focus()
+                Click(f, "c_run")
+                Assert.Equal({"تاريخ وارد شده معتبر نميباشد"}, m.Seen)
+                Assert.False(f.IsDisposed)
+                Assert.Equal(today, CLS_Main.REC_USER.Date_App)
+                ' A good date, padded.
+                t.Text = "1405/ 1/ 2"
+                Click(f, "c_run")
+                Assert.True(f.IsDisposed)
+                Assert.Equal("1405/01/02", CLS_Main.REC_USER.Date_App)
+            End Using
+        Finally
+            StartTests.Close(main)
+        End Try
     End Sub
 
     <Fact>

@@ -30,7 +30,7 @@ Partial Class Frm_Change_Date
         '
         Me.MaskedTextBox1.InsertKeyMode = System.Windows.Forms.InsertKeyMode.Overwrite
         Me.MaskedTextBox1.Location = New System.Drawing.Point(88, 12)
-        Me.MaskedTextBox1.Mask = "99/99/99"
+        Me.MaskedTextBox1.Mask = "9999/99/99"
         Me.MaskedTextBox1.Name = "MaskedTextBox1"
         Me.MaskedTextBox1.Size = New System.Drawing.Size(76, 23)
         Me.MaskedTextBox1.TabIndex = 0

@@ -13,9 +13,9 @@ Public Class Frm_Change_Date
     Private Sub c_run_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles c_run.Click
         ' And evaluates both checks every time. A failing date leaves the dialog open with no
         ' message here.
-        If is_date(MaskedTextBox1.Text, True) And Not IS_FREE_DATE(MaskedTextBox1.Text) Then
-            ' Date_App gets the box text after SET_OK_DATE has run on it.
-            SET_OK_DATE(MaskedTextBox1)
+        If is_date(Mid(MaskedTextBox1.Text, 3), True) And Not IS_FREE_DATE(Mid(MaskedTextBox1.Text, 3)) Then
+            ' Date_App gets the box text (yyyy/mm/dd, as the login sets it) after SET_OK_DATE has run on its yy/mm/dd part.
+            MaskedTextBox1.Text = Mid(MaskedTextBox1.Text, 1, 2) & SET_OK_DATE(Mid(MaskedTextBox1.Text, 3))
             REC_USER.Date_App = MaskedTextBox1.Text
             Me.Close()
         End If
@@ -44,11 +44,11 @@ Public Class Frm_Change_Date
     End Sub
 
     Private Sub MaskedTextBox1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MaskedTextBox1.Leave
-        If Not is_date(MaskedTextBox1.Text, True) Then
+        If Not is_date(Mid(MaskedTextBox1.Text, 3), True) Then
             MsgBox("تاريخ وارد شده معتبر نميباشد", MsgBoxStyle.Exclamation, "")
             MaskedTextBox1.Focus()
         Else
-            SET_OK_DATE(MaskedTextBox1)
+            MaskedTextBox1.Text = Mid(MaskedTextBox1.Text, 1, 2) & SET_OK_DATE(Mid(MaskedTextBox1.Text, 3))
         End If
     End Sub
 End Class
