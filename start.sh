@@ -21,6 +21,7 @@ fi
 # Windows Explorer's stand-in (stubs/Explorer), which Frm_Update runs.
 export PATH="$PWD/stubs/Explorer:$PATH"
 set +e
-MONO_IOMAP=all mono out/bin/Start.exe "$@"
+# Under the Persian ANSI code page (1256) the code was written for; .ci/run generates the locale.
+MONO_IOMAP=all LANG=fa_IR.CP1256 LC_ALL=fa_IR.CP1256 mono out/bin/Start.exe "$@"
 rc=$?
 exit $rc
