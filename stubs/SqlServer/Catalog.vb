@@ -2,9 +2,9 @@
 ' computed from SQLite's own catalog, its built-in functions, and the system procedures the code calls.
 
 Partial Public Class Session
-    Private Const CatalogVersion As Integer = 6
+    Private Const CatalogVersion As Integer = 7
     Private Shared ReadOnly CatalogViews As String() = {"sysobjects", "syscolumns", "sys_objects", "sys_tables", "sys_views", "sys_procedures",
-        "sys_columns", "sys_schemas", "INFORMATION_SCHEMA_TABLES", "INFORMATION_SCHEMA_COLUMNS", "INFORMATION_SCHEMA_ROUTINES", "INFORMATION_SCHEMA_VIEWS",
+        "sys_columns", "sys_schemas", "sys_services", "sys_database_principals", "INFORMATION_SCHEMA_TABLES", "INFORMATION_SCHEMA_COLUMNS", "INFORMATION_SCHEMA_ROUTINES", "INFORMATION_SCHEMA_VIEWS",
         "INFORMATION_SCHEMA_TABLE_CONSTRAINTS", "INFORMATION_SCHEMA_CHECK_CONSTRAINTS"}
 
     ''' <summary>Creates the catalog table and views in a database file (again when their version changed).</summary>
@@ -15,6 +15,7 @@ Partial Public Class Session
             Dim user = "m.name NOT LIKE 'sqlite!_%' ESCAPE '!' AND m.name NOT LIKE '!_!_%' ESCAPE '!' AND m.name NOT IN (" & String.Join(",", CatalogViews.Select(Function(v) "'" & v & "'")) & ")"
             Dim sb As New StringBuilder("BEGIN;")
             sb.Append("CREATE TABLE IF NOT EXISTS __objs (name nvarchar(128) PRIMARY KEY COLLATE NOCASE, xtype nvarchar(2), tbl nvarchar(128) COLLATE NOCASE, cols nvarchar(-1), src nvarchar(-1), crdate datetime);")
+            sb.Append("CREATE TABLE IF NOT EXISTS __services (name nvarchar(128) PRIMARY KEY COLLATE NOCASE, queue nvarchar(128) COLLATE NOCASE);")
             For Each v In CatalogViews
                 sb.Append("DROP VIEW IF EXISTS """ & v & """;")
             Next
@@ -37,7 +38,7 @@ Partial Public Class Session
                 "CASE WHEN p.type = 'INTEGER' THEN coalesce((SELECT o.cols FROM __objs o WHERE o.name = m.name AND o.xtype = 'U'), 'int') || ' identity' ELSE p.type END AS decl " &
                 "FROM sqlite_master m JOIN pragma_table_info(m.name) p WHERE m.type IN ('table','view') AND " & user & ");")
             Dim typeDesc = "CASE xtype WHEN 'U' THEN 'USER_TABLE' WHEN 'V' THEN 'VIEW' WHEN 'P' THEN 'SQL_STORED_PROCEDURE' WHEN 'PK' THEN 'PRIMARY_KEY_CONSTRAINT' WHEN 'UQ' THEN 'UNIQUE_CONSTRAINT' " &
-                "WHEN 'F' THEN 'FOREIGN_KEY_CONSTRAINT' WHEN 'D' THEN 'DEFAULT_CONSTRAINT' WHEN 'C' THEN 'CHECK_CONSTRAINT' ELSE 'SYSTEM_TABLE' END"
+                "WHEN 'F' THEN 'FOREIGN_KEY_CONSTRAINT' WHEN 'D' THEN 'DEFAULT_CONSTRAINT' WHEN 'C' THEN 'CHECK_CONSTRAINT' WHEN 'SQ' THEN 'SERVICE_QUEUE' ELSE 'SYSTEM_TABLE' END"
             Dim so = "SELECT name, id AS object_id, NULL AS principal_id, 1 AS schema_id, parent_obj AS parent_object_id, xtype AS type, " & typeDesc & " AS type_desc, " &
                 "crdate AS create_date, crdate AS modify_date, CASE xtype WHEN 'S' THEN 1 ELSE 0 END AS is_ms_shipped, 0 AS is_published, 0 AS is_schema_published FROM sysobjects"
             sb.Append("CREATE VIEW sys_objects AS " & so & ";")
@@ -47,6 +48,9 @@ Partial Public Class Session
             sb.Append("CREATE VIEW sys_columns AS SELECT id AS object_id, name, colid AS column_id, xtype AS system_type_id, xtype AS user_type_id, length AS max_length, " &
                 "prec AS precision, scale, isnullable AS is_nullable, CASE WHEN status >= 128 THEN 1 ELSE 0 END AS is_identity, 0 AS is_computed FROM syscolumns;")
             sb.Append("CREATE VIEW sys_schemas AS SELECT 'dbo' AS name, 1 AS schema_id, 1 AS principal_id;")
+            sb.Append("CREATE VIEW sys_services AS SELECT name, t_objid(name) AS service_id, 1 AS principal_id, t_objid(queue) AS service_queue_id FROM __services;")
+            sb.Append("CREATE VIEW sys_database_principals AS SELECT 'public' AS name, 0 AS principal_id, 'R' AS type, 'DATABASE_ROLE' AS type_desc " &
+                "UNION ALL SELECT 'dbo', 1, 'S', 'SQL_USER';")
             sb.Append("CREATE VIEW INFORMATION_SCHEMA_TABLES AS SELECT t_db_name() AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, name AS TABLE_NAME, " &
                 "CASE xtype WHEN 'U' THEN 'BASE TABLE' ELSE 'VIEW' END AS TABLE_TYPE FROM sysobjects WHERE xtype IN ('U','V');")
             sb.Append("CREATE VIEW INFORMATION_SCHEMA_COLUMNS AS SELECT t_db_name() AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, tbl AS TABLE_NAME, name AS COLUMN_NAME, " &
@@ -84,7 +88,7 @@ Partial Public Class Session
                 id += 1
                 Dim f = DbFile(n), cr = File.GetCreationTime(f).ToString(SqlType.DateFmt, SqlType.Inv)
                 cmd.CommandText = "INSERT INTO temp.sysdatabases VALUES ($n, $id, x'01', 0, 16, 0, $cr, '1900-01-01 00:00:00.000', 0, 100, $f, 661);" &
-                    "INSERT INTO temp.sys_databases VALUES ($n, $id, NULL, x'01', $cr, 100, 'SQL_Latin1_General_CP1_CI_AS', 0, 'ONLINE', $f, 0)" ' no Service Broker here
+                    "INSERT INTO temp.sys_databases VALUES ($n, $id, NULL, x'01', $cr, 100, 'SQL_Latin1_General_CP1_CI_AS', 0, 'ONLINE', $f, 1)" ' Service Broker: Broker.vb
                 cmd.Parameters.Clear()
                 cmd.Parameters.AddWithValue("$n", n) : cmd.Parameters.AddWithValue("$id", id)
                 cmd.Parameters.AddWithValue("$cr", cr) : cmd.Parameters.AddWithValue("$f", f)

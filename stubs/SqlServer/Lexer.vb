@@ -163,7 +163,7 @@ Public Module Lexer
         Dim t = toks(i)
         If t.IsOp(";") OrElse t.Is_("GO") Then i += 1 : Return Nothing
         Dim s As New Stmt With {.Kind = "SIMPLE", .Line = LineOf(src, t.Pos)}
-        If t.Is_("BEGIN") AndAlso Not (i + 1 < toks.Count AndAlso toks(i + 1).Is_("TRAN", "TRANSACTION", "TRY", "CATCH", "DISTRIBUTED")) Then
+        If t.Is_("BEGIN") AndAlso Not (i + 1 < toks.Count AndAlso toks(i + 1).Is_("TRAN", "TRANSACTION", "TRY", "CATCH", "DISTRIBUTED", "DIALOG", "CONVERSATION")) Then
             s.Kind = "BLOCK" : i += 1
             While i < toks.Count AndAlso Not toks(i).Is_("END")
                 Dim c = ParseStmt(toks, i, src)
@@ -188,7 +188,7 @@ Public Module Lexer
             s.Src = src.Substring(t.Pos, toks(i - 1).EndPos - t.Pos)
             Return s
         End If
-        If t.Is_("ELSE", "END") Then Throw New SqlErr(156, "Incorrect syntax near the keyword '" & t.Text & "'.", 15)
+        If t.Is_("ELSE") OrElse (t.Is_("END") AndAlso Not (i + 1 < toks.Count AndAlso toks(i + 1).Is_("CONVERSATION"))) Then Throw New SqlErr(156, "Incorrect syntax near the keyword '" & t.Text & "'.", 15)
         ' CREATE/ALTER PROCEDURE, VIEW, FUNCTION, TRIGGER take the rest of the batch (up to GO)
         Dim j = i + 1
         If t.Is_("CREATE", "ALTER") Then

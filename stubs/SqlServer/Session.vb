@@ -62,6 +62,7 @@ Partial Public Class Session
         Dim cn As New SqliteConnection("Data Source=" & file & ";Pooling=False")
         cn.Open()
         RegisterFunctions(cn, s)
+        Watch(cn, s)
         EnsureCatalog(cn)
         Return cn
     End Function
@@ -331,6 +332,7 @@ Partial Public Class Session
 
     Private Sub Simple(s As Stmt)
         Dim t = s.Toks
+        If Broker(s) Then Return
         Select Case s.First
             Case "SELECT" : DoSelect(s)
             Case "INSERT", "UPDATE", "DELETE" : DoDml(s)

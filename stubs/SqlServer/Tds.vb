@@ -112,6 +112,10 @@ Public Class TdsWriter
             B(&H6F) : B(8)
         ElseIf t.IsBinary Then
             B(&HA5) : U16(If(IsMax(t), &HFFFF, t.Len))
+        ElseIf t.Name = "uniqueidentifier" Then
+            B(&H24) : B(16)
+        ElseIf t.Name = "xml" Then
+            B(&HF1) : B(0)
         Else
             B(&HE7) : U16(If(IsMax(t) OrElse t.Len <= 0, &HFFFF, t.Len * 2)) : Bytes(Collation)
         End If
@@ -152,6 +156,11 @@ Public Class TdsWriter
             If IsMax(t) Then Plp(data) : Return
             If data Is Nothing Then U16(&HFFFF) : Return
             U16(data.Length) : Bytes(data)
+        ElseIf t.Name = "uniqueidentifier" Then
+            If isNull Then B(0) : Return
+            B(16) : Bytes(Guid.Parse(SqlType.AsText(v)).ToByteArray())
+        ElseIf t.Name = "xml" Then
+            Plp(If(isNull, Nothing, Encoding.Unicode.GetBytes(SqlType.AsText(v))))
         Else
             Dim data As Byte() = If(isNull, Nothing, Encoding.Unicode.GetBytes(SqlType.AsText(v)))
             If IsMax(t) OrElse t.Len <= 0 Then Plp(data) : Return
@@ -409,6 +418,7 @@ Public Class TdsConn
                 If msg Is Nothing Then Exit Do
                 SyncLock Program.Lock
                     If (status And &H18) <> 0 Then Sess.Reset()
+                    If type = 1 OrElse type = 3 Then Sess.TakeNotification(msg) ' a query-notification request (Broker.vb)
                     Select Case type
                         Case 1
                             Dim r As New TdsReader(msg) : r.SkipHeaders()
@@ -419,6 +429,7 @@ Public Class TdsConn
                         Case 14 : W.Done(&HFD, 0, 0, 0)
                         Case Else : W.Message(True, 4002, 1, 16, "The incoming tabular data stream (TDS) protocol stream is incorrect.", "", 0) : W.Done(&HFD, 2, 0, 0)
                     End Select
+                    Sess.Subscribe()
                 End SyncLock
                 W.Flush(S)
             Loop
