@@ -218,10 +218,25 @@ Public Class BackupTests
     End Sub
 
     <Fact>
-    Public Sub Watching_a_query_needs_Service_Broker_which_the_stand_in_has_not()
+    Public Sub Watching_a_query_reports_an_insert_into_its_table_once_until_stopped()
         Db.Connect()
-        Dim ex = Assert.ThrowsAny(Of Exception)(Function() New CLS_Main.MonitorDataBase)
-        Assert.Contains("Service Broker", ex.Message)
+        CLS_Main.Run_Sql("create procedure SP_WATCH as select id, name1 from dbo.T_CODING", True, True)
+        Dim seen As New List(Of SqlClient.SqlNotificationEventArgs)
+        Dim insert = Sub(code As String)
+                         CLS_Main.Run_Sql("insert into T_CODING (code, noe, name1) values ('" & code & "', 1, N'w')", True, False)
+                         Threading.Thread.Sleep(1000)
+                     End Sub
+        Dim m As New CLS_Main.MonitorDataBase
+        AddHandler m.ChangeData, Sub(sender, e) seen.Add(e)
+        m.StartService("SP_WATCH")
+        insert("1")
+        insert("2")
+        Assert.Equal({"Change Data Insert"}, seen.Select(Function(e) e.Type.ToString & " " & e.Source.ToString & " " & e.Info.ToString))
+        ' Watched again, then stopped: the next insert is not reported.
+        m.StartService("SP_WATCH")
+        m.StopService()
+        insert("3")
+        Assert.Single(seen)
     End Sub
 
 End Class
