@@ -1,5 +1,5 @@
 #!/bin/bash
-# Starts the program: the SQL Server stand-in (stubs/SqlServer/run.sh start; the web-service
+# Starts the program: the SQL Server stand-in on 1433 (stubs/SqlServer/run.sh start, local.ini; the web-service
 # stand-in too when Start.exe.config sets WebService), then out/bin/Start.exe under Mono (settings:
 # out/bin/Start.exe.config, from start/App.config).  Builds first when Start.exe is missing.  With
 # no display (as here): xvfb-run -a ./start.sh.  Exit code: the program's.
@@ -11,7 +11,7 @@ running() { [ -f out/$1.pid ] && kill -0 "$(cat out/$1.pid)" 2>/dev/null; }
 STOP=""
 trap 'eval "$STOP"' EXIT
 running sqlserver || STOP="stubs/SqlServer/run.sh stop"
-stubs/SqlServer/run.sh start
+stubs/SqlServer/run.sh start stubs/SqlServer/local.ini
 if grep -q '<add key="WebService" value="[^"]' out/bin/Start.exe.config; then
   running webservice || STOP="stubs/WebService/run.sh stop; $STOP"
   stubs/WebService/run.sh start

@@ -3,8 +3,8 @@ Imports Common
 ''' <summary>
 ''' The main window: the menu strip and the menu tree CLS_Main.Menu loads from T_MENUS (their items
 ''' open Common's forms through AccessMenu.FGetMenu), a MyDataGrid showing the menu table through
-''' the grid's own data call, and the user's desk Frm_MizKar beside it. Tree nodes are dragged onto
-''' the desk; Ctrl+F finds in the tree (Frm_Find).
+''' the grid's own data call (CLS_Main's in web-service mode), and the user's desk Frm_MizKar
+''' beside it. Tree nodes are dragged onto the desk; Ctrl+F finds in the tree (Frm_Find).
 ''' </summary>
 Public Class Frm_Main
     Inherits Form
@@ -15,6 +15,8 @@ Public Class Frm_Main
     Public ReadOnly Desk As New Frm_MizKar
 
     Public Sub New()
+        ' Grid settings and prints (GALVANIX's Frm_Print) are kept under the grid's form name.
+        Name = "Frm_Main"
         Text = CLS_Main.REC_USER.User_Name_App & " - " & CLS_Main.REC_USER.Date_App
         RightToLeft = RightToLeft.Yes
         Size = New Size(900, 600)
@@ -26,7 +28,9 @@ Public Class Frm_Main
         CLS_Main.Menu.Load_Menu2Tree(Me, Tree, Menu, "منو", True, CLS_Main.REC_USER.UserNamayeshMenu)
         CLS_Main.Menu.Add_Event_Click_Menu(Menu)
         If Tree.Nodes.Count > 0 Then Tree.Nodes(0).Expand()
-        Grid.U_SetDataSource(Grid.Get_DataTable("select id, id_parent, name, tag, p1 from T_MENUS where noe = 0 order by id_parent, sort", False, CLS_Main.SQL_CONNECTION))
+        Dim Sql = "select id, id_parent, name, tag, p1 from T_MENUS where noe = 0 order by id_parent, sort"
+        ' In web-service mode there is no SQL connection: the rows come through the service.
+        Grid.U_SetDataSource(If(CLS_Main.__WebService_Enable, CLS_Main.Get_DataTable(Sql), Grid.Get_DataTable(Sql, False, CLS_Main.SQL_CONNECTION)))
     End Sub
 
     Private Sub Tree_NodeMouseDoubleClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles Tree.NodeMouseDoubleClick
