@@ -27,7 +27,7 @@ Public Class GridTests
     End Function
 
     ''' <summary>Runs pBody; each modal form opening meanwhile goes to pAnswer (posted, so it may open others), which closes it. Returns their type names.</summary>
-    Private Shared Function Answering(pAnswer As System.Action(Of Form), pBody As System.Action) As List(Of String)
+    Friend Shared Function Answering(pAnswer As System.Action(Of Form), pBody As System.Action) As List(Of String)
         Dim seen As New List(Of String), done As New HashSet(Of Form), err As Exception = Nothing
         Dim run = Sub(f As Form)
                       Try

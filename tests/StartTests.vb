@@ -1,7 +1,8 @@
 Imports Common
 
 ' The program's start (start/): a new database made from Schema.sql and given its first user, then
-' the routine behind the licence check: the login, the main window with the menu rows.
+' the routine behind the licence check: a queued restore, the login, the main window with the menu
+' rows, and jobs from its menu and grid.
 Public Class StartTests
 
     ''' <summary>Fills the login Frm_GetRamz (code, password, its sum question) and presses OK.</summary>
@@ -11,6 +12,20 @@ Public Class StartTests
         L.t_ramz.Text = pPassword
         L.t_ans.Text = GetType(Frm_GetRamz).GetField("mAnsCap", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(L).ToString()
         L.c_ok.PerformClick()
+        ' A refused login is left, so that Run returns Nothing.
+        If L.DialogResult <> DialogResult.OK Then L.Close()
+    End Sub
+
+    ''' <summary>Clicks the main window's menu item pText, answering the windows it shows (Yes).</summary>
+    Private Shared Sub MenuClick(F As Start.Frm_Main, pText As String)
+        Dim Item = F.Menu.Items.Cast(Of ToolStripMenuItem).SelectMany(Function(I) I.DropDownItems.Cast(Of ToolStripItem)).Single(Function(I) I.Text = pText)
+        GridTests.Answering(Sub(D) D.DialogResult = DialogResult.Yes, Sub() Item.PerformClick())
+    End Sub
+
+    ''' <summary>Presses button pName of the open form of type T, answering the windows it shows (Yes).</summary>
+    Private Shared Sub Press(Of T As Form)(pName As String)
+        Dim B = CType(Application.OpenForms.OfType(Of T).Single().Controls.Find(pName, True)(0), Button)
+        GridTests.Answering(Sub(D) D.DialogResult = DialogResult.Yes, Sub() B.PerformClick())
     End Sub
 
     ''' <summary>Closes the main window the start returned, with its desk.</summary>
@@ -42,6 +57,92 @@ Public Class StartTests
             Assert.Equal(8, F.Grid.Dgv.Rows.Count)
             Application.DoEvents()
             Assert.True(F.Desk.Visible)
+        Finally
+            Close(F)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Print_preview_from_the_main_windows_grid()
+        Assert.True(Start.Program.Connect(Db.Server, $"S_{Process.GetCurrentProcess().Id}_{Now.Ticks}", Db.User, Db.Password))
+        Dim F = Start.Program.Run(Sub(L) LogIn(L, "1", "1"), False)
+        Try
+            ' Frm_Print (its settings kept under the main window's name) and its print preview.
+            Dim Seen = GridTests.Answering(Sub(D)
+                                               If TypeOf D Is GALVANIX.Frm_Print Then CType(D.Controls.Find("c_ok", True)(0), Button).PerformClick()
+                                               D.Close()
+                                           End Sub, AddressOf F.Grid.U_Print)
+            Assert.Equal({"Frm_Print", "PrintPreviewDialog"}, Seen)
+        Finally
+            Close(F)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Password_changed_from_the_menu_is_the_one_the_next_login_takes()
+        Assert.True(Start.Program.Connect(Db.Server, $"S_{Process.GetCurrentProcess().Id}_{Now.Ticks}", Db.User, Db.Password))
+        Dim F = Start.Program.Run(Sub(L) LogIn(L, "1", "1"), False)
+        MenuClick(F, "تغییر رمز عبور")
+        For Each T In {"t_ramz_ghadim|1", "t_ramz_jadid|n1", "t_tekrar_ramz|n1"}
+            Application.OpenForms.OfType(Of Frm_Change_Password).Single().Controls.Find(T.Split("|"c)(0), True)(0).Text = T.Split("|"c)(1)
+        Next
+        Press(Of Frm_Change_Password)("c_ok")
+        Close(F)
+        GridTests.Answering(Sub(D) D.Close(), Sub() F = Start.Program.Run(Sub(L) LogIn(L, "1", "n1"), False))
+        Assert.NotNull(F)
+        Close(F)
+    End Sub
+
+    <Fact>
+    Public Sub Restore_queued_from_the_menu_is_done_by_the_next_start()
+        ' The program's own server as start.sh runs it, "(local)" on port 1433, with a data folder of its own.
+        Dim Data = IO.Path.Combine(IO.Path.GetTempPath(), $"local_{Process.GetCurrentProcess().Id}")
+        Dim Server = Process.Start(New ProcessStartInfo("dotnet", $"out/sqlserver/SqlServer.dll --settings stubs/SqlServer/local.ini --data {Data}") With {.WorkingDirectory = Db.Root, .UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim Name = $"S_{Process.GetCurrentProcess().Id}_{Now.Ticks}", File = IO.Path.Combine(IO.Path.GetTempPath(), Name & ".bak")
+        Try
+            Assert.StartsWith("SQLSERVER READY 127.0.0.1,1433 ", Server.StandardOutput.ReadLine())
+            Assert.True(Start.Program.Connect("(local)", Name, Db.User, Db.Password))
+            CLS_Main.Run_Sql("insert into T_CODING (code, noe, name1) values ('1', 1, N'kept')", True, False)
+            CLS_Main.Run_Sql("BACKUP DATABASE [" & Name & "] TO Disk = '" & File & "'", True, False)
+            CLS_Main.Run_Sql("delete from T_CODING where name1 = N'kept'", True, False)
+            Dim F = Start.Program.Run(Sub(L) LogIn(L, "1", "1"), False)
+            MenuClick(F, "بازیابی اطلاعات")
+            Application.OpenForms.OfType(Of Frm_Restore_Database).Single().Controls.Find("T_Path", True)(0).Text = File
+            Press(Of Frm_Restore_Database)("c_ok")
+            Close(F)
+            ' The program ends, and its sessions with it; at the next start the restore is confirmed.
+            For Each Cn In {CLS_Main.SQL_CONNECTION, CLS_Main.SQL_CONNECTION1, CLS_Main.SQL_CONNECTION2, CLS_Main.SQL_CONNECTION3, CLS_Main.SQL_CONNECTION4}
+                Cn.Close()
+            Next
+            Assert.True(Start.Program.Connect("(local)", Name, Db.User, Db.Password))
+            GridTests.Answering(Sub(D) If TypeOf D IsNot Frm_GetRamz Then D.DialogResult = DialogResult.Yes,
+                                Sub() F = Start.Program.Run(Sub(L) LogIn(L, "1", "1"), False))
+            Close(F)
+            Assert.Equal("1", CLS_Main.Get_return_Sql("select count(*) from T_CODING where name1 = N'kept'").ToString())
+        Finally
+            ' A queue left by a failure would be met by every later start.
+            Microsoft.Win32.Registry.SetValue(CLS_Main.REC_USER.REG_MAIN_KEY, CLS_Main.REC_USER.REG_Path_Restore, "")
+            Server.Kill()
+            IO.File.Delete(File)
+            IO.Directory.Delete(Data, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Web_service_login_on_a_new_service_database()
+        ' The service's address as WebServiceTests hands it to Common's settings.
+        Assert.StartsWith("http://127.0.0.1:", CStr(WebServiceTests.Settings(WebServiceTests.Url)))
+        Using Cn As New SqlClient.SqlConnection($"Data Source={Db.Server};Initial Catalog=master;User ID={Db.User};Password={Db.Password};Pooling=false"),
+              Cmd As New SqlClient.SqlCommand("IF EXISTS (SELECT name FROM master.dbo.sysdatabases WHERE name = N'WS_DB') DROP DATABASE [WS_DB]", Cn)
+            Cn.Open()
+            Cmd.ExecuteNonQuery()
+        End Using
+        Assert.True(Start.Program.Connect(Db.Server, "WS_DB", Db.User, Db.Password, "ws"))
+        Dim F As Start.Frm_Main = Nothing
+        GridTests.Answering(Sub(D) D.Close(), Sub() F = Start.Program.Run(Sub(L) LogIn(L, "1", "1"), False))
+        Try
+            Assert.Equal("1", CLS_Main.REC_USER.User_Code)
+            Assert.Equal(8, F.Grid.Dgv.Rows.Count)
         Finally
             Close(F)
         End Try

@@ -7,8 +7,8 @@ Public Class WebServiceTests
 
     ' Common's settings. The service address is Tests.dll.config's (tests/App.config): Mono's settings
     ' provider reads only the entry program's config (here xunit's), so it is handed on from there.
-    Private Shared ReadOnly Settings As Object = GetType(CLS_Main).Assembly.GetType("Common.My.MySettings").GetProperty("Default", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(Nothing)
-    Private Const Url As String = "Common_WebReference_WS_DRAVADEX_DEH"
+    Friend Shared ReadOnly Settings As Object = GetType(CLS_Main).Assembly.GetType("Common.My.MySettings").GetProperty("Default", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(Nothing)
+    Friend Const Url As String = "Common_WebReference_WS_DRAVADEX_DEH"
 
     Shared Sub New()
         Dim section = CType(Configuration.ConfigurationManager.GetSection("applicationSettings/Common.My.MySettings"), Configuration.ClientSettingsSection)
