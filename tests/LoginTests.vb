@@ -119,8 +119,7 @@ Public Class LoginTests
 
     <Fact>
     Public Sub Change_date_from_the_menu_keeps_the_logins_format_refuses_an_invalid_date_and_pads_a_good_one()
-        Assert.True(Start.Program.Connect(Db.Server, $"S_{Process.GetCurrentProcess().Id}_{Now.Ticks}", Db.User, Db.Password))
-        Dim main = Start.Program.Run(Sub(l) StartTests.LogIn(l, "1", "1"), False)
+        Dim main = StartTests.Started()
         Dim today = CLS_Main.REC_USER.Date_App
         Dim open = Function()
                        CType(main.Menu.Items("1"), ToolStripMenuItem).DropDownItems("12").PerformClick()

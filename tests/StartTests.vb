@@ -28,6 +28,12 @@ Public Class StartTests
         GridTests.Answering(Sub(D) D.DialogResult = DialogResult.Yes, Sub() B.PerformClick())
     End Sub
 
+    ''' <summary>A new database made by the start, and the main window after user 1 has logged in.</summary>
+    Public Shared Function Started() As Start.Frm_Main
+        Assert.True(Start.Program.Connect(Db.Server, $"S_{Process.GetCurrentProcess().Id}_{Now.Ticks}", Db.User, Db.Password))
+        Return Start.Program.Run(Sub(L) LogIn(L, "1", "1"), False)
+    End Function
+
     ''' <summary>Closes the main window the start returned, with its desk.</summary>
     Public Shared Sub Close(F As Start.Frm_Main)
         F.Close()
@@ -65,8 +71,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub Persian_words_typed_into_find_and_the_grids_search_boxes_find_the_menu_rows()
-        Assert.True(Start.Program.Connect(Db.Server, $"S_{Process.GetCurrentProcess().Id}_{Now.Ticks}", Db.User, Db.Password))
-        Dim F = Start.Program.Run(Sub(L) LogIn(L, "1", "1"), False)
+        Dim F = Started()
         Try
             ' Ctrl+F finds in the tree; the words are typed with Persian ی and ک.
             GetType(Form).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {New KeyEventArgs(Keys.Control Or Keys.F)})
@@ -89,8 +94,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub Print_preview_from_the_main_windows_grid()
-        Assert.True(Start.Program.Connect(Db.Server, $"S_{Process.GetCurrentProcess().Id}_{Now.Ticks}", Db.User, Db.Password))
-        Dim F = Start.Program.Run(Sub(L) LogIn(L, "1", "1"), False)
+        Dim F = Started()
         Try
             ' Frm_Print (its settings kept under the main window's name) and its print preview.
             Dim Seen = GridTests.Answering(Sub(D)
@@ -105,8 +109,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub Password_changed_from_the_menu_is_the_one_the_next_login_takes()
-        Assert.True(Start.Program.Connect(Db.Server, $"S_{Process.GetCurrentProcess().Id}_{Now.Ticks}", Db.User, Db.Password))
-        Dim F = Start.Program.Run(Sub(L) LogIn(L, "1", "1"), False)
+        Dim F = Started()
         MenuClick(F, "تغيير رمز عبور")
         For Each T In {"t_ramz_ghadim|1", "t_ramz_jadid|n1", "t_tekrar_ramz|n1"}
             Application.OpenForms.OfType(Of Frm_Change_Password).Single().Controls.Find(T.Split("|"c)(0), True)(0).Text = T.Split("|"c)(1)
