@@ -62,7 +62,7 @@ Public Class Program
     ''' Makes pDataBase from Schema.sql (its batches one by one, as sqlcmd sends them) unless it is
     ''' there; True when it was made.
     ''' </summary>
-    Private Shared Function CreateDataBase(pServer As String, pDataBase As String, pUser As String, pPassword As String) As Boolean
+    Public Shared Function CreateDataBase(pServer As String, pDataBase As String, pUser As String, pPassword As String) As Boolean
         Dim B As New SqlConnectionStringBuilder With {.DataSource = pServer, .InitialCatalog = "master", .UserID = pUser, .Password = pPassword, .Pooling = False}
         Using Cn As New SqlConnection(B.ConnectionString), Cmd As SqlCommand = Cn.CreateCommand()
             Cn.Open()

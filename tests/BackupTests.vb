@@ -1,5 +1,6 @@
 Imports System.IO
 Imports Common
+Imports Tests.Ui
 
 ' Database jobs on the SQL Server stand-in: back up (Frm_Backup_DataBase), restore at the next start
 ' (Frm_Restore_Database, CLS_Main.Do_Restore_If_Need), scripting, schema helpers, copying a DataTable,
@@ -23,18 +24,6 @@ Public Class BackupTests
         End Using
         Return said.ToString
     End Function
-
-    Private Shared Function All(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(All(x)))
-    End Function
-
-    Private Shared Function C(f As Form, name As String) As Control
-        Return f.Controls.Find(name, True)(0)
-    End Function
-
-    Private Shared Sub Click(f As Form, name As String)
-        CType(C(f, name), Button).PerformClick()
-    End Sub
 
     <Fact>
     Public Sub Backup_by_BACKUP_DATABASE_and_by_SQLDMO_writes_the_file_to_the_folder_and_reports_it()

@@ -1,4 +1,4 @@
-' Test helper: a fresh database on the SQL Server stand-in (started by test.sh), made from
+' Test helpers: a fresh database on the SQL Server stand-in (started by test.sh), made from
 ' 001_Common/Schema.sql, and CLS_Main connected to it with a SQL login, as the program's start does.
 Imports System.Data.SqlClient
 
@@ -14,23 +14,15 @@ Public Module Db
         End Get
     End Property
 
-    ''' <summary>Creates database pName (dropped first if there) from Schema.sql.</summary>
+    ''' <summary>Creates database pName (dropped first if there) from Schema.sql, as the start makes one.</summary>
     Public Sub Create(pName As String)
         Using cn As New SqlConnection($"Data Source={Server};Initial Catalog=master;Integrated Security=false;User ID={User};Password={Password};Pooling=false")
             cn.Open()
             Dim cmd = cn.CreateCommand()
             cmd.CommandText = $"IF EXISTS (SELECT name FROM master.dbo.sysdatabases WHERE name = N'{pName}') DROP DATABASE [{pName}]"
             cmd.ExecuteNonQuery()
-            cmd.CommandText = $"CREATE DATABASE [{pName}]"
-            cmd.ExecuteNonQuery()
-            cmd.CommandText = $"USE [{pName}]"
-            cmd.ExecuteNonQuery()
-            For Each batch In Text.RegularExpressions.Regex.Split(IO.File.ReadAllText(IO.Path.Combine(Root, "001_Common", "Schema.sql")), "^\s*GO\s*$", Text.RegularExpressions.RegexOptions.Multiline)
-                If batch.Trim() = "" Then Continue For
-                cmd.CommandText = batch
-                cmd.ExecuteNonQuery()
-            Next
         End Using
+        Start.Program.CreateDataBase(Server, pName, User, Password)
     End Sub
 
     ''' <summary>A new database from Schema.sql, with CLS_Main connected to it; returns its name.</summary>
@@ -42,3 +34,21 @@ Public Module Db
         Return name
     End Function
 End Module
+
+' Finding controls on the forms under test and pressing their buttons (files that use these import Tests.Ui).
+Public NotInheritable Class Ui
+    ''' <summary>The first control named n on f, at any depth.</summary>
+    Public Shared Function C(f As Control, n As String) As Control
+        Return f.Controls.Find(n, True)(0)
+    End Function
+
+    ''' <summary>Presses button n of f.</summary>
+    Public Shared Sub Click(f As Control, n As String)
+        CType(C(f, n), Button).PerformClick()
+    End Sub
+
+    ''' <summary>Every control on c, at any depth.</summary>
+    Public Shared Function All(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(All(x)))
+    End Function
+End Class

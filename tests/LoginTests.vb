@@ -1,19 +1,12 @@
 Imports Common
 Imports System.Data.SqlClient
 Imports System.Reflection
+Imports Tests.Ui
 
 ' Log in, change password, supervisor password, working date, lock screen, error dialog, splash and
 ' wait screen: the real forms shown non-modally, their handlers called; message boxes are closed
 ' by a timer.
 Public Class LoginTests
-
-    Private Shared Function C(f As Control, n As String) As Control
-        Return f.Controls.Find(n, True)(0)
-    End Function
-
-    Private Shared Sub Click(f As Control, n As String)
-        CType(C(f, n), Button).PerformClick()
-    End Sub
 
     ' The password as the login and Frm_Change_Password encrypt it.
     Private Shared Function Hash(p As String) As String

@@ -1,5 +1,6 @@
 Imports Common
 Imports System.Data.SqlClient
+Imports Tests.Ui
 
 ' Menus from T_MENUS (CLS_Main.Menu, AccessMenu.FGetMenu), user rights (AccessUser), the desk
 ' (Frm_MizKar), find in the tree (Frm_Find) and folding a header (Menu.OnLeftRight).
@@ -21,10 +22,6 @@ Public Class MenuTests
             act()
         End Using
         Return Said.ToString()
-    End Function
-
-    Private Shared Function All(C As Control) As IEnumerable(Of Control)
-        Return C.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(All(X)))
     End Function
 
     Private Shared Function Ctl(F As Control, Name As String) As Control
