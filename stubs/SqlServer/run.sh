@@ -5,6 +5,8 @@
 # The port goes to out/sqlserver.port, the process id to out/sqlserver.pid, the log to out/sqlserver.log.
 set -e
 cd "$(dirname "$0")/../.."
+# The Windows user the stand-in checks Windows logins against (start.sh and test.sh set it too).
+export NTLM_USER_FILE=${NTLM_USER_FILE:-$PWD/stubs/WindowsUser.txt}
 OUT=out; DLL=$OUT/sqlserver/SqlServer.dll; INI=${2:-stubs/SqlServer/sqlserver.ini}
 case "$1" in
 start)
