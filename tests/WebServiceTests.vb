@@ -56,12 +56,21 @@ Public Class WebServiceTests
         Dim add = True
         Assert.True(d.Save(New GALVANIX.MyDataGrid, add, False))
         Assert.Equal("7,a", Rows("select code, name1 from T_CODING"))
+        ' Save shows the set it got back, so a second change is saved too.
+        CType(d.bs.Current, DataRowView)("name1") = "b"
+        Assert.True(d.Save(New GALVANIX.MyDataGrid, add, False))
+        Assert.Equal("7,b", Rows("select code, name1 from T_CODING"))
         Dim n As New CLS_Main.DBaseNEW("select * from T_CODING where noe = -60 order by id", "-60", "T_CODING", "id", "id", "id")
         n.NewRecord(add)
         n.ds.Tables(0).Rows(1)("name1") = "c"
+        n.bs.Position = 1
         Assert.True(n.Save())
-        Assert.Equal("7,a;8,c", Rows("select code, name1 from T_CODING order by id"))
+        Assert.Equal("7,b;8,c", Rows("select code, name1 from T_CODING order by id"))
         Assert.Equal(2, n.dt.Rows.Count)
+        ' The current row stays current in the set Save got back, and its next change is saved.
+        CType(n.bs.Current, DataRowView)("name1") = "d"
+        Assert.True(n.Save())
+        Assert.Equal("7,b;8,d", Rows("select code, name1 from T_CODING order by id"))
     End Sub
 
     <Fact>

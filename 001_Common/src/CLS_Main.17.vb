@@ -188,10 +188,12 @@ lbl_String:
                 bs.EndEdit()
                 If __WebService_Enable = False Then
                     ' Direct mode updates dt through adp; web-service mode sends all of ds and
-                    ' replaces ds with the returned set.
+                    ' replaces ds with the returned set, whose first table dt and bs then show.
                     adp.Update(dt)
                 Else
+                    Dim Pos As Integer = bs.Position
                     ds = __WS.Update_T_CODING(ds, WDS.CreateP_All(mSelectSql), Me.mNoeRecord, Me.TableName, Me.mWhereDelete, Me.mWhereUpdate, Me.mExceptFiels, Me.mCols)
+                    dt = ds.Tables(0) : bs.DataSource = dt : bs.Position = Pos
                 End If
             Catch ex As System.Data.SqlClient.SqlException
                 ShowError_Handle(ex, True)
@@ -265,7 +267,10 @@ lbl_String:
 
         Public Function Save(ByVal pGrid As GALVANIX.MyDataGrid, ByRef pAddRecord As Boolean, Optional ByVal pShowMessageSave As Boolean = True) As Boolean
             pGrid.Dgv.EndEdit()
+            Dim Pos As Integer = bs.Position
             ds = __WS.Update_T_CODING(ds, WDS.CreateP_All(Me.mSelectSql), Me.mNoeRecord, Me.TableName, Me.mWhereDelete, Me.mWhereUpdate, Me.mExceptFiels, Me.mCols)
+            ' The returned set replaces ds; dt and bs show its first table, as RefreshData sets them.
+            dt = ds.Tables(0) : bs.DataSource = dt : bs.Position = Pos
             Return True
         End Function
 
