@@ -260,6 +260,31 @@ Public Class ControlsTests
     End Function
 
     <Fact>
+    Public Sub Picture_filled_from_a_record_turns_a_quarter_left_and_right()
+        Db.Connect()
+        Using b As New Bitmap(32, 20, Imaging.PixelFormat.Format24bppRgb), g = Graphics.FromImage(b), m As New IO.MemoryStream, cmd As New SqlClient.SqlCommand("insert into ITITLE (joz, pic) values ('1', @pic)", Common.CLS_Main.SQL_CONNECTION)
+            g.Clear(Color.Blue)
+            b.SetPixel(0, 0, Color.Red)
+            b.Save(m, Imaging.ImageFormat.Bmp)
+            cmd.Parameters.AddWithValue("@pic", m.ToArray())
+            cmd.ExecuteNonQuery()
+        End Using
+        Dim pic = NewPictureBox()
+        pic.Tag = "pic"
+        Assert.True(Common.CLS_Main.Get_Value_From_Sql_Data_Reader(pic.FindForm(), Common.CLS_Main.Get_DataTable("select pic from ITITLE")))
+        ' The picture as decoded from the record is drawn, then turned; the red corner moves with it.
+        pic.U_Picture.Refresh()
+        CType(F(pic, "چرخشبهچپToolStripMenuItem"), ToolStripItem).PerformClick()
+        Assert.Equal(New Size(20, 32), pic.U_Picture.Image.Size)
+        Assert.Equal({255, 0, 0}, Rgb(CType(pic.U_Picture.Image, Bitmap).GetPixel(0, 31)))
+        pic.U_Picture.Refresh()
+        CType(F(pic, "چرخشبهراستToolStripMenuItem"), ToolStripItem).PerformClick()
+        Assert.Equal(New Size(32, 20), pic.U_Picture.Image.Size)
+        Assert.Equal({255, 0, 0}, Rgb(CType(pic.U_Picture.Image, Bitmap).GetPixel(0, 0)))
+        pic.FindForm().Close()
+    End Sub
+
+    <Fact>
     Public Sub Picture_box_size_modes_zoom_rotation_and_filters_change_the_picture()
         Dim pic = NewPictureBox()
         Dim item = Function(n As String) CType(F(pic, n), ToolStripItem)
@@ -268,12 +293,7 @@ Public Class ControlsTests
             d.Answers.Enqueue(Dialogs.File(PictureFile(Color.FromArgb(40, 100, 200))))
             item("c_select_pic").PerformClick()
             Dim chosen As New Bitmap(pic.U_Picture.Image)
-            ' The chosen picture turns a quarter left and right; rotation by an angle gives a picture the size
-            ' of the turned bounds.
-            item("چرخشبهچپToolStripMenuItem").PerformClick()
-            Assert.Equal(New Size(20, 32), pic.U_Picture.Image.Size)
-            item("چرخشبهراستToolStripMenuItem").PerformClick()
-            Assert.Equal(New Size(32, 20), pic.U_Picture.Image.Size)
+            ' Rotation by an angle gives a picture the size of the turned bounds.
             Assert.Equal(New Size(106, 106), pic.RotateImg(New Bitmap(100, 50), 45).Size)
             ' Size modes, from the context menu and the toolbar menu.
             item("m_Zoom").PerformClick()

@@ -199,7 +199,7 @@ Public Class RALDATEC_PictureBox
         If CD.ShowDialog = Windows.Forms.DialogResult.OK Then
             Me.U_PathPicture = CD.FileName
             Try
-                U_Picture.Image = New Bitmap(System.Drawing.Image.FromFile(Me.U_PathPicture))
+                U_Picture.Image = System.Drawing.Image.FromFile(Me.U_PathPicture)
                 mpic = System.Drawing.Image.FromFile(Me.U_PathPicture)
                 U_Picture.Update()
             Catch ex As Exception
@@ -345,6 +345,8 @@ Public Class RALDATEC_PictureBox
     Private Sub چرخشبهچپToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles چرخشبهچپToolStripMenuItem.Click
 
         If Not HasImage() Then Exit Sub
+        ' A copy is shown and turned: libgdiplus can't turn in place a decoded picture that has been drawn.
+        U_Picture.Image = New Bitmap(U_Picture.Image)
         ' RotateFlip changes the Image object in place, so the box does not know it changed until
         ' Refresh.
         Me.U_Picture.Image.RotateFlip(RotateFlipType.Rotate270FlipNone)
@@ -354,6 +356,7 @@ Public Class RALDATEC_PictureBox
     Private Sub چرخشبهراستToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles چرخشبهراستToolStripMenuItem.Click
 
         If Not HasImage() Then Exit Sub
+        U_Picture.Image = New Bitmap(U_Picture.Image)
         Me.U_Picture.Image.RotateFlip(RotateFlipType.Rotate90FlipNone)
         U_Picture.Refresh()
     End Sub
