@@ -31,6 +31,13 @@ Public Class Frm_Main
         Dim Sql = "select id, id_parent, name, tag, p1 from T_MENUS where noe = 0 order by id_parent, sort"
         ' In web-service mode there is no SQL connection: the rows come through the service.
         Grid.U_SetDataSource(If(CLS_Main.__WebService_Enable, CLS_Main.Get_DataTable(Sql), Grid.Get_DataTable(Sql, False, CLS_Main.SQL_CONNECTION)))
+        AddHandler Application.Idle, AddressOf Close_If_Asked
+    End Sub
+
+    ' A form opened from the menu asks the program to end (Frm_End, a queued restore) by
+    ' REC_USER.RESTORE_Should_Exit_Program; the main window closes once it is set.
+    Private Sub Close_If_Asked(sender As Object, e As EventArgs)
+        If CLS_Main.REC_USER.RESTORE_Should_Exit_Program Then Close()
     End Sub
 
     Private Sub Tree_NodeMouseDoubleClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles Tree.NodeMouseDoubleClick
@@ -54,6 +61,7 @@ Public Class Frm_Main
     Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
         ' The desk only hides when closed; it ends with the main window.
         Desk.Dispose()
+        RemoveHandler Application.Idle, AddressOf Close_If_Asked
         MyBase.OnFormClosed(e)
     End Sub
 

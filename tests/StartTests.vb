@@ -34,6 +34,20 @@ Public Class StartTests
         Return Start.Program.Run(Sub(L) LogIn(L, "1", "1"), False)
     End Function
 
+    ''' <summary>Runs the main window's message loop, as the program does, until it closes; False when it was still open after 10 s.</summary>
+    Private Shared Function Ends(F As Start.Frm_Main) As Boolean
+        Dim Open As Boolean
+        Using T As New Timer With {.Interval = 10000}
+            AddHandler T.Tick, Sub()
+                                   Open = True
+                                   F.Close()
+                               End Sub
+            T.Start()
+            Application.Run(F)
+        End Using
+        Return Not Open
+    End Function
+
     ''' <summary>Closes the main window the start returned, with its desk.</summary>
     Public Shared Sub Close(F As Start.Frm_Main)
         F.Close()
@@ -52,7 +66,7 @@ Public Class StartTests
             Assert.Same(F, CLS_Main.FrmMain)
             Assert.Equal("1", CLS_Main.REC_USER.User_Code)
             Dim Rows = CLS_Main.Get_DataTable("select id, id_parent, name from T_MENUS where noe = 0")
-            Assert.Equal(8, Rows.Rows.Count)
+            Assert.Equal(9, Rows.Rows.Count)
             For Each R As DataRow In Rows.Rows
                 Dim N = F.Tree.Nodes.Find(R("id"), True).Single()
                 Assert.Equal({R("name"), R("id_parent")}, {N.Text, N.Parent.Name})
@@ -61,7 +75,7 @@ Public Class StartTests
             ' The names as the program stores text (CLS_Main.OKSTR): Arabic ي and ك.
             Assert.Equal({"سيستم", "ابزار"}, F.Menu.Items.Cast(Of ToolStripItem).Select(Function(I) I.Text))
             Assert.Equal(3, CType(F.Menu.Items(1), ToolStripMenuItem).DropDownItems.Count)
-            Assert.Equal(8, F.Grid.Dgv.Rows.Count)
+            Assert.Equal(9, F.Grid.Dgv.Rows.Count)
             Application.DoEvents()
             Assert.True(F.Desk.Visible)
         Finally
@@ -137,8 +151,9 @@ Public Class StartTests
             MenuClick(F, "بازيابي اطلاعات")
             Application.OpenForms.OfType(Of Frm_Restore_Database).Single().Controls.Find("T_Path", True)(0).Text = File
             Press(Of Frm_Restore_Database)("c_ok")
-            Close(F)
             ' The program ends, and its sessions with it; at the next start the restore is confirmed.
+            Assert.True(Ends(F))
+            Close(F)
             For Each Cn In {CLS_Main.SQL_CONNECTION, CLS_Main.SQL_CONNECTION1, CLS_Main.SQL_CONNECTION2, CLS_Main.SQL_CONNECTION3, CLS_Main.SQL_CONNECTION4}
                 Cn.Close()
             Next
@@ -157,6 +172,14 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub Exit_row_of_the_menu_closes_the_main_window()
+        Dim F = Started()
+        MenuClick(F, "خروج از برنامه")
+        Assert.True(Ends(F))
+        Close(F)
+    End Sub
+
+    <Fact>
     Public Sub Web_service_login_on_a_new_service_database()
         ' The service's address as WebServiceTests hands it to Common's settings.
         Assert.StartsWith("http://127.0.0.1:", CStr(WebServiceTests.Settings(WebServiceTests.Url)))
@@ -170,7 +193,7 @@ Public Class StartTests
         GridTests.Answering(Sub(D) D.Close(), Sub() F = Start.Program.Run(Sub(L) LogIn(L, "1", "1"), False))
         Try
             Assert.Equal("1", CLS_Main.REC_USER.User_Code)
-            Assert.Equal(8, F.Grid.Dgv.Rows.Count)
+            Assert.Equal(9, F.Grid.Dgv.Rows.Count)
         Finally
             Close(F)
         End Try
