@@ -65,7 +65,11 @@ Public Class MiscTests
                             Try
                                 If Files.TryGetValue(C.Request.Url.AbsolutePath, B) Then
                                     C.Response.ContentLength64 = B.Length
-                                    C.Response.OutputStream.Write(B, 0, B.Length)
+                                    ' In pieces with pauses, so that a large file takes a while (its progress window stays to be seen).
+                                    For P = 0 To B.Length - 1 Step 1000000
+                                        C.Response.OutputStream.Write(B, P, Math.Min(1000000, B.Length - P))
+                                        Threading.Thread.Sleep(20)
+                                    Next
                                 Else
                                     C.Response.StatusCode = 404
                                 End If
@@ -142,7 +146,7 @@ Public Class MiscTests
     Public Sub Update_downloads_a_larger_served_file_with_its_progress_window_and_a_dead_address_takes_the_error_paths()
         ' In a folder of its own: Mono's file dialog lists (and draws) what the folder holds.
         Dim Dir = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N"))).FullName
-        Dim Old = IO.Path.Combine(Dir, "old.exe"), Dest = Old & ".new", NewExe(16000000) As Byte   ' large enough to see the window
+        Dim Old = IO.Path.Combine(Dir, "old.exe"), Dest = Old & ".new", NewExe(16000000) As Byte
         Call New Random(1).NextBytes(NewExe)
         IO.File.WriteAllText(Old, "old")
         Using M As New Modals With {.SaveAs = Dest, .Leave = "Downloading"}, S As New Server(New Dictionary(Of String, Byte()) From {{"/new.exe", NewExe}})
