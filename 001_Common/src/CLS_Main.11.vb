@@ -48,7 +48,9 @@ Partial Public Class CLS_Main
                     Tree.Nodes(CInt(Fun_Get_Key(0, strKey, "-", True))).Nodes(CInt(Fun_Get_Key(1, strKey, "-", True))).Nodes(CInt(Fun_Get_Key(2, strKey, "-", True))).Nodes(CInt(Fun_Get_Key(3, strKey, "-", True))).Nodes(CInt(Fun_Get_Key(4, strKey, "-", True))).Nodes(CInt(Fun_Get_Key(5, strKey, "-", True))).Nodes(CInt(Fun_Get_Key(6, strKey, "-", True))).Nodes(CInt(Fun_Get_Key(7, strKey, "-", True))).Nodes(CInt(Fun_Get_Key(8, strKey, "-", True))).Nodes(CInt(Fun_Get_Key(9, strKey, "-", True))).Nodes.Add(Nod)
                 Case Else
                     MsgBox("مقدار غير مجاز")
+                    Return False
             End Select
+            Return True
         Catch ex As Exception
             ShowError_Handle(ex, ShowError)
         End Try
@@ -327,7 +329,7 @@ Partial Public Class CLS_Main
         Try
             Dim outt As Long
             outt = WritePrivateProfileString(Part_Name.ToString, Key.ToString, Value, File_Name)
-            Return True
+            Return outt <> 0
 
         Catch ex As Exception
             ShowError_Handle(ex, ShowError)
