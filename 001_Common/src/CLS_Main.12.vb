@@ -68,8 +68,8 @@ Partial Public Class CLS_Main
                 Frm_Show_Report.CR_VIEWER.ReportSource = Report
                 If ShowWindow = True Then
                     Frm_Show_Report.ShowDialog()
-                    Frm_Show_Report.Dispose()
                 End If
+                Frm_Show_Report.Dispose()
                 Exit Sub
             End If
             Try
@@ -81,9 +81,9 @@ Partial Public Class CLS_Main
                 ' The printer error is recognised by its message text, compared without regard to
                 ' case.
                 If InStr(ex.Message.ToLower, "Invalid printer specified".ToLower) > 0 Then
-                    MsgBox("پرینتر تعیین شده جهت چاپ معتبر نمی باشد" & Chr(13) & "جهت تعیین پرینتر مورد نظر به قسمت تنظیمات برنامه/کاربر مراجعه نمائید" & Chr(13) & Chr(13) & "نام پرینتر فعلی تعیین شده : " & Chr(13) & pSend2Printer, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "")
+                    MsgBox("پرینتر تعیین شده جهت چاپ معتبر نمی باشد" & Chr(13) & "جهت تعیین پرینتر مورد نظر به قسمت تنظیمات برنامه/کاربر مراجعه نمائید" & Chr(13) & Chr(13) & "نام پرینتر فعلی تعیین شده : " & Chr(13) & pSend2Printer, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "")
                 Else
-                    MsgBox("خطا در زمان چاپ" & Chr(13) & Chr(13) & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "")
+                    MsgBox("خطا در زمان چاپ" & Chr(13) & Chr(13) & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "")
                 End If
             End Try
         Catch ex As Exception
@@ -114,7 +114,7 @@ Partial Public Class CLS_Main
             ' Quotes in the user id are doubled so it stays inside the SQL string literal.
             STR_Mojavez = Get_return_Sql("select top 1 fstring1 from ICOD where user_id='" & Replace(REC_USER.User_Id_App, "'", "''") & "'", True, True)
 
-            Dim Rec_Dr = Run_Sql_Reader("select * from T_FORMS ", True)
+            Dim Rec_Dr = Run_Sql_Reader("select * from T_FORMS order by str(id) ", True)
 
             Dim Count As Integer = 0
             Dim STR_FORM_NAME = ""
@@ -249,12 +249,13 @@ Partial Public Class CLS_Main
                     query = "EXEC sp_attach_db @dbname = N'" & Replace(Alias_Name, "'", "''") & "', "
                     query &= "@filename1 = N'" & Replace(File_Data, "'", "''") & "', "
                     query &= "@filename2 = N'" & Replace(File_Log, "'", "''") & "'"
-                    Dim cmd As New SqlClient.SqlCommand(query, Attach_Con)
-                    ' Closing first lets the shared connection be reused whether or not it is
-                    ' already open.
-                    Attach_Con.Close()
-                    Attach_Con.Open()
-                    cmd.ExecuteNonQuery()
+                    Using cmd As New SqlClient.SqlCommand(query, Attach_Con)
+                        ' Closing first lets the shared connection be reused whether or not it is
+                        ' already open.
+                        Attach_Con.Close()
+                        Attach_Con.Open()
+                        cmd.ExecuteNonQuery()
+                    End Using
                     Attach_Con.Close()
 
                     Dim STR_1 As String = "نصب شد Sql Server اطلاعات مربوط به برنامه در "
@@ -270,6 +271,8 @@ Partial Public Class CLS_Main
         Catch ex As Exception
             ShowError_Handle(ex, ShowError)
             Return False
+        Finally
+            Attach_Con.Close()
         End Try
         Return False
     End Function
@@ -280,7 +283,9 @@ Partial Public Class CLS_Main
             Dim cmd As New System.Data.SqlClient.SqlCommand("select * from sysdatabases where name='" & Replace(DB, "'", "''") & "'", Attach_Con), DTR As SqlClient.SqlDataReader
             Attach_Con.Close() : Attach_Con.Open()
             DTR = cmd.ExecuteReader
-            If DTR.HasRows Then
+            Dim Found As Boolean = DTR.HasRows
+            DTR.Close()
+            If Found Then
                 Return True
             Else
                 Return False
@@ -288,6 +293,8 @@ Partial Public Class CLS_Main
         Catch ex As Exception
             ShowError_Handle(ex, ShowError)
             Return False
+        Finally
+            Attach_Con.Close()
         End Try
     End Function
 
@@ -298,14 +305,14 @@ Partial Public Class CLS_Main
             If File.Exists(My.Application.Info.DirectoryPath & "\" & Name & "_Data.mdf") Then
                 Dim File_Data As String = My.Application.Info.DirectoryPath & "\" & Name & "_Data.mdf"
                 Dim File_Log As String = My.Application.Info.DirectoryPath & "\" & Name & "_Log.ldf"
-                Call Attach_Db(File_Data, File_Log, Name)
-                Return True
+                Return Attach_Db(File_Data, File_Log, Name)
             Else
                 MsgBox(" موجود نمي باشد Sql Server اطلاعات مربوط به برنامه در ", MsgBoxStyle.Information, "")
                 Return False
             End If
 
         End If
+        Return True
 
     End Function
 
@@ -347,6 +354,8 @@ Partial Public Class CLS_Main
         If Draw_Pic_To_Control Then Ctrl_To_Apply.BackgroundImage = Pic_Box.Image
 
         Ctrl_To_Apply.Region = New Region(MyPath)
+        MyPath.Dispose()
+        MyBmp.Dispose()
 
     End Sub
     Shared Function Is_Time(ByVal S As String, Optional ByVal Show_MsgBox As Boolean = True) As Boolean
