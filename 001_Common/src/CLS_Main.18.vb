@@ -84,7 +84,7 @@ Partial Public Class CLS_Main
         End Function
         ''' <summary>
         ''' Same list as _Get_Ted_Procedures, but the body is scripted through SMO instead of read
-        ''' from ROUTINE_DEFINITION.
+        ''' from sys.sql_modules.
         ''' </summary>
         Public Shared Function _Get_Ted_Procedures2(ByVal Database As String, Optional ByVal pAddDropScript As Boolean = True) As Integer
 
@@ -152,7 +152,7 @@ Partial Public Class CLS_Main
 
             Dim SQL1 As String
 
-            SQL1 = " select " & vbTab & "* from" & vbTab & QuoteName(Database) & ".INFORMATION_SCHEMA.ROUTINES where" & vbTab & _
+            SQL1 = " select " & vbTab & "R.*, (select M.definition from " & QuoteName(Database) & ".sys.sql_modules M where M.object_id = OBJECT_ID(QUOTENAME(R.ROUTINE_CATALOG) + '.' + QUOTENAME(R.ROUTINE_SCHEMA) + '.' + QUOTENAME(R.ROUTINE_NAME))) AS FULL_DEFINITION from" & vbTab & QuoteName(Database) & ".INFORMATION_SCHEMA.ROUTINES R where" & vbTab & _
           "ROUTINE_TYPE = 'PROCEDURE' and left(ROUTINE_NAME,2) not in ('dt' ) and ROUTINE_NAME not in ('sp_upgraddiagrams','proc_genscript','sp_helpdiagrams','sp_helpdiagramdefinition','sp_creatediagram','sp_renamediagram','sp_alterdiagram','sp_dropdiagram' ) "
 
             'GET:------------------------------------------------
@@ -170,8 +170,8 @@ Partial Public Class CLS_Main
                 End If
 
                 ' ROUTINE_DEFINITION in INFORMATION_SCHEMA holds at most the first 4000 characters
-                ' of the body.
-                SQL1 = SQL1 & DR_PUBLIC.Item("ROUTINE_DEFINITION").ToString & vbCr
+                ' of the body, so the whole body is read from sys.sql_modules.
+                SQL1 = SQL1 & DR_PUBLIC.Item("FULL_DEFINITION").ToString & vbCr
                 _SCRIPT_SCRIPT_PROCEDURE.Add(SQL1)
 
                 n = n + 1
@@ -216,7 +216,7 @@ Partial Public Class CLS_Main
 
             Dim SQL1 As String
 
-            SQL1 = " select " & vbTab & "* from" & vbTab & QuoteName(Database) & ".INFORMATION_SCHEMA.ROUTINES where" & vbTab & _
+            SQL1 = " select " & vbTab & "R.*, (select M.definition from " & QuoteName(Database) & ".sys.sql_modules M where M.object_id = OBJECT_ID(QUOTENAME(R.ROUTINE_CATALOG) + '.' + QUOTENAME(R.ROUTINE_SCHEMA) + '.' + QUOTENAME(R.ROUTINE_NAME))) AS FULL_DEFINITION from" & vbTab & QuoteName(Database) & ".INFORMATION_SCHEMA.ROUTINES R where" & vbTab & _
                   "ROUTINE_TYPE = 'FUNCTION' and ROUTINE_NAME not in ('fn_diagramobjects' ) "
             'GET:------------------------------------------------
             Run_Sql_Reader(SQL1, True)
@@ -236,7 +236,7 @@ Partial Public Class CLS_Main
                     SQL1 = SQL1 & " DROP FUNCTION [dbo]." & QuoteName(DR_PUBLIC.Item("ROUTINE_NAME").ToString) & vbCr
 
                 End If
-                SQL1 = SQL1 & DR_PUBLIC.Item("ROUTINE_DEFINITION").ToString & vbCr
+                SQL1 = SQL1 & DR_PUBLIC.Item("FULL_DEFINITION").ToString & vbCr
                 _SCRIPT_SCRIPT_FUNCTION.Add(SQL1)
 
                 n = n + 1
@@ -489,15 +489,16 @@ Partial Public Class CLS_Main
             Try
 
                 ' With Integrated Security=true, SqlClient ignores the Uid and Pwd values.
-                Dim pcnn As New SqlConnection("Integrated Security=true;" & "Initial Catalog=master;" & "Data Source=" & Pserver & ";Uid=sa;Pwd=;")
-                Dim cmd As New SqlCommand("sp_detach_db", pcnn)
-                cmd.CommandType = CommandType.StoredProcedure
-                ' The database name is passed as a parameter value, so it needs no quoting.
-                cmd.Parameters.AddWithValue("@dbname", DB)
-                ' Close on a connection that was never opened does nothing.
-                pcnn.Close()
-                pcnn.Open()
-                cmd.ExecuteNonQuery()
+                Using pcnn As New SqlConnection("Integrated Security=true;" & "Initial Catalog=master;" & "Data Source=" & Pserver & ";Uid=sa;Pwd=;")
+                    Dim cmd As New SqlCommand("sp_detach_db", pcnn)
+                    cmd.CommandType = CommandType.StoredProcedure
+                    ' The database name is passed as a parameter value, so it needs no quoting.
+                    cmd.Parameters.AddWithValue("@dbname", DB)
+                    ' Close on a connection that was never opened does nothing.
+                    pcnn.Close()
+                    pcnn.Open()
+                    cmd.ExecuteNonQuery()
+                End Using
             Catch ex As Exception
                 Return False
             End Try
@@ -509,21 +510,23 @@ Partial Public Class CLS_Main
 
             Try
 
-                Dim pcnn As New SqlConnection("Integrated Security=true;" & "Initial Catalog=master;" & "Data Source=" & Pserver & ";Uid=sa;Pwd=;")
-                Dim cmd As New SqlCommand("sp_databases", pcnn)
+                Using pcnn As New SqlConnection("Integrated Security=true;" & "Initial Catalog=master;" & "Data Source=" & Pserver & ";Uid=sa;Pwd=;")
+                    Dim cmd As New SqlCommand("sp_databases", pcnn)
 
 
-                ' conectare si transmisie
-                pcnn.Close()
-                pcnn.Open()
-                Dim DR As SqlDataReader = cmd.ExecuteReader
-                If DR.HasRows Then
-                    While DR.Read
+                    ' conectare si transmisie
+                    pcnn.Close()
+                    pcnn.Open()
+                    Using DR As SqlDataReader = cmd.ExecuteReader
+                        If DR.HasRows Then
+                            While DR.Read
 
-                        Al.Add(DR("DATABASE_NAME"))
-                    End While
+                                Al.Add(DR("DATABASE_NAME"))
+                            End While
 
-                End If
+                        End If
+                    End Using
+                End Using
 
 
             Catch ex As Exception
@@ -565,6 +568,7 @@ Partial Public Class CLS_Main
                 End If
                 oSqlDb = Nothing
             Next
+            oSqlServer.DisConnect()
             Cursor.Current = Cursors.Default
             Return Al
 
@@ -598,7 +602,7 @@ Partial Public Class CLS_Main
                 Cursor.Current = Cursors.Default
 
             Catch ex As Exception
-
+                Cursor.Current = Cursors.Default
             End Try
             Return Al
 
@@ -683,9 +687,8 @@ Partial Public Class CLS_Main
                     ' An empty string is returned when no database matches or any error occurs.
                     FILE = DT.Rows(0).Item("filename").ToString
                     If Del_Pasvand = True Then
-                        ' GetFullPath resolves a relative path against this process's current
-                        ' directory.
-                        FILE = System.IO.Path.GetFullPath(FILE)
+                        ' ChangeExtension with Nothing removes the extension and its dot.
+                        FILE = System.IO.Path.ChangeExtension(FILE, Nothing)
                     End If
                 End If
 
@@ -697,9 +700,9 @@ Partial Public Class CLS_Main
         End Function
         Public Shared Function GetPathDataBase(ByVal Pserver As String, ByVal PDataBase As String, Optional ByVal PNoe As Noe_Path = Noe_Path.Path) As ArrayList
             Dim Al As New ArrayList
-            ' sp_helpfile reports the files of the current database on the shared connection. PNoe
+            ' sys.database_files of PDataBase lists its files on the shared connection. PNoe
             ' picks the logical name column or the physical filename column.
-            Dim Dr As Object = Global.Common.CLS_Main.Run_Sql_Reader("sp_helpfile", True)
+            Dim Dr As Object = Global.Common.CLS_Main.Run_Sql_Reader("select name, physical_name as filename from " & QuoteName(PDataBase) & ".sys.database_files", True)
 
             If Dr.HasRows = True Then
                 While Dr.Read

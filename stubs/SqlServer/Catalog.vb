@@ -2,9 +2,9 @@
 ' computed from SQLite's own catalog, its built-in functions, and the system procedures the code calls.
 
 Partial Public Class Session
-    Private Const CatalogVersion As Integer = 7
+    Private Const CatalogVersion As Integer = 8
     Private Shared ReadOnly CatalogViews As String() = {"sysobjects", "syscolumns", "sys_objects", "sys_tables", "sys_views", "sys_procedures",
-        "sys_columns", "sys_schemas", "sys_services", "sys_database_principals", "INFORMATION_SCHEMA_TABLES", "INFORMATION_SCHEMA_COLUMNS", "INFORMATION_SCHEMA_ROUTINES", "INFORMATION_SCHEMA_VIEWS",
+        "sys_columns", "sys_schemas", "sys_services", "sys_sql_modules", "sys_database_principals", "INFORMATION_SCHEMA_TABLES", "INFORMATION_SCHEMA_COLUMNS", "INFORMATION_SCHEMA_ROUTINES", "INFORMATION_SCHEMA_VIEWS",
         "INFORMATION_SCHEMA_TABLE_CONSTRAINTS", "INFORMATION_SCHEMA_CHECK_CONSTRAINTS"}
 
     ''' <summary>Creates the catalog table and views in a database file (again when their version changed).</summary>
@@ -47,6 +47,8 @@ Partial Public Class Session
             sb.Append("CREATE VIEW sys_procedures AS " & so & " WHERE xtype = 'P';")
             sb.Append("CREATE VIEW sys_columns AS SELECT id AS object_id, name, colid AS column_id, xtype AS system_type_id, xtype AS user_type_id, length AS max_length, " &
                 "prec AS precision, scale, isnullable AS is_nullable, CASE WHEN status >= 128 THEN 1 ELSE 0 END AS is_identity, 0 AS is_computed FROM syscolumns;")
+            sb.Append("CREATE VIEW sys_sql_modules AS SELECT t_objid(name) AS object_id, src AS definition, 1 AS uses_ansi_nulls, 1 AS uses_quoted_identifier, 0 AS is_schema_bound " &
+                "FROM __objs WHERE xtype IN ('P','V');")
             sb.Append("CREATE VIEW sys_schemas AS SELECT 'dbo' AS name, 1 AS schema_id, 1 AS principal_id;")
             sb.Append("CREATE VIEW sys_services AS SELECT name, t_objid(name) AS service_id, 1 AS principal_id, t_objid(queue) AS service_queue_id FROM __services;")
             sb.Append("CREATE VIEW sys_database_principals AS SELECT 'public' AS name, 0 AS principal_id, 'R' AS type, 'DATABASE_ROLE' AS type_desc " &
