@@ -22,7 +22,7 @@ Partial Public Class CLS_Main
 
         Private Shared m_Rnd As New System.Random
         Public Shared Function RandomQBColor() As Color
-            Dim Index As Integer = m_Rnd.Next(0, 15)
+            Dim Index As Integer = m_Rnd.Next(0, 16)
             Return Color.FromArgb(QBColor(Index) - &H1000000)
         End Function
 
