@@ -28,9 +28,17 @@ Partial Public Class CLS_Main
                 RET = -1
                 Dim SB As New StringBuilder
                 Try
-                    RET = CMD.ExecuteNonQuery()
-                    CMD = New System.Data.SqlClient.SqlCommand("select SCOPE_IDENTITY() as id ", SQL_CONNECTION)
-                    Dim dr As Object = CMD.ExecuteScalar()
+                    ' A procedure, view, trigger or function takes the rest of its batch as its body, so
+                    ' SCOPE_IDENTITY is asked in the same batch only when none is made there.
+                    Dim Is_Module As Boolean = System.Text.RegularExpressions.Regex.IsMatch(SQL_Excute, "\b(create|alter)\s+(proc|procedure|view|trigger|function)\b", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                    CMD = New System.Data.SqlClient.SqlCommand(SQL_Excute & If(Is_Module, "", vbCrLf & ";select SCOPE_IDENTITY() as id "), SQL_CONNECTION)
+                    Dim dr As Object = DBNull.Value
+                    Dim RD As System.Data.SqlClient.SqlDataReader = CMD.ExecuteReader()
+                    Do
+                        If RD.FieldCount > 0 AndAlso RD.Read() Then dr = RD(0)
+                    Loop While RD.NextResult()
+                    RD.Close()
+                    RET = RD.RecordsAffected
                     If dr Is DBNull.Value Then
 
                         CMD = New System.Data.SqlClient.SqlCommand("select @@IDENTITY as id ", SQL_CONNECTION)
@@ -210,6 +218,7 @@ Partial Public Class CLS_Main
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                     _LastErrorMessage = ex.Message & " " & ex.StackTrace
                     ShowError_Handle(ex, ShowError)
+                    SQL_CONNECTION.Close()
                     Return DT
                 End Try
                 Return DT
@@ -274,7 +283,7 @@ Partial Public Class CLS_Main
                 Dim mounth As Integer = pc.GetMonth(Server_Date)
                 Dim j_year As Integer = pc.GetYear(Server_Date)
                 Dim j_day As Integer = pc.GetDayOfMonth(Server_Date)
-                list = IIf(week, d_o_w(Weekday(Today, FirstDayOfWeek.Sunday)), "") & IIf(Show_Sal_Kamel, j_year, Right(j_year, 2)) & "/" & IIf(Len(Trim(mounth)) = 1, "0" & Trim(mounth), Trim(mounth)) & "/" & IIf(Len(Trim(j_day)) = 1, "0" & Trim(j_day), Trim(j_day))
+                list = IIf(week, d_o_w(Weekday(Server_Date, FirstDayOfWeek.Sunday)), "") & IIf(Show_Sal_Kamel, j_year, Right(j_year, 2)) & "/" & IIf(Len(Trim(mounth)) = 1, "0" & Trim(mounth), Trim(mounth)) & "/" & IIf(Len(Trim(j_day)) = 1, "0" & Trim(j_day), Trim(j_day))
             End If
         Catch ex As Exception
             ShowError_Handle(ex, ShowError)
@@ -397,9 +406,9 @@ Partial Public Class CLS_Main
                     intFlag = intFlag + 1
                 End If
                 If intFlag = Ted Then
-                    For B = (a + 1) To Len(S)
+                    For B = (a + Len(Ch)) To Len(S)
                         If Mid(S, B, Len(Ch)) <> Ch Then
-                            ch_f = ch_f & Mid(S, B, Len(Ch))
+                            ch_f = ch_f & Mid(S, B, 1)
                         Else
                             Return ch_f
                         End If
@@ -419,7 +428,7 @@ Partial Public Class CLS_Main
             Dim a As Integer
             Tedad = 1
             For a = 1 To Len(S)
-                If Mid(S, a, Len(ch)) = ch Then Tedad = Tedad + Len(ch)
+                If Mid(S, a, Len(ch)) = ch Then Tedad = Tedad + 1
             Next
             Return Tedad
         Catch ex As Exception
