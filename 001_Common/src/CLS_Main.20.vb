@@ -159,7 +159,7 @@ Partial Public Class CLS_Main
             Try
                 ' Sibling order in both the tree and the menu follows the sort column within each
                 ' parent.
-                Dim myReader = Run_Sql_Reader("select * from T_MENUS where noe='0' order by id_parent, sort", True)
+                Using myReader = Run_Sql_Reader("select * from T_MENUS where noe='0' order by id_parent, sort", True)
                 Dim t1, t11, _ID, _IDParent, _Access As String
                 Dim _NoeProgram As Noe_Program
                 t1 = ""
@@ -326,6 +326,7 @@ Partial Public Class CLS_Main
                         End If
                     Loop
                 End If
+                End Using
 
             Catch ex As Exception
                 ShowError_Handle(ex, True)
