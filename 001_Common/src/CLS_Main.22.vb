@@ -84,7 +84,9 @@ Partial Public Class CLS_Main
 
         Public Shared Function SaveForm(ByVal PForm As Control, Optional PNameTable As Noe_NameTable = Noe_NameTable.T_CODING, Optional ByRef PAddRecord As Boolean = True, Optional PShowMsgSaveOK As Boolean = False) As Boolean
             Try
-                Fill_Store_Procedure_Auto(PForm, PNameTable.ToString, "SP_" & PNameTable.ToString, True, False, Nothing)
+                If Fill_Store_Procedure_Auto(PForm, PNameTable.ToString, "SP_" & PNameTable.ToString, True, False, Nothing) = False Then
+                    Return False
+                End If
             Catch ex As Exception
                 Return False
             End Try
@@ -104,8 +106,8 @@ Partial Public Class CLS_Main
                         Exit For
                     End If
                 Next
-                If z_Chek_Null_Text = False And PShowMsgNullText = True Then
-                    MessageBox.Show(PTextMsgNullText, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                If z_Chek_Null_Text = False Then
+                    If PShowMsgNullText = True Then MessageBox.Show(PTextMsgNullText, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Return False
                 End If
             End If
@@ -336,8 +338,8 @@ Partial Public Class CLS_Main
                         Exit For
                     End If
                 Next
-                If z_Chek_Null_Text = False And PShowMsgNullText = True Then
-                    MessageBox.Show(PTextMsgNullText, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                If z_Chek_Null_Text = False Then
+                    If PShowMsgNullText = True Then MessageBox.Show(PTextMsgNullText, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Return False
                 End If
 
