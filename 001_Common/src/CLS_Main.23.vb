@@ -415,7 +415,7 @@ Partial Public Class CLS_Main
         ''' </summary>
         Public Shared Function DropTableTemp(ByVal pTable_Name As String) As Boolean
             Dim PStr As String = ""
-            PStr = "if OBJECT_ID(N'tempdb..#" & pTable_Name & "',N'U')) is not null  " & vbCr
+            PStr = "if OBJECT_ID(N'tempdb..#" & pTable_Name & "',N'U') is not null  " & vbCr
             PStr = PStr & " DROP Table #" & pTable_Name
             Run_Sql(PStr, True, False)
             Return True
@@ -513,7 +513,7 @@ Partial Public Class CLS_Main
                 If pWhereUpdate.Trim <> "" And pValueUpdate IsNot Nothing Then
                     ' pWhereUpdate is appended as is, so it must include the where keyword. The
                     ' value is written as quoted text.
-                    Run_Sql("update " & pTableName & " set " & pNameCol & "='" & pValueUpdate & "' " & pWhereUpdate, True, True)
+                    Run_Sql("update " & pTableName & " set " & pNameCol & "='" & Replace(CStr(pValueUpdate), "'", "''") & "' " & pWhereUpdate, True, True)
                 End If
 
 
