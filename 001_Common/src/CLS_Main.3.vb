@@ -33,15 +33,15 @@ Partial Public Class CLS_Main
 
 
     ''' <summary>
-    ''' t1 is late bound, so it must expose SelStart, SelLength and BackColor.
+    ''' t1 is late bound, so it must expose SelectionStart, SelectionLength and BackColor.
     ''' </summary>
     Public Shared Sub Select_txt(ByVal t1 As Object)
-        t1.SelStart = 0
-        t1.SelLength = Len(t1)
-        t1.BackColor = &HC0FFC0
+        t1.SelectionStart = 0
+        t1.SelectionLength = Len(t1.Text)
+        t1.BackColor = ColorTranslator.FromOle(&HC0FFC0)
     End Sub
     Public Shared Sub DeSelect_txt(ByVal t1 As Object)
-        t1.BackColor = ColorTranslator.ToOle(Color.White)
+        t1.BackColor = Color.White
     End Sub
 
 
@@ -122,23 +122,24 @@ Partial Public Class CLS_Main
                 Dim cursor_location As Integer = Text_Box.SelectionStart
                 If point_location > 0 Then
                     first_part = Left(enter, point_location - 1)
-
+                Else
+                    first_part = enter
                 End If
                 ' With no point, point_location is 0 and second_part is the whole text.
                 second_part = Right(enter, enter.Length - point_location)
 
                 ' SelectionStart is 0-based and InStr is 1-based. For "12.3" the point is at 3, so
-                ' a caret at 3 or more checks second_part against Tol_adad, and a caret at 2 or
-                ' less checks first_part against Tedad_Ashar.
-                If cursor_location > point_location - 1 Then
-                    If second_part.Length < Tol_adad Then
+                ' a caret at 3 or more checks second_part against Tedad_Ashar, and a caret at 2 or
+                ' less (or any caret with no point) checks first_part against Tol_adad.
+                If point_location > 0 And cursor_location > point_location - 1 Then
+                    If second_part.Length < Tedad_Ashar Then
                         ' Doros Hast
                     Else
                         Exit Function
                     End If
 
                 Else
-                    If first_part.Length >= Tedad_Ashar Then Exit Function
+                    If first_part.Length >= Tol_adad Then Exit Function
                 End If
             End If
 
@@ -156,10 +157,11 @@ Partial Public Class CLS_Main
                 Is_number = Key
 
                 ' And binds tighter than Or, so a second point is refused only for the "." key,
-                ' while a leading point or too many decimals refuses any digit or point.
+                ' while a leading point refuses any digit or point, and too many decimals refuses
+                ' a key typed after the point.
                 ' asharProsakts counts the point too: with Tedad_Ashar = 2, "1.23" gives 3 and is
                 ' refused, while "1.2" gives 2 and passes.
-                If Key = "." And noghte_number = 1 Or Left(Text_Box.Text, 1) = "." Or asharProsakts > Tedad_Ashar Then
+                If Key = "." And noghte_number = 1 Or Left(Text_Box.Text, 1) = "." Or (asharProsakts > Tedad_Ashar And Text_Box.SelectionStart >= point_location) Then
                     Is_number = ""
                 End If
             Else
@@ -246,18 +248,20 @@ Partial Public Class CLS_Main
                 Dim cursor_location As Integer = Text_Box.SelectionStart
                 If point_location > 0 Then
                     first_part = Left(enter, point_location - 1)
+                Else
+                    first_part = enter
                 End If
 
                 second_part = Right(enter, enter.Length - point_location)
 
-                If cursor_location > point_location - 1 Then
-                    If second_part.Length < Tol_adad Then
+                If point_location > 0 And cursor_location > point_location - 1 Then
+                    If second_part.Length < Tedad_Ashar Then
                         ' Doros Hast
                     Else
                         Exit Function
                     End If
                 Else
-                    If first_part.Length >= Tedad_Ashar Then Exit Function
+                    If first_part.Length >= Tol_adad Then Exit Function
                 End If
             End If
 
@@ -274,7 +278,7 @@ Partial Public Class CLS_Main
                 If point_location > 0 Then asharProsakts = Len(Mid(Text_Box.Text, point_location, Len(Text_Box.Text)))
                 Is_number = Key
 
-                If Key = "." And noghte_number = 1 Or Left(Text_Box.Text, 1) = "." Or asharProsakts > Tedad_Ashar Then
+                If Key = "." And noghte_number = 1 Or Left(Text_Box.Text, 1) = "." Or (asharProsakts > Tedad_Ashar And Text_Box.SelectionStart >= point_location) Then
                     Is_number = ""
                 End If
             Else
@@ -308,7 +312,7 @@ Partial Public Class CLS_Main
                 Dim asharProsakts As Integer
                 If point_location > 0 Then asharProsakts = Len(Mid(t.Text, point_location, Len(t.Text)))
                 Is_number = CShort(key)
-                If key = 46 And noghte_number = 1 Or Left(t.Text, 1) = "." Or asharProsakts > mted Then
+                If key = 46 And noghte_number = 1 Or Left(t.Text, 1) = "." Or (asharProsakts > mted And key >= 48 And key <= 57 And t.SelectionStart >= point_location) Then
                     Is_number = 0
                 End If
             Else
@@ -335,7 +339,7 @@ Partial Public Class CLS_Main
                 Dim asharProsakts As Integer
                 If point_location > 0 Then asharProsakts = Len(Mid(t.Text, point_location, Len(t.Text)))
                 Is_numberMask = CShort(key)
-                If key = 46 And noghte_number = 1 Or Left(t.Text, 1) = "." Or asharProsakts > mted Then
+                If key = 46 And noghte_number = 1 Or Left(t.Text, 1) = "." Or (asharProsakts > mted And key >= 48 And key <= 57 And t.SelectionStart >= point_location) Then
                     Is_numberMask = 0
                 End If
             Else
