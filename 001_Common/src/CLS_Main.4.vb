@@ -64,9 +64,9 @@ Partial Public Class CLS_Main
             Ashar = Right(txt, txt.Length - Pos_nokte)
             ' The caret is after the point, so the key goes into the fractional part.
             If Left_Right > Pos_nokte - 1 Then
-                If Ashar.Length < Tol_adad Then GoTo Tedad_Rou_Out
+                If Ashar.Length < If(Pos_nokte > 0, Tedad_Ashar, Tol_adad) Then GoTo Tedad_Rou_Out
                 res = "" : GoTo Skip_Addrrr
-            ElseIf Sah.Length >= Tedad_Ashar Then
+            ElseIf Sah.Length >= Tol_adad Then
                 res = "" : GoTo Skip_Addrrr
             End If
 Tedad_Rou_Out:
@@ -78,7 +78,7 @@ SENDkey:
                     End If
                 Next
                 Pos_nokte = InStr(1, Text_Box.Text, ".")
-                If Pos_nokte > 0 Then
+                If Pos_nokte > 0 And Text_Box.SelectionStart >= Pos_nokte Then
                     ' L_Ashar counts the point as well: "12.34" gives ".34", length 3, so with
                     ' Tedad_Ashar 2 the test below blocks a third decimal.
                     L_Ashar = Len(Mid(Text_Box.Text, Pos_nokte, Len(Text_Box.Text)))
@@ -124,7 +124,7 @@ Skip_Addrrr:
                 Len_Ashar = Len(Mid(t.Text, Pos_nokte, Len(t.Text)))
             End If
             Is_number = key
-            If Not ((key = 46 And j = 1) Or Left(t.Text, 1) = "." Or Len_Ashar > mted) Then
+            If Not ((key = 46 And j = 1) Or Left(t.Text, 1) = "." Or (Len_Ashar > mted And key >= 48 And key <= 57 And t.SelectionStart >= Pos_nokte)) Then
             Else : Is_number = 0
             End If
         Else : Is_number = 0
@@ -152,6 +152,7 @@ Skip_Addrrr:
     Public Overloads Shared Function Is_number(ByVal T As KryptonDataGridViewMaskedTextBoxCell, ByVal Tol As Integer)
         Dim Tededoo As String
         Tol = Tol + Tol \ 3
+        If T.Value Is Nothing OrElse IsDBNull(T.Value) Then Return T.Value
         If T.Value.Length <= Tol Then
             If T.Value.Length > 3 Then
                 ' The {END} keystroke is only queued, so it is handled after the value is replaced
@@ -198,7 +199,7 @@ Skip_Addrrr:
         If TypeOf Ctrl Is MyDataGrid Then Exit Sub
         If Ctrl.Controls.Count > 0 Then
             For i As Integer = 1 To Ctrl.Controls.Count
-                Reset_Control(Ctrl.Controls(i - 1))
+                Reset_Control(Ctrl.Controls(i - 1), With_Cmbs, ShowError)
             Next
         End If
     End Sub
