@@ -78,6 +78,7 @@ Partial Public Class CLS_Main
         Xsplash = New CLS_Main.Splash(New Frm_Splash, Xliste_Text, False, "Default", "Default", "support@mail.example", "00000000000")
         Xsplash.Refresh()
         Xsplash.Show(DataGrig.Parent)
+        Dim ExcelApp As Object = Nothing
 
 
         Try
@@ -89,7 +90,6 @@ Partial Public Class CLS_Main
             ' An empty file name means the dialog was cancelled, so only the culture is restored.
             If Save_Dlg.FileName <> "" Then
 
-                Dim ExcelApp As Object
                 Dim ExcelWbk As Object
                 Dim ExcelSht As Object
                 ExcelApp = CreateObject("Excel.Application")
@@ -128,7 +128,7 @@ Partial Public Class CLS_Main
 
                     For Col = 1 To CountX
 
-                        Col_Index = DataGrig.Columns(Col - 1).DisplayIndex
+                        Col_Index = DataGrig.Columns(Col - 1).Index
                         ' Data rows are offset by one because row 1 holds the headers.
                         ExcelSht.Cells(Row + 1, Col) = DataGrig.Rows(Row - 1).Cells(Col_Index).Value
 
@@ -157,6 +157,15 @@ Partial Public Class CLS_Main
 
             CurrentThread.CurrentCulture = Last_CultureInfo
 
+            If ExcelApp IsNot Nothing Then
+                Try
+                    ExcelApp.DisplayAlerts = False
+                    ExcelApp.Quit()
+                Catch
+                End Try
+                ExcelApp = Nothing
+            End If
+
             Xsplash.Hide()
             ShowError_Handle(ex, ShowError)
 
@@ -169,8 +178,9 @@ Partial Public Class CLS_Main
                                     Optional ByVal FileName As String = "",
                                     Optional ByVal ShowError As Boolean = True) As Boolean
 
+        Dim ObjXL, ObjWB, ObjWS
+        Dim Old_CurrentThread As Globalization.CultureInfo = CurrentThread.CurrentCulture
         Try
-            Dim ObjXL, ObjWB, ObjWS
             Dim oVal As Byte = 65
             Dim wsN As Integer
             Dim cnt As Integer
@@ -178,7 +188,6 @@ Partial Public Class CLS_Main
             Dim sFile As String
             Dim alpha1 As String = ""
             Dim alphabet() As String
-            Dim Old_CurrentThread As Globalization.CultureInfo
             Dim Rowstart As Integer
             Dim ColStart As Integer
 
@@ -221,8 +230,8 @@ Partial Public Class CLS_Main
             ' Row 1 holds the headers, so data starts at row 2.
             Rowstart = 2
             ColStart = 0
-            ' Any failure while writing cells is swallowed here, so the workbook is still saved or
-            ' shown with whatever rows were written.
+            ' Any failure while writing cells is passed on to the outer handler, so no partial
+            ' workbook is saved or reported as a success.
             Try
                 For cnt = 0 To DGV.ColumnCount - 1
                     ' Hidden grid columns are skipped, so sheet columns stay packed with no gaps.
@@ -257,7 +266,7 @@ Partial Public Class CLS_Main
                     Rowstart = Rowstart + 1
                 Next
             Catch ex As Exception
-
+                Throw
             End Try
 
             If (sFile <> "") Then
@@ -277,6 +286,15 @@ Partial Public Class CLS_Main
             CurrentThread.CurrentCulture = Old_CurrentThread
             Return True
         Catch ex As Exception
+            CurrentThread.CurrentCulture = Old_CurrentThread
+            If ObjXL IsNot Nothing Then
+                Try
+                    ObjXL.DisplayAlerts = False
+                    ObjXL.Quit()
+                Catch
+                End Try
+                ObjXL = Nothing
+            End If
             ShowError_Handle(ex, ShowError)
             Return False
         End Try
@@ -358,9 +376,13 @@ Partial Public Class CLS_Main
 
                 For J As Integer = 0 To FIELD_ARRAY.Count - 1
                     Name_Field = FIELD_ARRAY(J)
+                    If VALUE_ARRAY(J) Is DBNull.Value Then
+                        Cmd.Parameters.Add(New SqlClient.SqlParameter("@" & Name_Field, DBNull.Value))
+                        Continue For
+                    End If
                     Value_Field = VALUE_ARRAY(J)
-                    ' Every parameter is sent as a string, and a Nothing value becomes an empty
-                    ' string.
+                    ' Every other parameter is sent as a string, and a Nothing value becomes an
+                    ' empty string; DBNull is sent as a database null.
                     Cmd.Parameters.Add(New SqlClient.SqlParameter("@" & Name_Field,
                                    ("" & Value_Field)))
                 Next
@@ -508,8 +530,8 @@ Partial Public Class CLS_Main
 
             Temp_Object = Run_Sql_Reader(Sql_Str, ShowError)
 
+            M2_FIELD_NAME_SP.Clear()
             If Temp_Object.HasRows = True Then
-                M2_FIELD_NAME_SP.Clear()
 
                 Do While Temp_Object.Read
                     ' Only the column name in position 1 is kept; the type columns are read but
@@ -529,9 +551,9 @@ Partial Public Class CLS_Main
                 End If
             Next
 
-            ' The result of this call is not checked, so this method returns True even when the
+            ' The result of this call is checked, so this method returns False when the
             ' procedure fails.
-            Run_Sql_Store_Procedure(Name_Store_Procedure, 0, ShowError)
+            If Not Run_Sql_Store_Procedure(Name_Store_Procedure, 0, ShowError) Then Return False
 
         Catch ex As Exception
             ShowError_Handle(ex, ShowError)

@@ -12,6 +12,7 @@ Namespace Office.Excel
     <ProgId("Excel.Application")>
     Public Class Application
         Public Property Visible As Boolean
+        Public Property DisplayAlerts As Boolean
         Public ReadOnly Property Workbooks As New Workbooks
 
         ''' <summary>Closes the workbooks without saving them.</summary>
