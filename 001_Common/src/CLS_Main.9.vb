@@ -64,12 +64,12 @@ Partial Public Class CLS_Main
                         SH_Store_Procedure = SH_Store_Procedure + vbTab + "@" + .Item("col_name") + "   " + .Item(2)
 
                         If .Item(2) = "varchar" OrElse .Item(2) = "nvarchar" OrElse .Item(2) = "char" OrElse .Item(2) = "binary" OrElse .Item(2) = "nchar" OrElse .Item(2) = "varbinary" Then
-                            ' A length of 0 on nvarchar or varchar becomes (max), so a column
+                            ' A length of 0 on nvarchar, varchar or varbinary becomes (max), so a column
                             ' reported with length 0 is declared as nvarchar(max); any other
                             ' length is copied as given.
                             If .Item(2) = "nvarchar" And .GetValue(3).ToString = "0" Then
                                 SH_Store_Procedure = SH_Store_Procedure & "(max) "
-                            ElseIf .Item(2) = "varchar" And .GetValue(3).ToString = "0" Then
+                            ElseIf (.Item(2) = "varchar" OrElse .Item(2) = "varbinary") And .GetValue(3).ToString = "0" Then
                                 SH_Store_Procedure = SH_Store_Procedure & "(max) "
                             Else
                                 SH_Store_Procedure = SH_Store_Procedure & "(" & .GetValue(3).ToString & ") "
@@ -190,10 +190,13 @@ Partial Public Class CLS_Main
                         IsNotCount_Scale = False
                         Re_Name = .Item("TYPE_NAME")
                         Re_Scale = .Item("PRECISION")
-                        ' These four types take no size; every other type gets PRECISION in
+                        If Re_Name = "decimal" Or Re_Name = "numeric" Then
+                            Re_Scale = Re_Scale & "," & .Item("SCALE").ToString
+                        End If
+                        ' Only character, binary, decimal and numeric types take a size in
                         ' parentheses, so a 50-character nvarchar column becomes "@Name
                         ' nvarchar(50)".
-                        If Re_Name = "bigint" Or Re_Name = "float" Or Re_Name = "int" Or Re_Name = "ntext" Then
+                        If Not (Re_Name = "varchar" Or Re_Name = "nvarchar" Or Re_Name = "char" Or Re_Name = "nchar" Or Re_Name = "binary" Or Re_Name = "varbinary" Or Re_Name = "decimal" Or Re_Name = "numeric") Then
                             IsNotCount_Scale = True
                         End If
 
