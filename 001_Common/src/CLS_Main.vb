@@ -447,7 +447,7 @@ Partial Public Class CLS_Main
                 Dim CMD1 As New SqlClient.SqlCommand(SQL_Reader_CONNECTION_DR1, SQL_CONNECTION2)
                 DR_PUBLIC1 = CMD1.ExecuteReader
             Catch ex As Exception
-                SQL_CONNECTION1.Close()
+                SQL_CONNECTION2.Close()
                 Call ShowError_Handle(ex, ShowError)
                 Return Nothing
             End Try
@@ -474,7 +474,7 @@ Partial Public Class CLS_Main
                 Dim CMD2 As New SqlClient.SqlCommand(SQL_Reader_CONNECTION_DR2, SQL_CONNECTION3)
                 DR_PUBLIC2 = CMD2.ExecuteReader
             Catch ex As Exception
-                SQL_CONNECTION1.Close()
+                SQL_CONNECTION3.Close()
                 Call ShowError_Handle(ex, ShowError)
                 Return Nothing
             End Try
@@ -501,7 +501,7 @@ Partial Public Class CLS_Main
                 Dim CMD3 As New SqlClient.SqlCommand(sqlStr, SQL_CONNECTION4)
                 DR_PUBLIC3 = CMD3.ExecuteReader
             Catch ex As Exception
-                SQL_CONNECTION1.Close()
+                SQL_CONNECTION4.Close()
                 Call ShowError_Handle(ex, ShowError)
                 Return Nothing
             End Try
@@ -552,7 +552,7 @@ Partial Public Class CLS_Main
 
                 Catch ex As Exception
                     System.Windows.Forms.Cursor.Current = Cursors.Default
-                    SQL_CONNECTION1.Close()
+                    OLE_CONNECTION1.Close()
                     _LastErrorMessage = ex.Message & " " & ex.StackTrace
                     Call ShowError_Handle(ex, ShowError)
                     Return Nothing
