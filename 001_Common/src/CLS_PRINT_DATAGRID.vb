@@ -213,7 +213,7 @@ Public Class CLS_PRINT_DATAGRID
         Have_Dgv = _Have_Dgv
         Deleted_Cols = _Deleted_Cols
         Delete_UnVisizble = _Delete_UnVisizble
-        Me.Do_Joda_Adad = True
+        Me.Do_Joda_Adad = _Do_Joda_Adad
         Me.DGV_ARZ = Arze_Har_Radif
         Return True
     End Function
@@ -374,7 +374,7 @@ Public Class CLS_PRINT_DATAGRID
         Current_Page_Row += 1
         While CURRENT_ROW_DGV <= DGV.RowCount - 1
             'چک کنیم که آیا باید صفحه جدید شود یا خیر
-            If Me.Row_AtChange_Insert_Page <> -1 Then Value_Change_At_New_Page = DGV.Item(Me.Row_AtChange_Insert_Page, CURRENT_ROW_DGV).Value
+            If Me.Row_AtChange_Insert_Page <> -1 Then Value_Change_At_New_Page = CStr(IIf(IsDBNull(DGV.Item(Me.Row_AtChange_Insert_Page, CURRENT_ROW_DGV).Value), "", DGV.Item(Me.Row_AtChange_Insert_Page, CURRENT_ROW_DGV).Value))
 
             ' Row_AtChange_Insert_Page is used as a column index. When that column's value differs
             ' from the previous row on this page, the page ends. "XXX" marks the first row of a
@@ -413,7 +413,7 @@ Public Class CLS_PRINT_DATAGRID
                 ' Add_Simicolon_to_Num is applied only to sum and carried-over columns, and only
                 ' to positive values. Zero, negative and empty cells print unchanged.
                 If Me.Is_This_Col_Number(IiColumn) And Do_Joda_Adad Then
-                    If _String <> Nothing Then If Val(_String.Replace(",", "")) > 0 Then _String = CLS_Main.Add_Simicolon_to_Num(Val(_String))
+                    If _String <> Nothing Then If Val(_String.Replace(",", "")) > 0 Then _String = CLS_Main.Add_Simicolon_to_Num(Val(_String.Replace(",", "")))
                 End If
                 DrawCellString(_String, Col_Align, CellTextVerticalAlignment.MiddleAlign, RECT1, True, False, Brushes.White, e.Graphics, Get_font_dg(False))
 
@@ -477,7 +477,7 @@ Public Class CLS_PRINT_DATAGRID
         For Ii = 0 To DGV.ColumnCount - 1
             If InStr(S_Last_Radif, "'" & Ii.ToString & "'") > 0 Then
                 Dim R As Rectangle = GET_RECT_DGV(Ii, CURRENT_ROW_DGV)
-                Dim s As String = DGV.Item(Ii, CURRENT_ROW_DGV - 1).Value
+                Dim s As String = CStr(IIf(IsDBNull(DGV.Item(Ii, CURRENT_ROW_DGV - 1).Value), "", DGV.Item(Ii, CURRENT_ROW_DGV - 1).Value))
                 If Do_Joda_Adad And CLS_Main.IsNumeric(s, "1234567890-. ") Then s = CLS_Main.Add_Simicolon_to_Num(s)
                 DrawCellString(s, CellTextHorizontalAlignment.CentreAlign, CellTextVerticalAlignment.MiddleAlign, R, True, True, Brushes.Silver, e.Graphics, Get_font_dg(False))
             End If
@@ -519,7 +519,7 @@ Public Class CLS_PRINT_DATAGRID
             ' DBNull adds 0 to the total.
             If V_val Is DBNull.Value Then V_val = 0
             Try
-                V_val.ToString.Replace(",", "")
+                If TypeOf V_val Is String Then V_val = CStr(V_val).Replace(",", "")
             Catch ex As Exception
                 V_val = 0
             End Try
@@ -688,7 +688,7 @@ Public Class CLS_PRINT_DATAGRID
     End Function
     Public Function Get_Milimeter(ByVal Inch As Long) As Double
         Dim k As Double
-        k = Inch / 0.39
+        k = Inch * 25.4
         Return Math.Round(k, 3)
     End Function
 
@@ -771,7 +771,9 @@ Public Class CLS_PRINT_DATAGRID
         If Not System.IO.File.Exists(Arm_Path) Then Exit Sub
         Try
             Img = System.Drawing.Image.FromFile(Arm_Path)
-            e.DrawImage(Img, R)
+            Using Img
+                e.DrawImage(Img, R)
+            End Using
         Catch ex As Exception
 
         End Try
