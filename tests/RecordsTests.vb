@@ -214,6 +214,9 @@ Public Class RecordsTests
         Assert.True(d.Save(g, add, False))
         Assert.True(add)
         Assert.Equal("1,a;2,b", Rows("select code, name1 from T_CODING order by id"))
+        ' Save leaves the saved row current; the navigator copies the field when the position moves.
+        Assert.Equal("2", d.GetItem("code").ToString())
+        d.bs.MoveFirst()
         d.bs.MoveLast()
         Assert.Equal("2", t.Text)
         Assert.Equal("", d.GetItem("none", False))

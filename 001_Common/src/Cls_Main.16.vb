@@ -85,15 +85,16 @@ Partial Public Class CLS_Main
 
             ' The connection goes to master, so this session does not hold the target database
             ' open while it is restored.
-            Dim con As New SqlClient.SqlConnection("Integrated Security=" & REC_CONNECTION.IntegratedSecurity & ";Initial Catalog=master;Data Source=" & REC_CONNECTION.server & ";Uid=" & REC_CONNECTION.user & ";Pwd=" & REC_CONNECTION.password & ";")
-            ' WITH REPLACE overwrites any existing database that has the same name.
-            sql = sql & " with replace "
-            con.Open()
-            Dim cmd As New SqlClient.SqlCommand(sql, con)
-            cmd.Parameters.AddWithValue("@dbName", dbName)
-            cmd.Parameters.AddWithValue("@path", PATH)
-            cmd.ExecuteNonQuery()
-            Return True
+            Using con As New SqlClient.SqlConnection("Integrated Security=" & REC_CONNECTION.IntegratedSecurity & ";Initial Catalog=master;Data Source=" & REC_CONNECTION.server & ";Uid=" & REC_CONNECTION.user & ";Pwd=" & REC_CONNECTION.password & ";")
+                ' WITH REPLACE overwrites any existing database that has the same name.
+                sql = sql & " with replace "
+                con.Open()
+                Dim cmd As New SqlClient.SqlCommand(sql, con)
+                cmd.Parameters.AddWithValue("@dbName", dbName)
+                cmd.Parameters.AddWithValue("@path", PATH)
+                cmd.ExecuteNonQuery()
+                Return True
+            End Using
         Catch ex As Exception
             ShowError_Handle(ex, ShowError)
             Return False
@@ -107,21 +108,22 @@ Partial Public Class CLS_Main
     Public Shared Function Check_Ted_Connect(ByVal DB_NAME As String, Optional ByVal ShowError As Boolean = True) As Boolean
         Try
 
-            Dim con As New SqlClient.SqlConnection("Integrated Security=" & REC_CONNECTION.IntegratedSecurity & ";Initial Catalog=master;Data Source=" & REC_CONNECTION.server & ";Uid=" & REC_CONNECTION.user & ";Pwd=" & REC_CONNECTION.password & ";")
-            con.Open()
-            Dim cmd As New SqlClient.SqlCommand("sp_who", con)
-            Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+            Using con As New SqlClient.SqlConnection("Integrated Security=" & REC_CONNECTION.IntegratedSecurity & ";Initial Catalog=master;Data Source=" & REC_CONNECTION.server & ";Uid=" & REC_CONNECTION.user & ";Pwd=" & REC_CONNECTION.password & ";")
+                con.Open()
+                Dim cmd As New SqlClient.SqlCommand("sp_who", con)
+                Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
 
-            Do While dr.Read
-                ' sp_who lists sessions with no database context as NULL, and those rows are
-                ' skipped.
-                If Not IsDBNull(dr.Item("dbname")) Then
-                    If dr.Item("dbname") = DB_NAME Then
-                        Return False
+                Do While dr.Read
+                    ' sp_who lists sessions with no database context as NULL, and those rows are
+                    ' skipped.
+                    If Not IsDBNull(dr.Item("dbname")) Then
+                        If dr.Item("dbname") = DB_NAME Then
+                            Return False
+                        End If
                     End If
-                End If
-            Loop
-            Return True
+                Loop
+                Return True
+            End Using
         Catch ex As Exception
             ShowError_Handle(ex, ShowError)
             Return False
@@ -249,9 +251,10 @@ Partial Public Class CLS_Main
                 ' The position is taken before MovePrevious, because RemoveAt needs the row's
                 ' original index.
                 Dim index = pGrid.bs.Position
+                Dim rowIndex = dt.Rows.IndexOf(CType(pGrid.bs.Current, DataRowView).Row)
                 pGrid.bs.MovePrevious()
                 pGrid.bs.RemoveAt(index)
-                Me.Delete(index, pShowMessageDeleted)
+                If Not Me.Delete(rowIndex, pShowMessageDeleted) Then Return False
             Catch ex As SqlException
                 ShowError_Handle(ex, True)
                 Return False
@@ -270,7 +273,7 @@ Partial Public Class CLS_Main
 
             Try
                 dt.Rows(pIndex).Delete()
-                Me.Save()
+                If Not Me.Save() Then Return False
                 If pShowMessageDeleted Then MessageBox.Show("رکورد حذف شد", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Return True
             Catch ex As SqlException
@@ -297,6 +300,7 @@ Partial Public Class CLS_Main
         Public Function Save() As Boolean
             Me.bs.EndEdit()
             Dim sbErrore As New System.Text.StringBuilder
+            Dim pos = Me.bs.Position
             Me.bs.MoveNext()
             Me.bs.MoveNext()
             Try
@@ -310,6 +314,8 @@ Partial Public Class CLS_Main
                     ' The web service receives the whole DataSet, keyed on "id", and its result
                     ' replaces ds.
                     ds = __WS.Update_T_CODING(ds, WDS.CreateP_All(mSelectSql), mNoeRecord, TableName, "id", "id", "id", "*")
+                    dt = ds.Tables(0)
+                    bs.DataSource = ds.Tables(0)
                 End If
             Catch ex As SqlException
                 ShowError_Handle(ex, True)
@@ -320,8 +326,7 @@ Partial Public Class CLS_Main
             End Try
             ' The position is moved back only after a successful update. On failure it stays two
             ' rows ahead.
-            Me.bs.MovePrevious()
-            Me.bs.MovePrevious()
+            Me.bs.Position = pos
             Return True
         End Function
 
