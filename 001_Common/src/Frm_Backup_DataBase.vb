@@ -116,11 +116,15 @@ Public Class Frm_Backup_DataBase
         prgPercent.Value = 0
         SQL.DisConnect()
         SQL.Connect(REC_CONNECTION.server, REC_CONNECTION.user, REC_CONNECTION.password)
-        With BK
-            .Database = REC_CONNECTION.database
-            .Files = t1.Text
-            .SQLBackup(SQL)
-        End With
+        Try
+            With BK
+                .Database = REC_CONNECTION.database
+                .Files = t1.Text
+                .SQLBackup(SQL)
+            End With
+        Finally
+            SQL.DisConnect()
+        End Try
     End Sub
     ''' <summary>
     ''' The percent goes straight into the progress bar, whose range is 0 to 100.
