@@ -66,7 +66,7 @@ Public Class Frm_GetRamz
     End Function
     Public Function chekdate() As Boolean
         Dim a() As String = t_date.Text.Split("/"c)
-        If a.Length = 0 Then
+        If a.Length = 1 Then
             MessageBox.Show("کاراکتر تاریخ غیر مجاز می باشد لطفا از کنترل پنل تنظیم نموده سپس مجدد وارد برنامه شوید", "", MessageBoxButtons.OK, MessageBoxIcon.Warning, _
       MessageBoxDefaultButton.Button1, MessageBoxOptions.RtlReading)
             Return False
@@ -88,6 +88,7 @@ Public Class Frm_GetRamz
         Else
             l_message.Visible = False
         End If
+        If mFails.ContainsKey(t_code.Text) Then t = mFails(t_code.Text) Else t = 0
         If t = 2 Then
             If ar_list.Contains(t_code.Text) = False Then
                 CLS_Main.Run_Sql("update T_USERS set active=0 where code='" & Val(t_code.Text) & "' ", False, False)
@@ -105,11 +106,13 @@ Public Class Frm_GetRamz
             If mpass <> CLS_Main.CLSHash.Encrypt(t_ramz.Text, "Pas5pr@se", "s@1tValue", "SHA1", 2, "@1B2c3D4e5F6g7H8", 256) Then
                 MessageBox.Show("رمز عبور اشتباه می باشد", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 t += 1
+                mFails(t_code.Text) = t
                 CLS_Main.Set_Focus(t_ramz, 100)
                 Exit Sub
             End If
         Else
             t += 1
+            mFails(t_code.Text) = t
             MessageBox.Show("رمز عبور اشتباه می باشد", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             CLS_Main.Set_Focus(t_ramz, 100)
             Exit Sub
@@ -188,6 +191,7 @@ Public Class Frm_GetRamz
         Return ans
     End Function
     Dim t As Integer = 0
+    Dim mFails As New System.Collections.Generic.Dictionary(Of String, Integer)
     Dim mAnsCap As Double
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
