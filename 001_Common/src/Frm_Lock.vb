@@ -64,7 +64,7 @@ Public Class Frm_Lock
         If Is_Opening Then
             If Me.Opacity < 0.8 Then
                 ' This fades in from 0.1 to 0.8 in 0.05 steps, about 14 ticks.
-                Me.Opacity += "0.05"
+                Me.Opacity += 0.05
             Else
                 Me.Opacity = 0.8
                 Timer1.Enabled = False
@@ -75,7 +75,7 @@ Public Class Frm_Lock
             If Me.Opacity > 0.1 Then
                 ' From 0.8 this takes four ticks, then Close passes FormClosing because Do_Exit is
                 ' set.
-                Me.Opacity -= "0.2"
+                Me.Opacity -= 0.2
             Else
                 Timer1.Enabled = False
                 Me.Close()
