@@ -111,10 +111,12 @@ Public Class Frm_MizKar
     End Sub
 
     Private Sub Frm_MizKar_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Closing only hides the window, so this instance, its items and its bounds are reused
+        ' A user close only hides the window, so this instance, its items and its bounds are reused
         ' when it is shown again.
-        Me.Visible = False
-        e.Cancel = True
+        If e.CloseReason = CloseReason.UserClosing Then
+            Me.Visible = False
+            e.Cancel = True
+        End If
     End Sub
 
     Private Sub Frm_MizKar_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -138,10 +140,10 @@ Public Class Frm_MizKar
         LWidth = GetSetting(My.Application.Info.AssemblyName, "MIZAKR", "Width", Me.Width)
         LHeight = GetSetting(My.Application.Info.AssemblyName, "MIZAKR", "Height", Me.Height)
         Try
-            Me.Left = Val(LLeft)
-            Me.Top = Val(LTop)
             Me.Width = Val(LWidth)
             Me.Height = Val(LHeight)
+            Me.Left = Val(LLeft)
+            Me.Top = Val(LTop)
         Catch ex As Exception
 
         End Try
