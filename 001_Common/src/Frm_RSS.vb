@@ -38,13 +38,15 @@ Public Class Frm_RSS
                 tsCboFeeds.Items.Add(reader.Item("name1").ToString)
             Loop
         End If
+        reader.Close()
     End Sub
 
     ''' <summary>
-    ''' Closing is cancelled and the window only hides, so the same instance with its tree and
+    ''' When the user closes it, closing is cancelled and the window only hides, so the same instance with its tree and
     ''' browser page is reused the next time it is shown.
     ''' </summary>
     Private Sub Frm_MizKar_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason <> CloseReason.UserClosing Then Exit Sub
         Me.Visible = False
         e.Cancel = True
     End Sub
@@ -77,7 +79,7 @@ Public Class Frm_RSS
         Catch ex As Exception
             ShowError_Handle(ex, True)
         End Try
-        Clipboard.SetText(" L: " & L & " T: " & T & " W: " & W & " H: " & H)
+        Debug.WriteLine(" L: " & L & " T: " & T & " W: " & W & " H: " & H)
     End Sub
 
     Sub SaveSettingRSS()
