@@ -25,7 +25,7 @@ Public Class Frm_Restore_Database
         If Check_Text() = False Then Exit Sub
         Dim Ms As MsgBoxResult
         ' DefaultButton2 makes No the default, so pressing Enter never confirms the restore.
-        Ms = MsgBox("آیا برای بازیابی نسخه پشتیبان از فایل " & vbCr & vbCr & T_Path.Text & vbCr & vbCr & "مطمئن هستید؟", MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "")
+        Ms = MsgBox("آیا برای بازیابی نسخه پشتیبان از فایل " & vbCr & vbCr & T_Path.Text & vbCr & vbCr & "مطمئن هستید؟", MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.MsgBoxRight + MsgBoxStyle.YesNo, "")
         If Ms = MsgBoxResult.No Then Exit Sub
         ' If the registry write fails, no restore is scheduled and the program keeps running.
         If Save_Restor_To_Registery() = False Then Exit Sub
