@@ -30,7 +30,7 @@ Partial Public Class CLS_Main
                             Case "Double"
                                 FS2 = " float "
                             Case "Byte[]"
-                                FS2 = " varbinary(8000) "
+                                FS2 = " varbinary(MAX) "
                             Case "Bit"
                                 FS2 = " bit "
                             Case Else
@@ -46,7 +46,7 @@ Partial Public Class CLS_Main
                     sbSQL.Append(")")
                     sql = sbSQL.ToString()
                     sql = sql.Replace("/", "_").Replace("\", "_")
-                    Dim IsBulkTrue As Boolean = SQLServerBulkCopy(dt, sql, tableName, connectionString)
+                    Dim IsBulkTrue As Boolean = SQLServerBulkCopy(dt, sql, tableName.Replace("/", "_").Replace("\", "_"), connectionString)
                     If (Not IsBulkTrue) Then
                         ErrorDescription = ErrorDescription & " " & vbCr & vbLf
                         ErrorDescription = ErrorDescription & "There was an error!"
@@ -80,6 +80,7 @@ Partial Public Class CLS_Main
                     Throw New ArgumentOutOfRangeException("This method is only for SQL Server Engines")
                 End If
             Catch ex As Exception
+                ShowError_Handle(ex, True)
                 Return False
             End Try
         End Function
