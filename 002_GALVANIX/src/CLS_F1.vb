@@ -2,12 +2,12 @@ Imports System.Windows.Forms
 Public Class CLS_F1
     Public Shared TOL_CODE_KOL, TOL_CODE_MOIN, TOL_CODE_TAFZ, TOL_ADAD, TOL_ASHAR As Integer
     Public Shared Sub Select_txt(ByVal t1)
-        t1.SelStart = 0
-        t1.SelLength = Len(t1)
-        t1.BackColor = 12648384
+        t1.SelectionStart = 0
+        t1.SelectionLength = Len(t1.Text)
+        t1.BackColor = Drawing.ColorTranslator.FromOle(12648384)
     End Sub
     Public Shared Sub DeSelect_txt(ByVal t1)
-        t1.BackColor = Drawing.ColorTranslator.ToOle(Drawing.Color.White)
+        t1.BackColor = Drawing.Color.White
     End Sub
     ''' <summary>
     ''' Returns the character to accept, or an empty string to reject the key. Thousand separators
@@ -80,9 +80,9 @@ Public Class CLS_F1
                 ' the final check only while that part is shorter than Tol_adad.
                 Dim leng_ashar As Integer = Text_Box.SelectionStart
                 If start > 0 Then
-                    left = Microsoft.VisualBasic.Left(New_txt, start - 1)
+                    left = Replace(Microsoft.VisualBasic.Left(Text_Box.Text, start - 1), ",", "")
                 End If
-                mtedad_asshar = Microsoft.VisualBasic.Right(New_txt, (New_txt.Length - start))
+                mtedad_asshar = Replace(Microsoft.VisualBasic.Right(Text_Box.Text, (Text_Box.Text.Length - start)), ",", "")
                 If leng_ashar > start - 1 Then
                     If mtedad_asshar.Length < Tol_adad Then GoTo [continue]
                     Exit Try
@@ -218,7 +218,7 @@ Public Class CLS_F1
     Public Shared Sub Clear_Control(ByVal Ctrl_To_Clear As Control, Optional ByVal Clear_Cmbo As Boolean = True)
         ' Any Tag containing "skip", in any case, leaves the control unchanged.
         If InStr(Ctrl_To_Clear.Tag, "skip", vbTextCompare) = 0 Then
-            If TypeOf Ctrl_To_Clear Is RALDATEC_TextBox Then
+            If TypeOf Ctrl_To_Clear Is RALDATEC_TextBox AndAlso CType(Ctrl_To_Clear, RALDATEC_TextBox).U_Type_Text <> GALVANIX.Get_Noe._Date AndAlso CType(Ctrl_To_Clear, RALDATEC_TextBox).U_Type_Text <> GALVANIX.Get_Noe._Date_Miladi Then
                 Ctrl_To_Clear.Text = ""
             ElseIf TypeOf Ctrl_To_Clear Is CheckBox Then
                 Dim Chk_Ctrl As CheckBox
@@ -302,7 +302,7 @@ Public Class CLS_F1
         milarbanj = " ميليون"
         milarbanm = "ميليارد"
         basbanm = "ميليارد"
-        basbanj = "ميليارد"
+        basbanj = "تريليون"
         tmp = ""
         mytext = Val(x)
         ' Each length splits off the leading group, spells it recursively, adds the scale word,
@@ -402,7 +402,7 @@ Public Class CLS_F1
                     tmp = " و " & FZS(mytextad6)
                 End If
                 Dim mytextad13 As String = Microsoft.VisualBasic.Int(Microsoft.VisualBasic.Left(mytext, 1))
-                tmp = FZS(mytextad13) & basbanm & tmp
+                tmp = FZS(mytextad13) & basbanj & tmp
             Case 14
                 If Val(Microsoft.VisualBasic.Right(mytext, 12)) > 0 Then
                     Dim mytextad6 As String = Microsoft.VisualBasic.Right(mytext, 12)
