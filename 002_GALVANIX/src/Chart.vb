@@ -178,9 +178,9 @@ Public Class Chart
                 Case "XY"
                     PSeri.Points.AddXY(CDbl(i + 1), dtt(i))
                 Case "Y"
-                    PSeri.Points.AddY(i + 1, dtt(i))
+                    PSeri.Points.AddY(dtt(i))
                 Case Else
-                    PSeri.Points.AddY(i + 1, dtt(i))
+                    PSeri.Points.AddY(dtt(i))
             End Select
         Next
         Return dtt
