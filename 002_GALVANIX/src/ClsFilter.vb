@@ -161,7 +161,7 @@ Public Class ClsFilter
         ElseIf cstDataType = ClsFilter.enuDataTypes.cstNumber Then
             ' Val reads only the leading number and gives 0 when there is none, so "12abc" gives
             ' 12 and "abc" gives 0.
-            vcCondition = vcFieldName & " " & GetOperatorSign(cstOperator) & " " & Val(vcData).ToString
+            vcCondition = vcFieldName & " " & GetOperatorSign(cstOperator) & " " & Val(vcData).ToString(System.Globalization.CultureInfo.InvariantCulture)
 
         Else
             If cstOperator = ClsFilter.enuOperators.cstLike Then
