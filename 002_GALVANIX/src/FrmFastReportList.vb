@@ -122,8 +122,9 @@ Public Class FrmFastReportList
             Me.dtData.Columns(i).ColumnName = CLS_Main.OKSTR(Me.dtData.Columns(i).ColumnName)
         Next
 
+        If Me.fsReport IsNot Nothing Then Me.fsReport.Dispose()
         Me.fsReport = New FastReport.Report
-        Me.fsReport = FastReport.Report.FromString(Obj.vcReport)
+        Me.fsReport.LoadFromString(Obj.vcReport)
         Me.fsReport.FileName = Obj.vcName
         Me.fsReport.RegisterData(Me.dtData.DataSet, Me.dtData.TableName)
         ' Enabled so the layout can bind to the grid data.
@@ -151,8 +152,9 @@ Public Class FrmFastReportList
             Me.dtData.Columns(i).ColumnName = CLS_Main.OKSTR(Me.dtData.Columns(i).ColumnName)
         Next
 
+        If Me.fsReport IsNot Nothing Then Me.fsReport.Dispose()
         Me.fsReport = New FastReport.Report
-        Me.fsReport = FastReport.Report.FromString(Obj.vcReport)
+        Me.fsReport.LoadFromString(Obj.vcReport)
         Me.fsReport.FileName = Obj.vcName
         Me.fsReport.RegisterData(Me.dtData.DataSet, Me.dtData.TableName)
         Me.fsReport.GetDataSource(Me.dtData.TableName).Enabled = True

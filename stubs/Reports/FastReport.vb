@@ -59,6 +59,10 @@ Namespace FastReport
             Return New Report With {.Layout = If(s, "")}
         End Function
 
+        Public Sub LoadFromString(s As String)
+            Layout = If(s, "")
+        End Sub
+
         Public Function SaveToString() As String
             Return Layout
         End Function
