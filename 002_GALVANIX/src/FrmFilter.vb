@@ -212,6 +212,20 @@ Public Class FrmFilter
         SetConditionString()
     End Sub
 
+    Protected Overrides Sub OnVisibleChanged(ByVal e As System.EventArgs)
+        If _dtFilter IsNot Nothing Then
+            RemoveHandler _dtFilter.RowChanged, AddressOf _dtFilter_RowChanged
+            RemoveHandler _dtFilter.RowDeleted, AddressOf _dtFilter_RowDeleted
+            RemoveHandler _dtFilter.TableCleared, AddressOf _dtFilter_TableCleared
+            If Me.Visible Then
+                AddHandler _dtFilter.RowChanged, AddressOf _dtFilter_RowChanged
+                AddHandler _dtFilter.RowDeleted, AddressOf _dtFilter_RowDeleted
+                AddHandler _dtFilter.TableCleared, AddressOf _dtFilter_TableCleared
+            End If
+        End If
+        MyBase.OnVisibleChanged(e)
+    End Sub
+
     ''' <summary>
     ''' cbo is late bound so one routine serves both ListBox and ComboBox. Display and value members
     ''' are set before DataSource, so the binding uses them from the start.
