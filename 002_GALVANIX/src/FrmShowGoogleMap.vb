@@ -47,37 +47,28 @@ Public Class FrmShowGoogleMap
 
         Me.FormBorderStyle = FormBorderStyle.None
         Me.MenuStrip1.Visible = False
-        ' Alt+PrintScreen copies the active window to the clipboard; the frame and menu are hidden
+        ' The form's area on screen is copied into a picture; the frame and menu are hidden
         ' first so the picture holds only the map.
-        SendKeys.Send("%{PRTSC}")
+        Me.Refresh()
+        Dim capture As New System.Drawing.Bitmap(Me.ClientSize.Width, Me.ClientSize.Height)
+        Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(capture)
+            g.CopyFromScreen(Me.PointToScreen(System.Drawing.Point.Empty), System.Drawing.Point.Empty, Me.ClientSize)
+        End Using
 
         Dim FileBrowse As New SaveFileDialog
         FileBrowse.Filter = "jpeg files|*.jpeg"
         If FileBrowse.ShowDialog(Me) = DialogResult.OK Then
 
             Try
-                ' Lets queued keystrokes and repaints run before the clipboard is read.
-                Application.DoEvents()
-                Dim objImage As Clipboard
-                Dim objData As IDataObject
-                objData = objImage.GetDataObject()
-
-                ' Without bitmap data on the clipboard, no file is written.
-                If objData.GetDataPresent(GetType(System.Drawing.Bitmap)) Then
-                    Dim clipBoardImage As Bitmap
-                    clipBoardImage = objData.GetData(GetType(System.Drawing.Bitmap))
-                    clipBoardImage.Save(FileBrowse.FileName, ImageFormat.Jpeg)
-                End If
-                ' Replaces the clipboard content so the capture is not left behind.
-                objImage.SetDataObject(0)
-
+                capture.Save(FileBrowse.FileName, ImageFormat.Jpeg)
             Catch ex As Exception
-
+                MessageBox.Show(Me, ex.Message)
             End Try
         End If
+        capture.Dispose()
 
 
-        ' Runs whether the dialog was cancelled or saving threw, since the Try swallows every
+        ' Runs whether the dialog was cancelled or saving threw, since the Try catches every
         ' exception.
         Me.FormBorderStyle = FormBorderStyle.Sizable
         Me.MenuStrip1.Visible = True
