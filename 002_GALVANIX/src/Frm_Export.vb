@@ -67,6 +67,7 @@ Public Class Frm_Export
 
         If save.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Function
 
+        Dim w As IO.StreamWriter = Nothing
         Try
             tool_lbl.Text = "در حال پردازش..."
             Call FILL_AR_CHARS()
@@ -84,7 +85,7 @@ Public Class Frm_Export
                 Case Else
                     myencod = System.Text.Encoding.Default
             End Select
-            Dim w As New IO.StreamWriter(save.FileName, False, myencod)
+            w = New IO.StreamWriter(save.FileName, False, myencod)
             Dim deli As String
             Select Case cmb_noe_dele.SelectedIndex
                 Case 0
@@ -102,11 +103,12 @@ Public Class Frm_Export
             p1.Maximum = _dg.Dgv.Rows.Count
             p1.Value = 0
             For R As Integer = 0 To _dg.Dgv.Rows.Count - 1
+                ' The new-row placeholder holds no data and is not written.
+                If _dg.Dgv.Rows(R).IsNewRow Then Continue For
                 sLine = ""
                 For C As Integer = 0 To _dg.Dgv.Columns.Count - 1
-                    ' A cell whose Value is Nothing makes ToString fail, and the whole export then
-                    ' ends in the error handler.
-                    sLine = sLine & _dg.Dgv.Item(C, R).Value.ToString & deli
+                    ' A cell whose Value is Nothing is written as an empty field.
+                    sLine = sLine & Convert.ToString(_dg.Dgv.Item(C, R).Value) & deli
                 Next
                 ' Drops the trailing delimiter, which is always one character. For example, "a,b,"
                 ' becomes "a,b". The line is empty only when the grid has no columns.
@@ -131,6 +133,8 @@ Public Class Frm_Export
         Catch ex As Exception
             ShowError_Handle(ex, True)
 
+        Finally
+            If w IsNot Nothing Then w.Dispose()
         End Try
 
     End Function
@@ -174,7 +178,7 @@ Public Class Frm_Export
         Dim theBitMap As New Bitmap(_dg.Dgv.Width, _dg.Dgv.Height)
         _dg.Dgv.DrawToBitmap(theBitMap, New Rectangle(0, 0, _dg.Dgv.Width, _dg.Dgv.Height))
         e.Graphics.DrawImage(theBitMap, 0, 0)
-        theBitMap.Save(sFilePath)
+        theBitMap.Save(sFilePath, System.Drawing.Imaging.ImageFormat.Bmp)
         theBitMap.Dispose()
     End Sub
 
