@@ -9,6 +9,8 @@ Public Class Frm_FormatCell
             ' "N" plus the place count is the stored format; 2 places gives "N2" and the sample
             ' "12345.00".
             MFormatString = "N" & PDecimal
+        Else
+            MFormatString = ""
         End If
         t_sample.Text = PSample
         t_null_value.Text = PNull
