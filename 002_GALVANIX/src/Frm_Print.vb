@@ -45,10 +45,9 @@ Public Class Frm_Print
         ' Position i in all three lists is the index that Chap and the saved strings use. Saved
         ' settings are positional, so they depend on the grid's column count and order.
         For i As Integer = 0 To Me._Grid.Dgv.ColumnCount - 1
-            Dim j As Integer = Me._Grid.Dgv.Columns(i).DisplayIndex
-            Me.chl_delete.Items.Add(Me._Grid.Dgv.Columns(j).HeaderText)
-            Me.chl_sum.Items.Add(Me._Grid.Dgv.Columns(j).HeaderText)
-            Me.chl_last_row.Items.Add(Me._Grid.Dgv.Columns(j).HeaderText)
+            Me.chl_delete.Items.Add(Me._Grid.Dgv.Columns(i).HeaderText)
+            Me.chl_sum.Items.Add(Me._Grid.Dgv.Columns(i).HeaderText)
+            Me.chl_last_row.Items.Add(Me._Grid.Dgv.Columns(i).HeaderText)
         Next
     End Sub
     Public Sub GetPrinter()
@@ -398,6 +397,7 @@ Public Class Frm_Print
         Else
             Add_record = True
         End If
+        mSql.Close()
     End Sub
 
     Private Sub chl_delete_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles chl_delete.LostFocus
