@@ -75,11 +75,11 @@ Public Class Frm_Replace
         End If
         Dim value As Integer
         ' Any nonzero length counts as True.
-        If Mrich.SelectedText.Length Then ' Only replace if something is slected.
+        If Mrich.SelectedText.Length AndAlso String.Compare(Mrich.SelectedText, txtSearchTerm.Text, Not chkMatchCase.Checked) = 0 Then ' Only replace if something is slected.
             Mrich.SelectedText = txtReplacementText.Text
         End If
-        ' Same +2 offset, taken from wherever the selection sits after the replacement.
-        Dim start As Integer = Mrich.SelectionStart + 2
+        ' +1 converts the 0-based caret, which sits after any replacement, to an InStr position.
+        Dim start As Integer = Mrich.SelectionStart + 1
         Dim method As CompareMethod = CompareMethod.Text
         If chkMatchCase.Checked Then
             method = CompareMethod.Binary
@@ -99,13 +99,22 @@ Public Class Frm_Replace
         If sw = False Then
             Return
         End If
-        ' Saved because assigning Rtf resets the selection; the old offsets are put back
+        ' Saved because each replacement moves the selection; the old offsets are put back
         ' unchanged.
         Dim start As Integer = Mrich.SelectionStart
         Dim len As Integer = Mrich.SelectionLength
-        ' Works on the RTF source, always case-sensitive whatever Match Case says, with both terms
+        ' Works on the visible text, always case-sensitive whatever Match Case says, with both terms
         ' trimmed.
-        Mrich.Rtf = Replace(Mrich.Rtf, Trim(txtSearchTerm.Text), Trim(txtReplacementText.Text), 1, , CompareMethod.Binary)
+        Dim term As String = Trim(txtSearchTerm.Text)
+        Dim repl As String = Trim(txtReplacementText.Text)
+        If term.Length > 0 Then
+            Dim pos As Integer = Mrich.Find(term, 0, RichTextBoxFinds.MatchCase)
+            While pos >= 0
+                Mrich.Select(pos, term.Length)
+                Mrich.SelectedText = repl
+                pos = Mrich.Find(term, pos + repl.Length, RichTextBoxFinds.MatchCase)
+            End While
+        End If
         Mrich.SelectionStart = start
         Mrich.SelectionLength = len
         If MForm IsNot Nothing Then
