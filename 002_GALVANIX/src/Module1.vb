@@ -10,8 +10,8 @@ Module Module1
     Public Declare Function GetAsyncKeyState Lib "user32" (ByVal vKey As Int32) As Int16
 
 
-    Public Declare Sub keybd_event Lib "user32" (ByVal bVk As Byte, ByVal bScan As Byte, ByVal dwFlags As Int64, ByVal dwExtraInfo As Int64)
-    Public Declare Function AnimateWindow Lib "user32" (ByVal hwnd As Int64, ByVal dwTime As Int64, ByVal dwflags As Int64) As Boolean
+    Public Declare Sub keybd_event Lib "user32" (ByVal bVk As Byte, ByVal bScan As Byte, ByVal dwFlags As Int32, ByVal dwExtraInfo As Int32)
+    Public Declare Function AnimateWindow Lib "user32" (ByVal hwnd As Int32, ByVal dwTime As Int32, ByVal dwflags As Int32) As Boolean
     Public Declare Function ActivateKeyboardLayout Lib "user32" (ByVal HKL As Int32, ByVal flags As Int32) As Int32
     <DllImport("gdi32.dll", EntryPoint:="BitBlt", CharSet:=CharSet.Auto, SetLastError:=True)> _
     Private Function BitBlt(ByVal pHdc As IntPtr, ByVal iX As Int32, ByVal iY As Int32, ByVal iWidth As Int32, ByVal iHeight As Int32, _
@@ -126,7 +126,7 @@ Module Module1
     Function TranslucentForm(ByRef frm As Form, ByRef TranslucenceLevel As Byte) As Boolean
         'Make the form layered by changing the window style - this is done by
         'using the SetWindowLong function
-        SetWindowLong(frm.Handle.ToInt32, GWL_EXSTYLE, WS_EX_LAYERED)
+        SetWindowLong(frm.Handle.ToInt32, GWL_EXSTYLE, GetWindowLong(frm.Handle.ToInt32, GWL_EXSTYLE) Or WS_EX_LAYERED)
         'change the opacity of the layered window by calling SetLayeredWindowsAttributes
         SetLayeredWindowAttributes(frm.Handle.ToInt32, 0, TranslucenceLevel, LWA_ALPHA)
         'check the error code
@@ -204,8 +204,8 @@ Module Module1
     End Function
     ''' <summary>
     ''' The connection is left open so the caller can read DR_PUBLIC. The next call closes it, which
-    ''' ends any reader still in use. Errors are swallowed, and DR_PUBLIC then keeps its previous
-    ''' value.
+    ''' ends any reader still in use. Errors are shown in a message, and DR_PUBLIC is then
+    ''' Nothing.
     ''' </summary>
     Public Sub Run_Sql_Reader(ByVal SQL_Reader_CONNECTION2 As String, Optional ByVal PConnection As SqlClient.SqlConnection = Nothing)
         Try
@@ -224,7 +224,13 @@ Module Module1
                 DR_PUBLIC = reader.ExecuteReader()
             End If
         Catch ex As Exception
-            SQL_CONNECTION2.Close()
+            DR_PUBLIC = Nothing
+            If PConnection Is Nothing Then
+                SQL_CONNECTION2.Close()
+            Else
+                PConnection.Close()
+            End If
+            MsgBox("Error in Run_Sql_Reader ... " & ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
     End Sub
     ''' <summary>
@@ -463,9 +469,11 @@ Module Module1
         BitBlt(oDC, 0, 0, dg.ClientSize.Width, dg.ClientSize.Height, oSource, 0, 0, SRC)
         oU.ReleaseHdc(oSource)
         oG.ReleaseHdc(oDC)
+        oG.Dispose()
+        oU.Dispose()
 
-        If sFilePath = "" Then Exit Sub
-        oB.Save(sFilePath, System.Drawing.Imaging.ImageFormat.Bmp)
+        If sFilePath <> "" Then oB.Save(sFilePath, System.Drawing.Imaging.ImageFormat.Bmp)
+        oB.Dispose()
     End Sub
     ''' <summary>
     ''' Counts the decimal places after a dot, whatever the culture. "12.50" gives 2 because
