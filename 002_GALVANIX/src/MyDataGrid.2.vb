@@ -180,9 +180,10 @@ Partial Public Class MyDataGrid
                 ' The result of the call above selects how the column range is read.
                 Select Case T_ComaColumns
                     Case 1
-                        ' Only the property text is rewritten here. This call still builds columns
-                        ' A through Z.
+                        ' The given letter is the start bound, and columns are built from it
+                        ' through Z.
                         U_TedColumns = Columns.Replace("-", "")
+                        Start_Columns = U_TedColumns
                         U_TedColumns = U_TedColumns & "-Z"
                     Case 0
                         ' The property is set to "A-Z" and the default range A to Z is built.
