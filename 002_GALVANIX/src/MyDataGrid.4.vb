@@ -30,7 +30,7 @@ Partial Public Class MyDataGrid
             Ar_Avg.Add(0)
             ' Starts at Double.MaxValue so the first value read always replaces it.
             Ar_Min.Add(Double.MaxValue)
-            Ar_Max.Add(0)
+            Ar_Max.Add(Double.MinValue)
 
         Next
 
@@ -98,9 +98,9 @@ Partial Public Class MyDataGrid
 
             If COLS_SUM.Contains(col) Then
                 Try
-                    ' Integer division truncates the average, so a sum of 7 over 2 rows stores 3,
-                    ' not 3.5.
-                    val1 = Val(Ar_Sum.Item(col)) \ Dgv.RowCount
+                    ' Floating-point division keeps the fraction, so a sum of 7 over 2 rows stores
+                    ' 3.5.
+                    val1 = Val(Ar_Sum.Item(col)) / Dgv.RowCount
                 Catch ex As Exception
 
                 End Try
@@ -110,10 +110,13 @@ Partial Public Class MyDataGrid
                     Ar_Avg.Item(col) = 0
                 End If
 
-                ' MaxValue is still there only when no row was read, so the minimum is shown as 0
-                ' instead.
+                ' MaxValue and MinValue are still there only when no row was read, so the minimum
+                ' and maximum are shown as 0 instead.
                 If Ar_Min.Item(col) = Double.MaxValue Then
                     Ar_Min.Item(col) = 0
+                End If
+                If Ar_Max.Item(col) = Double.MinValue Then
+                    Ar_Max.Item(col) = 0
                 End If
 
                 ' Summary column indexes match grid column indexes because Set_Cols adds one
@@ -182,6 +185,8 @@ Partial Public Class MyDataGrid
 
         If COLS Is Nothing Then Exit Sub
         COLS_SUM = New ArrayList
+        dgv_sum.Rows.Clear()
+        dgv_sum.Columns.Clear()
 
         Dim Ctl As New Object
         Dim SearchCount As Integer = 0
@@ -376,6 +381,7 @@ Partial Public Class MyDataGrid
                 Return dt_main
             Catch ex As Exception
                 MsgBox("Error in Get_DataTable ... " & ex.Message, MsgBoxStyle.Critical, "Error")
+                If PConnection Is Nothing AndAlso SQL_CONNECTION IsNot Nothing Then SQL_CONNECTION.Close()
                 Return dt_main
             End Try
 
