@@ -152,6 +152,17 @@ Partial Public Class MyDataGrid
                     ' and 4 rows up.
                     Dim DRow As Integer = Dgv.CurrentCell.ColumnIndex - MCopy(UBound(MCopy)).ColumnIndex
                     Dim DCol As Integer = Dgv.CurrentCell.RowIndex - MCopy(UBound(MCopy)).RowIndex
+                    ' Source contents are taken before any target is written.
+                    Dim SVal(UBound(MCopy)) As Object
+                    Dim SStyle(UBound(MCopy)) As DataGridViewCellStyle
+                    Dim STag(UBound(MCopy)) As Object
+                    For i As Integer = 0 To MCopy.Length - 1
+                        If Not MCopy(i) Is Nothing Then
+                            SVal(i) = MCopy(i).Value
+                            SStyle(i) = MCopy(i).Style
+                            STag(i) = MCopy(i).Tag
+                        End If
+                    Next
                     For i As Integer = 0 To MCopy.Length - 1
                         If Not MCopy(i) Is Nothing Then
                             RowIndex = MCopy(i).ColumnIndex + DRow
@@ -160,13 +171,13 @@ Partial Public Class MyDataGrid
                                 ' After a column-header copy, values go down the current column
                                 ' with the buffer position as the row number.
                                 If Mheader Then
-                                    Dgv(Rowno, i).Value = MCopy(i).Value
-                                    Dgv(Rowno, i).Style = MCopy(i).Style
-                                    Dgv(Rowno, i).Tag = MCopy(i).Tag
+                                    Dgv(Rowno, i).Value = SVal(i)
+                                    Dgv(Rowno, i).Style = SStyle(i)
+                                    Dgv(Rowno, i).Tag = STag(i)
                                 Else
-                                    Dgv(RowIndex, ColIndex).Value = MCopy(i).Value
-                                    Dgv(RowIndex, ColIndex).Style = MCopy(i).Style
-                                    Dgv(RowIndex, ColIndex).Tag = MCopy(i).Tag
+                                    Dgv(RowIndex, ColIndex).Value = SVal(i)
+                                    Dgv(RowIndex, ColIndex).Style = SStyle(i)
+                                    Dgv(RowIndex, ColIndex).Tag = STag(i)
                                 End If
 
 
@@ -182,7 +193,7 @@ Partial Public Class MyDataGrid
                             Try
                                 ' A cut clears its source cells only at paste time, after each
                                 ' value has been written to the target.
-                                If LastOpr = 2 Then
+                                If LastOpr = 2 AndAlso Not IsPasteTarget(MCopy(i).ColumnIndex, MCopy(i).RowIndex, DRow, DCol, Rowno) Then
                                     Dgv(MCopy(i).ColumnIndex, MCopy(i).RowIndex).Value = ""
                                 End If
                             Catch ex As Exception
@@ -201,6 +212,19 @@ Partial Public Class MyDataGrid
             MessageBox.Show(ex.Message & ChrW(13) & ex.StackTrace, "Error In CopyCutPaste", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
         Return True
+    End Function
+
+    Private Function IsPasteTarget(ByVal Col As Integer, ByVal Row As Integer, ByVal DRow As Integer, ByVal DCol As Integer, ByVal Rowno As Integer) As Boolean
+        For j As Integer = 0 To MCopy.Length - 1
+            If Not MCopy(j) Is Nothing Then
+                If Mheader Then
+                    If Col = Rowno AndAlso Row = j Then Return True
+                ElseIf Col = MCopy(j).ColumnIndex + DRow AndAlso Row = MCopy(j).RowIndex + DCol Then
+                    Return True
+                End If
+            End If
+        Next
+        Return False
     End Function
 
     Private Sub m2_copy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m2_copy.Click
