@@ -85,13 +85,13 @@ Partial Public Class MyDataGrid
                 Case "system.double", "system.int64", "system.int32", "system.int16"
                     ' Prefixing an empty string makes the expression concatenate, turning the
                     ' number into text so LIKE can match digits, e.g. typing 12 matches 3120.
-                    STR += "''+[" & c.Name & "] like '%" & txt.Text.Replace("]", "").Replace("'", "").Replace("[", "") & "%'"
+                    STR += "''+[" & c.Name & "] like '%" & txt.Text.Replace("]", "").Replace("'", "").Replace("[", "").Replace("*", "[*]").Replace("%", "[%]") & "%'"
                 Case "system.string"
                     ' Brackets and single quotes are removed because they would close the column
                     ' name or the quoted pattern.
-                    STR += "[" & c.Name & "] like '%" & txt.Text.Replace("]", "").Replace("'", "").Replace("[", "") & "%'"
+                    STR += "[" & c.Name & "] like '%" & txt.Text.Replace("]", "").Replace("'", "").Replace("[", "").Replace("*", "[*]").Replace("%", "[%]") & "%'"
                 Case Else
-                    STR += "[" & c.Name & "] like '%" & txt.Text.Replace("]", "").Replace("'", "").Replace("[", "") & "%'"
+                    STR += "[" & c.Name & "] like '%" & txt.Text.Replace("]", "").Replace("'", "").Replace("[", "").Replace("*", "[*]").Replace("%", "[%]") & "%'"
             End Select
 
         Next
