@@ -81,15 +81,16 @@ Partial Public Class MyDataGrid
 
     End Sub
 
+    Private _zoomWheelDelta As Integer = 2
     Sub zzzz()
-        Dim n As Integer = 2
-        Dim size As Integer = Dgv.RowTemplate.Height + (n / 120) * 2
+        Dim n As Integer = _zoomWheelDelta
+        Dim size As Integer = Math.Max(Dgv.RowTemplate.MinimumHeight, Dgv.RowTemplate.Height + (n / 120) * 2)
         Dgv.RowTemplate.Height = size
         For Each row As DataGridViewRow In Dgv.Rows
             row.Height = size
         Next
         For Each col As DataGridViewColumn In Dgv.Columns
-            col.Width += (n / 120) * 40
+            col.Width = Math.Max(col.MinimumWidth, col.Width + (n / 120) * 40)
         Next
         Dim fnt As Font
         Try
@@ -103,6 +104,7 @@ Partial Public Class MyDataGrid
     End Sub
     Private Sub DataGridView1_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Dgv.MouseWheel
         If My.Computer.Keyboard.CtrlKeyDown Then
+            _zoomWheelDelta = e.Delta
             zzzz()
         End If
 
@@ -168,7 +170,7 @@ Partial Public Class MyDataGrid
     Private Sub Dgv_DataBindingComplete(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewBindingCompleteEventArgs) Handles Dgv.DataBindingComplete
         Cursor.Current = Cursors.Default
         ' Elapsed time is shown in seconds, for example 1500 ticks shows "1.5".
-        _t2 = Environment.TickCount : tool_time.Text = CStr((_t2 - _t1) / 1000)
+        If _t1 <> -1 Then _t2 = Environment.TickCount : tool_time.Text = CStr((_t2 - _t1) / 1000)
         SetRowNumber()
         ' Back to idle, so the next binding is timed again and cell edits update sums.
         _t1 = -1
@@ -228,12 +230,12 @@ Partial Public Class MyDataGrid
                 End If
 
 
-                ' Only the last step is stored. On load it is replayed once on top of the 8 pt
-                ' reset, so the stored values must describe one step from 8 pt.
+                ' The resulting offset from 8 pt is stored. On load it is replayed once on top of
+                ' the 8 pt reset, so the stored values must describe one step from 8 pt.
                 SaveSetting(My.Application.Info.AssemblyName.ToLower, GetAppName, "ZoomSize", _
-CStr(pSize))
+CStr(CInt(Math.Abs(newStyle.Font.Size - 8))))
                 SaveSetting(My.Application.Info.AssemblyName.ToLower, GetAppName, "ZoomPlus", _
-                CStr(IIf(pPlus, "1", "0")))
+                CStr(IIf(newStyle.Font.Size >= 8, "1", "0")))
 
                 SetHeaderHeigth()
             End If
@@ -340,7 +342,7 @@ CStr(pSize))
     End Sub
 
     Private Sub a_SplitterMoved(ByVal sender As System.Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles a.SplitterMoved
-        SaveSetting(My.Application.Info.AssemblyName.ToLower, GetAppName, "DistanceY", CStr(e.Y))
+        SaveSetting(My.Application.Info.AssemblyName.ToLower, GetAppName, "DistanceY", CStr(a.SplitterDistance))
         SaveSetting(My.Application.Info.AssemblyName.ToLower, GetAppName, "DistanceX", CStr(e.X))
     End Sub
     Private Sub Dgv_RowHeadersWidthChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Dgv.RowHeadersWidthChanged
@@ -398,7 +400,8 @@ CStr(pSize))
 
     Private Sub Dgv_CellFormatting(ByVal sender As Object, _
         ByVal args As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles Dgv.CellFormatting
-        If args.RowIndex = 0 Then Exit Sub
+        If args.RowIndex <= 0 Then Exit Sub
+        If args.ColumnIndex < 0 Then Exit Sub
         If U_ColumnForGroupingIndex = "" Then Exit Sub
         If U_ColumnForGroupingNoRepeat = False Then Exit Sub
 
@@ -440,6 +443,7 @@ CStr(pSize))
 
 #Region " Search Texts "
 
+    Private _searchLabelFont As Drawing.Font
     ''' <summary>
     ''' The label panel is added first and each box is brought to front. Right docking lays out from
     ''' the back of the z-order, so the label panel takes the right edge and the columns follow it
@@ -447,7 +451,13 @@ CStr(pSize))
     ''' </summary>
     Public Sub RebuildTextSearchs()
         pnlSearchTexts.Visible = False
+        Dim oldCtrls(pnlSearchTexts.Controls.Count - 1) As Windows.Forms.Control
+        pnlSearchTexts.Controls.CopyTo(oldCtrls, 0)
         Me.pnlSearchTexts.Controls.Clear()
+        For Each oldCtrl As Windows.Forms.Control In oldCtrls
+            oldCtrl.Dispose()
+        Next
+        If _searchLabelFont IsNot Nothing Then _searchLabelFont.Dispose()
         pnlSearchTexts.Width = 0
         Dim totalWidth As Integer = 0
 
@@ -460,6 +470,7 @@ CStr(pSize))
         la.AutoSize = False
         Dim FontLabel As New Drawing.Font("Tahoma", 7, FontStyle.Regular, GraphicsUnit.Point)
         la.Font = FontLabel
+        _searchLabelFont = FontLabel
         pn.Controls.Add(la)
         pn.Width = Dgv.RowHeadersWidth
         pnlSearchTexts.Controls.Add(pn)
@@ -486,7 +497,7 @@ CStr(pSize))
         Next
         pnlSearchTexts.Width = totalWidth
 
-        pnlSearchTexts.Left = pnlSearchTexts_Base.Width - pnlSearchTexts.Width
+        pnlSearchTexts.Left = pnlSearchTexts_Base.Width - pnlSearchTexts.Width + Dgv.HorizontalScrollingOffset
         pnlSearchTexts.Visible = True
     End Sub
 
@@ -535,9 +546,9 @@ CStr(pSize))
     End Sub
     Private Sub Dgv_ColumnWidthChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs) Handles Dgv.ColumnWidthChanged
         If _bFiltering = True Then Exit Sub
-        If dgv_sum.ColumnCount <= 0 Then Exit Sub
+        If dgv_sum.ColumnCount <= 0 Then RefreshSearchTextSize() : Exit Sub
         ' The sum grid may have fewer columns than Dgv.
-        If dgv_sum.Columns.Count <= e.Column.Index Then Exit Sub
+        If dgv_sum.Columns.Count <= e.Column.Index Then RefreshSearchTextSize() : Exit Sub
         dgv_sum.Columns(e.Column.Index).Width = e.Column.Width
         RefreshSearchTextSize()
     End Sub
