@@ -26,6 +26,9 @@ Public Class RALDATECCheckBoxColums
         Me.Frozen = __Frozen
         ' The base setter throws when Width is below its MinimumWidth, which is 5 unless changed.
         Me.Width = __Width
+        If __MinimumWidth > Me.MinimumWidth Then
+            Me.MinimumWidth = __MinimumWidth
+        End If
         Me.Resizable = __Resizable
         ' Binding goes by the column name, so the data field must carry the same name as the
         ' column.
