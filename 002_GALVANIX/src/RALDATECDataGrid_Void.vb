@@ -55,6 +55,16 @@ Public Class RALDATECComboBoxColumn
         Me.ReadOnly = __Read_Only
         Me.Width = Me.__Width
         Me.Resizable = Resizable
+        Me.DataSource = Me.__DataSource
+        Me.DisplayMember = Me.__DisplayMember
+        Me.ValueMember = Me.__ValueMember
+        Me.DisplayStyle = Me.__DisplayStyle
+        If Me.__DropDownWidth > 0 Then
+            Me.DropDownWidth = Me.__DropDownWidth
+        End If
+        If Me.__MaxDropDownItems > 0 Then
+            Me.MaxDropDownItems = Me.__MaxDropDownItems
+        End If
         ' The bound field must have the same name as the column.
         Me.DataPropertyName = Me.__Name
 
