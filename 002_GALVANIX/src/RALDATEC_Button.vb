@@ -30,6 +30,7 @@ Public Class RALDATEC_Button
     Dim _Icon_24 As Noe_Icon_24
     Dim _Icon_32 As Noe_Icon_32
     Dim _Back_Img As Image
+    Dim _Is_Entered As Boolean
     Dim ted As Integer
 
 #Region "KRYPTON"
@@ -384,9 +385,10 @@ Public Class RALDATEC_Button
         If Not U_Active Then Exit Sub
         ' Keep the background the user set so Set_Picture(Noe_Image.User) can restore it on leave.
         ' This must run before the enter image replaces it.
-        If U_Img_Leave = Noe_Image.User Then
+        If U_Img_Leave = Noe_Image.User AndAlso Not _Is_Entered Then
             _Back_Img = Me.BackgroundImage
         End If
+        _Is_Entered = True
         Select Case U_Action
             Case Noe_Animate.Animate
                 Zoom_In()
@@ -402,6 +404,7 @@ Public Class RALDATEC_Button
     Private Sub RALDATEC_Button_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LostFocus, Me.MouseLeave
         If Not Chek_Pass(U_Password) Then Exit Sub
         If Not U_Active Then Exit Sub
+        _Is_Entered = False
         Select Case U_Action
             Case Noe_Animate.Animate
                 Zoom_Out()
