@@ -507,9 +507,9 @@ Collections.ArrayList
                     ' rows come back in the same order.
                     Dim DR As Object = Common.CLS_Main.Run_Sql_Reader(SQL_STRING, True)
                     If DR.HasRows = True Then
-                        ' Cmb_Clear is not consulted in this branch. Items are cleared whenever
-                        ' the query returns rows. When it returns none, Items and Ar_Col_1..5 keep
-                        ' their previous contents.
+                        ' Cmb_Clear is not consulted in this branch. Items are cleared on every
+                        ' fill. When the query returns no rows, Items and Ar_Col_1..5 are left
+                        ' empty.
                         Me.Items.Clear()
 
                         If Insert_Str_In_First_Cmb <> "" Then
@@ -597,6 +597,13 @@ Collections.ArrayList
                             Me.Items.Add(NewText)
                         End While
 
+                    Else
+                        Me.Items.Clear()
+                        Ar_Col_1 = New Collections.ArrayList
+                        Ar_Col_2 = New Collections.ArrayList
+                        Ar_Col_3 = New Collections.ArrayList
+                        Ar_Col_4 = New Collections.ArrayList
+                        Ar_Col_5 = New Collections.ArrayList
                     End If
 
                 End If
