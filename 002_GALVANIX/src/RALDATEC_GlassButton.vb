@@ -318,15 +318,15 @@ Public Class RALDATEC_GlassButton
         gp.AddLine(1, 2, 2, 2)
         gp.AddLine(2, 2, 2, 1)
         gp.AddLine(2, 1, w - 3, 1)
-        gp.AddLine(w - 4, 1, w - 4, 2)
-        gp.AddLine(w - 4, 2, w - 3, 2)
-        gp.AddLine(w - 3, 2, w - 3, h - 3)
-        gp.AddLine(w - 3, h - 3, w - 4, h - 3)
-        gp.AddLine(w - 4, h - 3, w - 3, h - 3)
-        gp.AddLine(w - 3, h - 3, 2, h - 3)
-        gp.AddLine(2, h - 3, 2, h - 4)
-        gp.AddLine(2, h - 4, 1, h - 4)
-        gp.AddLine(1, h - 4, 1, 1)
+        gp.AddLine(w - 3, 1, w - 3, 2)
+        gp.AddLine(w - 3, 2, w - 2, 2)
+        gp.AddLine(w - 2, 2, w - 2, h - 3)
+        gp.AddLine(w - 2, h - 3, w - 3, h - 3)
+        gp.AddLine(w - 3, h - 3, w - 3, h - 2)
+        gp.AddLine(w - 3, h - 2, 2, h - 2)
+        gp.AddLine(2, h - 2, 2, h - 3)
+        gp.AddLine(2, h - 3, 1, h - 3)
+        gp.AddLine(1, h - 3, 1, 2)
 
 
         Dim borderpen As New Pen(Color.FromArgb(70, Color.White))
@@ -431,7 +431,7 @@ Public Class RALDATEC_GlassButton
     End Sub
     Protected Overrides Sub OnEnabledChanged(ByVal e As System.EventArgs)
         If Me.Enabled Then
-            draw(_out, _onBottom, _foreOut, 200, 100, 100)
+            draw(_out, _outBottom, _foreOut, 200, 100, 100)
         Else
             ' Disabled is one flat grey with no bottom glow (buttomAlpha 0).
             draw(_disable, _disable, _foreDisable, 200, 100, 0)
