@@ -3,6 +3,7 @@ Public Class RALDATEC_Nevigator
     Dim MValue As Object
     Dim Mcontrol As Control, Mcontrol1 As Control
     Dim MLeaveControl As Boolean
+    Dim MPositionTyped As Boolean
     Public Event _U_GetItem(ByVal Field As String)
     Public Event _U_SetData(ByVal Sender As Object, ByVal E As System.EventArgs)
 
@@ -114,9 +115,19 @@ Public Class RALDATEC_Nevigator
     End Sub
     ''' <summary>
     ''' Moving through the list rewrites the position text, so every move lands here and copies the
-    ''' field again. Typing in the position box does the same.
+    ''' field again. Typing in the position box copies it once the typed position is accepted.
     ''' </summary>
     Public Sub BindingNavigatorPositionItem_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BindingNavigatorPositionItem.TextChanged
+        If BindingNavigatorPositionItem.Focused Then
+            MPositionTyped = True
+            Exit Sub
+        End If
+        SetData()
+    End Sub
+
+    Private Sub BindingNavigator1_RefreshItems(ByVal sender As Object, ByVal e As System.EventArgs) Handles BindingNavigator1.RefreshItems
+        If Not MPositionTyped Then Exit Sub
+        MPositionTyped = False
         SetData()
     End Sub
 
