@@ -137,6 +137,7 @@ Public Class RALDATEC_Nevigator2
             ' t_Position is 1-based and BindingSource.Position is 0-based, so typing 5 selects
             ' index 4.
             Me.U_BindingSource.Position = Val(Me.t_Position.Text) - 1
+            Me.t_Position.Text = Me.U_BindingSource.Position + 1
             Me.t_countItem.Text = Me.MBindingSource.Count
             Call Set_CMD(Val(Me.t_Position.Text))
         End If
