@@ -32,6 +32,7 @@ Public Class RALDATEC_Panel
         draw()
         MyBase.OnSizeChanged(e)
     End Sub
+    Dim m_background As Bitmap
     Dim m_glassColor As Color = Color.CadetBlue
     <DefaultValue(GetType(Color), "0x5f9ea0")> _
     Public Property GlassColor() As Color
@@ -75,32 +76,49 @@ Public Class RALDATEC_Panel
         ' Ten rings, each one pixel further in, with alpha i*3 rising from 0 at the edge to 27.
         ' The 4-pixel pens overlap into a soft shadow.
         For i As Integer = 0 To 9
+            gp.Dispose()
             gp = DrawRoundRect(i, i, Me.Width - (i * 2) - 1, Me.Height - (i * 2) - 1, 7)
             lbr = New LinearGradientBrush(Me.Bounds, Color.FromArgb(i * 3, Color.Black), Color.FromArgb(i * 3, Color.Black), LinearGradientMode.Vertical)
-            g.DrawPath(New Pen(lbr, 4), gp)
+            Using p As New Pen(lbr, 4)
+                g.DrawPath(p, gp)
+            End Using
+            lbr.Dispose()
         Next
         ' The inner face is inset 9 pixels: a width of 100 gives a path width of 100-18-1 = 81.
+        gp.Dispose()
         gp = DrawRoundRect(10 - 1, 10 - 1, Me.Width - ((10 - 1) * 2) - 1, Me.Height - ((10 - 1) * 2) - 1, 7)
         lbr = New LinearGradientBrush(Me.Bounds, Color.FromArgb(30, Color.White), Color.FromArgb(30, Color.White), LinearGradientMode.Vertical)
         g.FillPath(lbr, gp)
+        lbr.Dispose()
 
 
         ' The tint goes over the white wash, so later layers change the shade of earlier ones.
+        gp.Dispose()
         gp = DrawRoundRect(10 - 1, 10 - 1, Me.Width - ((10 - 1) * 2) - 1, Me.Height - ((10 - 1) * 2) - 1, 7)
         lbr = New LinearGradientBrush(Me.Bounds, Color.FromArgb(70, m_glassColor), Color.FromArgb(70, m_glassColor), LinearGradientMode.Vertical)
         g.FillPath(lbr, gp)
+        lbr.Dispose()
 
 
 
+        gp.Dispose()
         gp = DrawRoundRect(10 - 1, 10 - 1, Me.Width - ((10 - 1) * 2) - 1, Me.Height - ((10 - 1) * 2) - 1, 7)
         lbr = New LinearGradientBrush(Me.Bounds, Color.FromArgb(250, Color.White), Color.FromArgb(250, Color.WhiteSmoke), LinearGradientMode.Vertical)
-        g.DrawPath(New Pen(lbr), gp)
+        Using p As New Pen(lbr)
+            g.DrawPath(p, gp)
+        End Using
+        lbr.Dispose()
 
 
+        gp.Dispose()
         gp = DrawRoundRect(10 - 2, 10 - 2, Me.Width - ((10 - 2) * 2) - 1, Me.Height - ((10 - 2) * 2) - 1, 7)
         lbr = New LinearGradientBrush(Me.Bounds, Color.FromArgb(250, Color.Black), Color.FromArgb(250, Color.Black), LinearGradientMode.Vertical)
-        g.DrawPath(New Pen(lbr), gp)
+        Using p As New Pen(lbr)
+            g.DrawPath(p, gp)
+        End Using
+        lbr.Dispose()
 
+        gp.Dispose()
         gp = DrawRoundRect(10 - 1, 10 - 1, Me.Width - ((10 - 1) * 2) - 1, Me.Height - ((10 - 1) * 2) - 1, 7)
         tbr = New PathGradientBrush(gp)
         ' Highlights fade from the top-left corner, then from the top-right, to transparent.
@@ -110,10 +128,15 @@ Public Class RALDATEC_Panel
         g.FillPath(tbr, gp)
         tbr.CenterPoint = New PointF(Me.Width, 0)
         g.FillPath(tbr, gp)
+        tbr.Dispose()
+        gp.Dispose()
+        g.Dispose()
 
 
 
         Me.BackgroundImage = btm
+        If m_background IsNot Nothing Then m_background.Dispose()
+        m_background = btm
     End Sub
 
 
