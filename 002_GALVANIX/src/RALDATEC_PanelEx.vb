@@ -166,8 +166,8 @@ Public Class RALDATEC_PanelEx
 
     Function DrawRoundRect(ByVal x As Single, ByVal y As Single, ByVal width As Single, ByVal height As Single, ByVal radius As Single) As GraphicsPath
         Dim gp As GraphicsPath = New GraphicsPath
-        ' If adding any segment throws, the exception is dropped and the partly built path is
-        ' still returned.
+        ' If adding any segment throws, the partly built path is cleared and a plain rectangle
+        ' outline is returned instead.
         Try
             gp.AddLine(x + radius, y, x + width - (radius * 2), y) '调整线段
             gp.AddArc(x + width - (radius * 2), y, radius * 2, radius * 2, 270, 90) '把弧添加到路径的结尾
@@ -179,7 +179,8 @@ Public Class RALDATEC_PanelEx
             gp.AddArc(x, y, radius * 2, radius * 2, 180, 90)
             gp.CloseFigure()
         Catch ex As Exception
-
+            gp.Reset()
+            gp.AddRectangle(New RectangleF(x, y, width, height))
         End Try
         Return gp
     End Function
