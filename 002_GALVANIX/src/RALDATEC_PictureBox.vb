@@ -9,14 +9,16 @@ Public Class RALDATEC_PictureBox
     End Function
     Public Event _U_GetPicture()
     ''' <summary>
-    ''' Saves in the image's own RawFormat, not a fixed format. With no image the stream stays empty
+    ''' Saves in the image's own RawFormat, or Png for an image made in memory. With no image the stream stays empty
     ''' and a zero-length array is returned, and a Save exception is swallowed.
     ''' </summary>
     Public Function U_GetPictureBytes() As Byte()
         Dim ms As New System.IO.MemoryStream
         If U_Picture.Image Is Nothing = False Then
             Try
-                U_Picture.Image.Save(ms, U_Picture.Image.RawFormat)
+                Dim fmt As ImageFormat = U_Picture.Image.RawFormat
+                If fmt.Guid = ImageFormat.MemoryBmp.Guid Then fmt = ImageFormat.Png
+                U_Picture.Image.Save(ms, fmt)
             Catch ex As Exception
             End Try
         End If
@@ -199,8 +201,8 @@ Public Class RALDATEC_PictureBox
         If CD.ShowDialog = Windows.Forms.DialogResult.OK Then
             Me.U_PathPicture = CD.FileName
             Try
-                U_Picture.Image = System.Drawing.Image.FromFile(Me.U_PathPicture)
-                mpic = System.Drawing.Image.FromFile(Me.U_PathPicture)
+                U_Picture.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(Me.U_PathPicture)))
+                mpic = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(Me.U_PathPicture)))
                 U_Picture.Update()
             Catch ex As Exception
                 Me.U_PathPicture = ""
@@ -226,6 +228,7 @@ Public Class RALDATEC_PictureBox
 
     Private Sub RALDATEC_PictureBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Z Then
+            If Not HasImage() Then Exit Sub
             Dim f As New Single
             f = 10
             Dim pi As Double = 3.14
@@ -286,12 +289,15 @@ Public Class RALDATEC_PictureBox
             'On dessine le bitmap dans l’image sur ces 4 points 
             ReDim Preserve corners(2)
             gr.DrawImage(my_bitmap, corners)
+            gr.Dispose()
+            my_bitmap.Dispose()
 
 
             U_Picture.Image = new_bm
             U_Picture.Refresh()
         End If
         If e.KeyCode = Keys.X Then
+            If Not HasImage() Then Exit Sub
             Dim my_bitmap As New Bitmap(U_Picture.Image)
             U_Picture.Image = RotateImg(my_bitmap, Convert.ToSingle(45))
 
@@ -325,6 +331,7 @@ Public Class RALDATEC_PictureBox
             Dim bmp As New Bitmap(img.Width, img.Height)
             Dim g As Graphics = Graphics.FromImage(bmp)
             g.DrawImage(img, 0, 0, img.Width, img.Height)
+            g.Dispose()
             Select Case ini.ToLower.Replace(".", "")
                 Case Is = "bmp"
                     bmp.Save(sdg.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
@@ -339,6 +346,7 @@ Public Class RALDATEC_PictureBox
                 Case Is = "tif", "tiff"
                     bmp.Save(sdg.FileName, System.Drawing.Imaging.ImageFormat.Tiff)
             End Select
+            bmp.Dispose()
         End If
     End Sub
 
@@ -362,11 +370,10 @@ Public Class RALDATEC_PictureBox
     End Sub
 
     Public Sub Rotate(ByVal r As Integer)
-        r = 30
-        Dim g As Graphics = Graphics.FromImage(Me.U_Picture.Image)
-        g.TranslateTransform((Me.U_Picture.Width * 2), 0)
-        g.RotateTransform(CType(r, Single))
-        g.DrawImage(Me.U_Picture.Image, 0, 0)
+        If Not HasImage() Then Exit Sub
+        Dim src As New Bitmap(Me.U_Picture.Image)
+        Me.U_Picture.Image = RotateImg(src, CType(r, Single))
+        src.Dispose()
         U_Picture.Refresh()
     End Sub
 
@@ -478,6 +485,11 @@ Public Class RALDATEC_PictureBox
     Private Sub picMain_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles U_Picture.DragDrop, Me.DragDrop, MyBase.DragDrop, Panel1.DragDrop
         ' Only the first of several dropped files is loaded.
         Dim sFileName() As String = e.Data.GetData(DataFormats.FileDrop)
+        If sFileName Is Nothing Then
+            Dim dropped As Image = TryCast(e.Data.GetData(DataFormats.Bitmap), Image)
+            If dropped IsNot Nothing Then U_Picture.Image = dropped
+            Exit Sub
+        End If
         LoadImage(sFileName(0))
     End Sub
     Private Sub picMain_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles U_Picture.DragEnter, Me.DragEnter, MyBase.DragEnter, Panel1.DragEnter
@@ -647,6 +659,7 @@ Public Class RALDATEC_PictureBox
             _Point_Width = 10
             My_Graphics.DrawEllipse(System.Drawing.Pens.Red, x, y, _Point_Width, _Point_Width)
             My_Graphics.FillEllipse(System.Drawing.Brushes.Red, x, y, _Point_Width, _Point_Width)
+            My_Graphics.Dispose()
             U_Picture.Image = My_Bitmap
             U_Picture.Refresh()
             _Point_X = x
