@@ -30,6 +30,7 @@ Public Class RALDATEC_TextBox
     Private _Last_BackColor As Color
     Dim CurrentCI As CultureInfo
     Private MoldKB As Integer
+    Private _Unformat As Boolean
 #End Region
 
 #Region "Properties"
@@ -141,7 +142,7 @@ Public Class RALDATEC_TextBox
             Case Get_Noe._Currency
                 Me.Mask = ""
             Case Get_Noe._Date_Miladi
-                Me.Text = Today
+                Me.Text = Today.ToString("yyyyMMdd", CultureInfo.InvariantCulture)
             Case Get_Noe._Percent
                 Me.Text = "100"
         End Select
@@ -401,9 +402,10 @@ Public Class RALDATEC_TextBox
                 ' The ID code allows no decimal part.
                 Is_number(e, sender, U_Tol_Adad, 0, e.KeyChar)
             Case Get_Noe._String
-                ' Once the length reaches U_Tol_Adad, typed characters are discarded. With the
+                ' Once the length reaches U_Tol_Adad, typed characters are discarded unless they
+                ' replace a selection; control keys such as Backspace still pass. With the
                 ' default of 10, the eleventh is refused.
-                If Me.Text.Length >= U_Tol_Adad Then e.Handled = True
+                If Me.Text.Length >= U_Tol_Adad AndAlso Me.SelectionLength = 0 AndAlso Not Char.IsControl(e.KeyChar) Then e.Handled = True
             Case Else
 
         End Select
@@ -453,8 +455,10 @@ Public Class RALDATEC_TextBox
                 If Len(Tx) < 1 And U_Ejbari Then MSGEjbari() : sw_exit = False
             Case Get_Noe._Currency
                 ' On leave the thousands separators are removed from both the text and U_Text.
+                _Unformat = True
                 Me.Text = CLS_F1.MyVal(Me.Text)
                 U_Text = CLS_F1.MyVal(Me.Text)
+                _Unformat = False
                 Me.Update()
                 Me.Refresh()
                 If Len(Tx) < 1 And U_Ejbari Then MSGEjbari() : sw_exit = False
@@ -491,8 +495,11 @@ Public Class RALDATEC_TextBox
         Dim i As Integer
         For i = 1 To 6
             Me.BackColor = Color.Red
-            Thread.Sleep(100)
+            Me.Refresh()
+            Thread.Sleep(50)
             Me.BackColor = store_it
+            Me.Refresh()
+            Thread.Sleep(50)
         Next i
 
     End Sub
@@ -502,13 +509,14 @@ Public Class RALDATEC_TextBox
         Dim Ss As Integer
         Select Case Noe_Text
             Case Get_Noe._Currency
-
+                If _Unformat Then Exit Select
 
                 Ss = Me.SelectionStart
+                Dim Ln As Integer = Me.Text.Length
                 ' "#,#" turns 1234567 into "1,234,567". A value of 0 formats as an empty string.
                 Me.Text = Val(Common.CLS_Main.MyVal(Me.Text, True)).ToString("#,#")
-                ' The caret is moved one place right to allow for an inserted separator.
-                Me.SelectionStart = Ss + 1
+                ' The caret is moved by the change in length to allow for inserted or removed separators.
+                Me.SelectionStart = Math.Max(0, Ss + Me.Text.Length - Ln)
                 Is_number(sender, Tol_Adad)
             Case Else
                 Set_Text_TextBox()
