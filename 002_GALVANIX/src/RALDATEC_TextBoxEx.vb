@@ -243,9 +243,9 @@ Public Class RALDATEC_TextBoxEx
             Case Get_Noe._Currency
                 CLS_FUNCTIONS.Is_number(e, sender, U_Tol_Adad, U_Tol_Ashar, e.KeyChar)
             Case Get_Noe._String
-                ' For plain text, U_Tol_Adad is a maximum length: once the text reaches it, every
-                ' further keypress is rejected.
-                If Me.Text.Length >= U_Tol_Adad Then e.Handled = True
+                ' For plain text, U_Tol_Adad is a maximum length: once the text reaches it, further
+                ' characters are rejected unless they replace a selection or are control keys.
+                If Me.Text.Length - Me.SelectionLength >= U_Tol_Adad AndAlso Not Char.IsControl(e.KeyChar) Then e.Handled = True
         End Select
     End Sub
 
@@ -288,23 +288,23 @@ Public Class RALDATEC_TextBoxEx
     Private Sub Set_Text_TextBox()
         Select Case Noe_Text
             Case Get_Noe._Date
-                U_Text = Text.Replace("/", "")
+                _Text = Text.Replace("/", "")
             Case Get_Noe._Date_Year
-                U_Text = Text.Replace("/", "")
+                _Text = Text.Replace("/", "")
             Case Get_Noe._Date_Time
-                U_Text = Text.Replace("/", "").Replace("-", "").Replace(":", "")
+                _Text = Text.Replace("/", "").Replace("-", "").Replace(":", "")
             Case Get_Noe._Number, Get_Noe._Currency
-                U_Text = CLS_FUNCTIONS.MyVal(Text)
+                _Text = CLS_FUNCTIONS.MyVal(Text)
             Case Get_Noe._None, Get_Noe._String
                 ' Plain text turns "|" into a space and "--" into "-", e.g. "a|b--c" gives "a
                 ' b-c".
-                U_Text = Text.Replace("|", " ").Replace("--", "-")
+                _Text = Text.Replace("|", " ").Replace("--", "-")
             Case Get_Noe._Time
-                U_Text = Text.Replace(":", "")
+                _Text = Text.Replace(":", "")
             Case Get_Noe._Date_Time_Year
-                U_Text = Text.Replace("/", "").Replace("-", "").Replace(":", "")
+                _Text = Text.Replace("/", "").Replace("-", "").Replace(":", "")
             Case Get_Noe._Date_Miladi
-                U_Text = Text.Replace("/", "")
+                _Text = Text.Replace("/", "")
         End Select
     End Sub
 End Class
