@@ -216,6 +216,12 @@ Public Class RALDATEC_TextBoxExc
         Try
             Dim sw As Integer
             sw = U_BindingSource.Find(PField, PValue)
+            If sw < 0 Then
+                SW_CanSearch = False
+                Me.Text = ""
+                SW_CanSearch = True
+                Exit Sub
+            End If
             U_BindingSource.Position = sw
             If MArFieldValue.Count > 0 Then
                 Dim NameFieldValue As String = MArFieldValue(0).ToString
@@ -246,7 +252,7 @@ Public Class RALDATEC_TextBoxExc
         PShowCols = (PShowCols).Replace("-", ",").Replace(";", ",").Replace(" ", "")
         PFarsiCols = (PFarsiCols).Replace("-", ",").Replace(";", ",")
         PWideCols = (PWideCols).Replace("-", ",").Replace(";", ",").Replace(" ", "")
-        PFieldValue = (PFieldValue).Replace("-", ",").Replace(";", ",").Replace(" ", "")
+        PFieldValue = (PFieldValue & "").Replace("-", ",").Replace(";", ",").Replace(" ", "")
 
 
         If PSearchCols <> Nothing Then
@@ -582,7 +588,9 @@ Public Class RALDATEC_TextBoxExc
             Next
 
             If SW_SQLSTRING.Trim <> "" Then
-                U_DataTable = CLS_Main.Get_DataTable(SW_SQLSTRING.Replace("#", PValue), False, Nothing, True)
+                Dim TempDT As DataTable = CLS_Main.Get_DataTable(SW_SQLSTRING.Replace("#", PValue), False, Nothing, True)
+                U_DataTable.Clear()
+                U_DataTable.Merge(TempDT)
                 Exit Sub
             End If
 
@@ -602,6 +610,7 @@ Public Class RALDATEC_TextBoxExc
             Dim CC As Integer = 0
             If MArFieldValue.Count = 0 Then MArFieldValue.Add("")
             U_BindingSource.Filter = ""
+            If MArSearchCols.Count = 0 Then Exit Sub
             For i As Integer = 0 To MArSearchCols.Count - 1
                 SORE = SORE + (MArSearchCols(i) + "+")
             Next
