@@ -142,7 +142,7 @@ Public Class raldatecGrouping
 
         vcScript += vcWhere
 
-        vcScript += " GROUP BY " + vcFieldsGroup
+        If vcFieldsGroup.Length > 0 Then vcScript += " GROUP BY " + vcFieldsGroup
 
         vcScript += vcHaving
 
@@ -154,7 +154,7 @@ Public Class raldatecGrouping
         Return dt
     End Function
     Private Function bIsAggrigate(ByVal vcLatinName As String) As Boolean
-        If vcLatinName.Replace(" ", "").ToLower.Contains("sum(") = True Or vcLatinName.Replace(" ", "").ToLower.Contains("min(") = True Or vcLatinName.Replace(" ", "").ToLower.Contains("max(") = True Or vcLatinName.Replace(" ", "").ToLower.Contains("avg(") = True Then
+        If vcLatinName.Replace(" ", "").ToLower.Contains("sum(") = True Or vcLatinName.Replace(" ", "").ToLower.Contains("min(") = True Or vcLatinName.Replace(" ", "").ToLower.Contains("max(") = True Or vcLatinName.Replace(" ", "").ToLower.Contains("avg(") = True Or vcLatinName.Replace(" ", "").ToLower.Contains("count(") = True Then
             Return True
         End If
         Return False
@@ -221,7 +221,7 @@ Public Class raldatecGrouping
 
         vcScript += vcWhere
 
-        vcScript += " GROUP BY " + vcFieldsGroup
+        If vcFieldsGroup.Length > 0 Then vcScript += " GROUP BY " + vcFieldsGroup
 
         vcScript += vcHaving
 
@@ -322,7 +322,9 @@ Public Class raldatecGrouping
 
         Dim idSavedReportualeRepeat As Integer
         idSavedReportualeRepeat = CLS_Main.Get_return_Sql("select isnull(min(id),0) from T_CODING where noe=-12" _
-        & " and name1='" & cboSavedReports.Text.Trim.Replace("'", "''") & "'", True, True)
+        & " and name1='" & cboSavedReports.Text.Trim.Replace("'", "''") & "'" _
+        & " and name5 LIKE '" & FormName.Replace("'", "''") & "' and name6='" _
+        & Replace(CLS_Main.REC_USER.USER_ID, "'", "''") & "'", True, True)
         If idSavedReportualeRepeat > 0 Then
             If MsgBox("گزارشی با این عنوان از قبل وجود دارد، آیا گزارش بروز رسانی گردد؟ ", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then Exit Sub
         End If
