@@ -139,10 +139,9 @@ Public Class raldatecSelectFields
         AddRow(_dt, "<=", "کوچکترمساوی")
         AddRow(_dt, "=", "مساوی")
         AddRow(_dt, "<>", "نامساوی")
-        ' Reuses the field column names, so this table binds only while DM_Fields and VM_Fields
-        ' stay vcFarsiName and vcLatinName.
-        _cboCondition.DisplayMember = DM_Fields
-        _cboCondition.ValueMember = VM_Fields
+        ' Binds to this table's own column names, independent of DM_Fields and VM_Fields.
+        _cboCondition.DisplayMember = "vcFarsiName"
+        _cboCondition.ValueMember = "vcLatinName"
         _cboCondition.DataSource = _dt
     End Sub
     Private Sub AddRow(ByVal dt As DataTable, ByVal vcLName As String, ByVal vcFName As String)
