@@ -45,8 +45,8 @@ Partial Public Class CLS_Main
         End Function
 
         Public Shared Function WordInsertBookMark(pBookMarkName As Object, pValue As Object) As Boolean
+            Dim prevCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
             Try
-                Dim prevCulture As System.Globalization.CultureInfo = System.Threading.Thread.CurrentThread.CurrentCulture
                 System.Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
 
                 If oDoc.Bookmarks.Exists(pBookMarkName) Then
@@ -55,6 +55,7 @@ Partial Public Class CLS_Main
                 System.Threading.Thread.CurrentThread.CurrentCulture = prevCulture
                 Return True
             Catch ex As Exception
+                System.Threading.Thread.CurrentThread.CurrentCulture = prevCulture
                 MsgBox("خطا در تهیه خروجی برای نرم افزار ورد" + vbCr + ex.Message, MsgBoxStyle.Exclamation, "WordInsertBookMark")
                 Return False
             End Try
@@ -92,10 +93,12 @@ Partial Public Class CLS_Main
                 End If
 
             Catch ex As System.Runtime.InteropServices.COMException
+                System.Threading.Thread.CurrentThread.CurrentCulture = prevCulture
                 MessageBox.Show("CloseFile - Error accessing Word: " & ex.ToString())
                 Return False
 
             Catch ex As Exception
+                System.Threading.Thread.CurrentThread.CurrentCulture = prevCulture
                 MessageBox.Show("Error: " & ex.ToString())
                 Return False
             End Try
