@@ -71,12 +71,12 @@ Public Class PrintingTests
 
     ''' <summary>Sets up the grid print as GALVANIX's Frm_Print.Chap does: margins in mm, a header and a footer line,
     ''' totals of columns 1 and 2, row numbers, framed areas, the grid copied without unprinted columns.</summary>
-    Private Shared Function StockPrint(ByVal rows As Integer) As CLS_PRINT_DATAGRID
+    Private Shared Function StockPrint(ByVal rows As Integer, Optional ByVal grid As DataGridView = Nothing) As CLS_PRINT_DATAGRID
         Dim p As New CLS_PRINT_DATAGRID
         Assert.True(p.First_Setting_for_Dg_Printer(False, 5, 7, 5, 7, Enu_Type_HF_Print.تمامي_صفحات, Enu_Type_HF_Print.تمامي_صفحات, Enu_Goshehaye_Safhe.Goshehaye_Safhe_5, 40, 40, 10, 10, "1;2;", True, True, True, False, -1, False, False, False, True, "", True, 9, "", "", "", "", True, 20, Nothing))
         p.Add_To_HF_Ar(True, "Stock report", p.RECT_HEADER.X, p.RECT_HEADER.Y + 10, Brushes.Blue, p._FntOnvanGozaresh, p.RECT_HEADER.Width, 30, False, False, CellTextHorizontalAlignment.Center, CellTextVerticalAlignment.Middle, False)
         p.Add_To_HF_Ar(False, "Checked by stores", p.RECT_FOOTER.X, p.RECT_FOOTER.Y + 10, Brushes.Blue, p._FntOnvanGozaresh, 250, 30, False, False, CellTextHorizontalAlignment.Center, CellTextVerticalAlignment.Middle, False)
-        p.Ppd.Document = p.MAIN_CREATE_PRINT_DOC(StockGrid(rows))
+        p.Ppd.Document = p.MAIN_CREATE_PRINT_DOC(If(grid, StockGrid(rows)))
         Return p
     End Function
 
@@ -107,6 +107,20 @@ Public Class PrintingTests
         For Each s In {"Stock report", "60", "6,000", "1,830", "183,000"}
             Assert.Contains(s, shown(1))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub Grid_print_totals_take_grouped_text_and_fractions_whole()
+        ' Qty holds numbers with a fraction (the culture writes 2.5 as 2/5), Price text with thousands groups.
+        Dim g = StockGrid(0)
+        For i = 1 To 3
+            g.Rows.Add("Bolt" & i, 2.5, "1,200")
+        Next
+        Dim p = StockPrint(0, g)
+        p.Ppd.Document.PrintController = New PreviewPrintController
+        p.Ppd.Document.Print()
+        Dim sums = CType(GetType(CLS_PRINT_DATAGRID).GetField("AR_Sums", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(p), CLS_PRINT_DATAGRID.STT_Sums())
+        Assert.Equal({7.5, 3600.0}, {sums(0).Sum, sums(1).Sum})
     End Sub
 
     <Fact>
@@ -182,6 +196,21 @@ Public Class PrintingTests
         WithDialogs(Sub(f) f.Close(), Sub() CLS_Main.ExportToExcel(StockGrid(2)))
         Assert.Equal(2, Directory.GetFiles(dir).Length)
         Assert.Same(culture, Threading.Thread.CurrentThread.CurrentCulture)
+    End Sub
+
+    <Fact>
+    Public Sub Grid_with_reordered_columns_exports_each_value_under_its_header()
+        Dim file = Path.Combine(Path.GetTempPath, "xl" & Guid.NewGuid.ToString("N") & ".xls")
+        Dim g = StockGrid(2)
+        g.Columns("price").DisplayIndex = 0
+        WithDialogs(Sub(f)
+                        AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                        AllControls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+                    End Sub, Sub() CLS_Main.ExportToExcel(g))
+        Dim html = IO.File.ReadAllText(file)
+        IO.File.Delete(file)
+        Assert.Contains("<tr><td>Item</td><td>Qty</td><td>Price</td></tr>", html)
+        Assert.Contains("<tr><td>Bolt2</td><td>2</td><td>200</td></tr>", html)
     End Sub
 
     <Fact>
