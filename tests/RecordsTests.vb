@@ -119,6 +119,20 @@ Public Class RecordsTests
     End Sub
 
     <Fact>
+    Public Sub Generated_procedure_stores_a_null_value()
+        Db.Connect()
+        Assert.True(CLS_Main.Create_Store_Procedure("T_CODING2", "SP_X", "where id=@id", "where id=@id", False, "id", False))
+        CLS_Main.Run_Sql("insert into T_CODING2 (code, noe, name1) values ('7', 1, N'a')")
+        CLS_Main.Clear_Field_And_Value_Store_Procedure()
+        For Each p In {"action=update", "id=1", "code=8", "noe=1"}
+            CLS_Main.Fill_Store_Procedure(0, p.Split("="c)(0), p.Split("="c)(1))
+        Next
+        CLS_Main.Fill_Store_Procedure(0, "name1", DBNull.Value)
+        Assert.True(CLS_Main.Run_Store_Procedure_Auto("T_CODING2", "SP_X", False))
+        Assert.Equal("1", CLS_Main.Get_return_Sql("select count(*) from T_CODING2 where code = '8' and name1 is null"))
+    End Sub
+
+    <Fact>
     Public Sub Common_records_listed_numbered_saved_loaded_and_deleted()
         Db.Connect()
         CLS_Main.Common.AddWhere4Tables(CLS_Main.Noe_NameTable.T_CODING, "where code='#'", "and noe='@'", "order by id", "code", "where noe='#'")
