@@ -121,12 +121,12 @@ Partial Public Class CLS_Main
                 Dim point_location As Integer = InStr(1, Text_Box.Text, ".")
                 Dim cursor_location As Integer = Text_Box.SelectionStart
                 If point_location > 0 Then
-                    first_part = Left(enter, point_location - 1)
+                    first_part = Replace(Left(Text_Box.Text, point_location - 1), ",", "")
                 Else
                     first_part = enter
                 End If
                 ' With no point, point_location is 0 and second_part is the whole text.
-                second_part = Right(enter, enter.Length - point_location)
+                second_part = Replace(Right(Text_Box.Text, Text_Box.Text.Length - point_location), ",", "")
 
                 ' SelectionStart is 0-based and InStr is 1-based. For "12.3" the point is at 3, so
                 ' a caret at 3 or more checks second_part against Tedad_Ashar, and a caret at 2 or
@@ -247,12 +247,12 @@ Partial Public Class CLS_Main
                 Dim point_location As Integer = InStr(1, Text_Box.Text, ".")
                 Dim cursor_location As Integer = Text_Box.SelectionStart
                 If point_location > 0 Then
-                    first_part = Left(enter, point_location - 1)
+                    first_part = Replace(Left(Text_Box.Text, point_location - 1), ",", "")
                 Else
                     first_part = enter
                 End If
 
-                second_part = Right(enter, enter.Length - point_location)
+                second_part = Replace(Right(Text_Box.Text, Text_Box.Text.Length - point_location), ",", "")
 
                 If point_location > 0 And cursor_location > point_location - 1 Then
                     If second_part.Length < Tedad_Ashar Then
