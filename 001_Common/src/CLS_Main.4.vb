@@ -59,9 +59,9 @@ Partial Public Class CLS_Main
             Pos_nokte = InStr(1, Text_Box.Text, ".")
             Left_Right = Text_Box.SelectionStart
             If Pos_nokte > 0 Then
-                Sah = Left(txt, Pos_nokte - 1)
+                Sah = Replace(Left(Text_Box.Text, Pos_nokte - 1), ",", "")
             End If
-            Ashar = Right(txt, txt.Length - Pos_nokte)
+            Ashar = Replace(Right(Text_Box.Text, Text_Box.Text.Length - Pos_nokte), ",", "")
             ' The caret is after the point, so the key goes into the fractional part.
             If Left_Right > Pos_nokte - 1 Then
                 If Ashar.Length < If(Pos_nokte > 0, Tedad_Ashar, Tol_adad) Then GoTo Tedad_Rou_Out
