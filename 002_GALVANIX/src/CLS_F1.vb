@@ -77,21 +77,20 @@ Public Class CLS_F1
                 start = InStr(1, Text_Box.Text, ".")
 
                 ' If the caret is past the dot, the key goes into the decimal part. It moves on to
-                ' the final check only while that part is shorter than Tol_adad.
+                ' the final check only while that part is shorter than Tedad_Ashar.
                 Dim leng_ashar As Integer = Text_Box.SelectionStart
                 If start > 0 Then
                     left = Replace(Microsoft.VisualBasic.Left(Text_Box.Text, start - 1), ",", "")
                 End If
                 mtedad_asshar = Replace(Microsoft.VisualBasic.Right(Text_Box.Text, (Text_Box.Text.Length - start)), ",", "")
                 If leng_ashar > start - 1 Then
-                    If mtedad_asshar.Length < Tol_adad Then GoTo [continue]
+                    If mtedad_asshar.Length < If(start > 0, Tedad_Ashar, Tol_adad) Then GoTo [continue]
                     Exit Try
                 End If
 
                 ' Otherwise the key goes into the integer part, which is rejected once it reaches
-                ' TOL_ASHAR digits. With TOL_ASHAR at zero and a dot present, every key typed
-                ' before the dot is rejected.
-                If left.Length >= TOL_ASHAR Then Exit Try
+                ' Tol_adad digits.
+                If left.Length >= Tol_adad Then Exit Try
             End If
 [continue]:
             If char.IsNumber(Key) Or (Key = ".") Or Key = Chr(8) Then
