@@ -105,9 +105,9 @@ Public Class CLS_F1
                 End If
                 str = Key
                 ' The limit is checked against the text before the key is added. With Tedad_Ashar
-                ' = 2, typing into "1.2" passes (ashar 2) and typing into "1.23" is rejected
-                ' (ashar 3). A second dot, or text that starts with a dot, is also refused.
-                If (Key = "." And dot_place = 1) Or (Microsoft.VisualBasic.Left(Text_Box.Text, 1) = ".") Or ashar > Tedad_Ashar Then
+                ' = 2, typing into "1.2" passes (ashar 2) and typing after the dot of "1.23" is
+                ' rejected (ashar 3). A second dot, or text that starts with a dot, is also refused.
+                If (Key = "." And dot_place = 1) Or (Microsoft.VisualBasic.Left(Text_Box.Text, 1) = ".") Or (ashar > Tedad_Ashar And Text_Box.SelectionStart >= start) Then
                     str = ""
                     Exit Try
                 End If
@@ -140,7 +140,7 @@ Public Class CLS_F1
                 ashar = Len(Mid(t.Text, start, Len(t.Text)))
             End If
             Is_number = key
-            If (key = Asc(".") And dot_place = 1) Or (Microsoft.VisualBasic.Left(t.Text, 1) = ".") Or (ashar > mted) Then Is_number = 0
+            If (key = Asc(".") And dot_place = 1) Or (Microsoft.VisualBasic.Left(t.Text, 1) = ".") Or (ashar > mted And key >= Asc(0) And key <= Asc(9) And t.SelectionStart >= start) Then Is_number = 0
         Else : Is_number = 0
         End If
 
