@@ -196,12 +196,14 @@ Public Class CLS_FUNCTIONS
     End Function
 
     Public Shared Function Is_number(ByVal T As Object, ByVal Tol As Integer)
-        Dim HMI As Integer
+        Dim HMI, Ln As Integer
         HMI = T.SelectionStart
-        ' "#,#" also turns 0 into "". The caret is moved one place right to follow a separator
-        ' that may have been inserted.
+        Ln = T.Text.Length
+        ' "#,#" also turns 0 into "". The caret is moved by the change in length to follow the
+        ' separators inserted or removed.
         T.Text = Val(MyVal(T.Text)).ToString("#,#")
-        T.SelectionStart = (HMI + 1)
+        HMI = HMI + T.Text.Length - Ln
+        T.SelectionStart = Math.Max(0, HMI)
 
         Return T.Text
     End Function
