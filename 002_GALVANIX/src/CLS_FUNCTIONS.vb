@@ -70,14 +70,14 @@ Public Class CLS_FUNCTIONS
             If pospoint > 0 Then
                 ' AfterPoint counts the dot as well as the digits after it, and it is measured
                 ' before the new key is added. With Tedad_Ashar 2, "12." gives 1 and "12.3" gives
-                ' 2, so both accept a key. "12.34" gives 3 and is refused, which caps the decimals
-                ' at Tedad_Ashar wherever the caret is.
+                ' 2, so both accept a key. "12.34" gives 3 and a key typed after the dot is refused,
+                ' which caps the decimals at Tedad_Ashar.
                 AfterPoint = Len(Mid(Text_Box.Text, pospoint, Len(Text_Box.Text)))
             End If
             'AGR A3DAD VAREDISHDE BS4 NBASHD BA ASHAR KAMETR AZTOL
             Is_number = Key
             'AGR ASHAR VARED SHODEH BIST4R AZ VOL MOKEM BOD
-            If Key = "." And SSS = 1 Or Left(Text_Box.Text, 1) = "." Or AfterPoint > Tedad_Ashar Then
+            If Key = "." And SSS = 1 Or Left(Text_Box.Text, 1) = "." Or (AfterPoint > Tedad_Ashar And Text_Box.SelectionStart >= pospoint) Then
                 Is_number = ""
                 Exit Function
             End If
@@ -159,7 +159,7 @@ Public Class CLS_FUNCTIONS
             'AGR A3DAD VAREDISHDE BS4 NBASHD BA ASHAR KAMETR AZTOL
             Is_number = Key
             'AGR ASHAR VARED SHODEH BIST4R AZ VOL MOKEM BOD
-            If Key = "." And SSS = 1 Or Left(Text_Box.Text, 1) = "." Or AfterPoint > Tedad_Ashar Then
+            If Key = "." And SSS = 1 Or Left(Text_Box.Text, 1) = "." Or (AfterPoint > Tedad_Ashar And Text_Box.SelectionStart >= pospoint) Then
                 e.Handled = True
             End If
 
