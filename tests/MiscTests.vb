@@ -274,6 +274,38 @@ Public Class MiscTests
     End Sub
 
     <Fact>
+    Public Sub Key_code_number_filter_takes_Backspace_and_edits_before_full_decimals()
+        Using F As New Form
+            Dim T As New TextBox With {.Text = "1.25"}
+            F.Controls.Add(T)
+            ' Backspace selects the whole text (which it then deletes) and passes.
+            Assert.Equal(8S, Is_number(T, 2, 8))
+            Assert.Equal(4, T.SelectionLength)
+            ' Two decimals are full: a digit before the point passes, one after it is refused.
+            T.SelectionLength = 0 : T.SelectionStart = 0
+            Assert.Equal(CShort(AscW("7"c)), Is_number(T, 2, AscW("7"c)))
+            T.SelectionStart = 4
+            Assert.Equal(0S, Is_number(T, 2, AscW("7"c)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Grid_number_filter_takes_digits_of_a_value_with_separators_and_decimals()
+        ' A grid cell tagged N2 edits "1,234,567.5": a second decimal and a digit in the integer part pass.
+        Using F As New Form
+            Dim T As New ComponentFactory.Krypton.Toolkit.KryptonDataGridViewMaskedTextBoxEditingControl With {.Text = "1,234,567.5"}
+            F.Controls.Add(T)
+            T.SelectionStart = T.Text.Length
+            Assert.Equal("1", Is_numberMask(T, 15, 2, "1"c, False))
+            T.SelectionStart = 1
+            Assert.Equal("1", Is_numberMask(T, 15, 2, "1"c, False))
+            ' "12.5": the integer part is limited by the 15 digits, not by the 2 decimals.
+            T.Text = "12.5" : T.SelectionStart = 0
+            Assert.Equal("1", Is_numberMask(T, 15, 2, "1"c, False))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Password_hash_and_IsNumeric_with_allowed_characters()
         Dim Enc = Function(Text As String, Pass As String) CLSHash.Encrypt(Text, Pass, "s@1tValue", "SHA1", 2, "@1B2c3D4e5F6g7H8", 256)
         Assert.Equal(Enc("secret", "Pas5pr@se"), Enc("secret", "Pas5pr@se"))
