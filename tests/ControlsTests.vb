@@ -118,6 +118,29 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub Keyed_box_keeps_the_caret_in_a_currency_value_and_fills_a_Gregorian_date()
+        Dim gf As New GALVANIX.Frm_Find() : gf.Show()
+        Dim keyed = CType(gf.Controls.Find("txtSearchTerm", True)(0), RALDATEC_TextBox)
+        keyed.U_Type_Text = Get_Noe._Currency
+        keyed.Text = "1234"
+        Assert.Equal("1,234", keyed.Text)
+        ' Digits typed one after another in the middle: the caret stays after the last one.
+        keyed.SelectionStart = 1
+        For Each c In "598"
+            keyed.SelectedText = c
+        Next
+        Assert.Equal({"1,598,234", "5"}, {keyed.Text, keyed.SelectionStart.ToString()})
+        ' Leaving takes the separators off.
+        Run(keyed, "OnLeave", EventArgs.Empty)
+        Assert.Equal("1598234", keyed.Text)
+        ' Space fills in today's Gregorian date, year first as the mask lays it out.
+        keyed.U_Type_Text = Get_Noe._Date_Miladi
+        Run(keyed, "OnKeyDown", New KeyEventArgs(Keys.Space))
+        Assert.Equal(Today.ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture), keyed.Text)
+        gf.Close()
+    End Sub
+
+    <Fact>
     Public Sub Navigators_copy_U_Field_of_the_current_row_into_U_Control()
         Dim dt As New DataTable
         dt.Columns.Add("code") : dt.Columns.Add("name")
