@@ -82,10 +82,8 @@ Partial Public Class CLS_Main
                     End If
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                     _LastErrorMessage = ex.Message & " " & ex.StackTrace
-                    SQL_CONNECTION.Close()
                     Return -1
                 End Try
-                SQL_CONNECTION.Close()
                 Return RET
             End If
         Else
