@@ -271,10 +271,10 @@ Partial Public Class CLS_Main
 
                 Next
 
-                ' Empty required controls only stop the save when the message is shown. With
-                ' PShowMsgNullText False this check does not block saving.
-                If Not FlagCheckObject And PShowMsgNullText Then
-                    MessageBox.Show(PTextMsgNullText, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                ' Empty required controls stop the save; PShowMsgNullText only says whether the
+                ' message is shown.
+                If Not FlagCheckObject Then
+                    If PShowMsgNullText Then MessageBox.Show(PTextMsgNullText, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Return False
                 End If
             End If
