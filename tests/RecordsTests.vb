@@ -83,6 +83,11 @@ Public Class RecordsTests
             Assert.Null(CLS_Main.Run_Sql_Reader3("select code from T_NONE"))
             Assert.StartsWith("Invalid object name 'T_NONE'.", Assert.Single(m.Seen))
         End Using
+        ' A failing extra reader closes its own connection; the main reader stays open.
+        Dim main = CLS_Main.Run_Sql_Reader("select code from T_CODING2 order by id")
+        Assert.Null(CLS_Main.Run_Sql_Reader1("select code from T_NONE", False))
+        Assert.True(main.Read())
+        Assert.Equal("7", main.Item("code"))
     End Sub
 
     <Fact>
