@@ -96,6 +96,15 @@ Public Class RecordsTests
         Assert.True(CLS_Main.Create_Store_Procedure("T_CODING2", "SP_X", "where id=@id", "where id=@id", False, "id", False))
         Assert.True(CLS_Main.Create_Store_ProcedureEx("T_CODING2", "SP_Y", "where id=@id", "where id=@id", False, "id", False))
         Assert.Equal("2", CLS_Main.Get_return_Sql("select count(*) from sysobjects where name in ('SP_X', 'SP_Y') and type = 'P'"))
+        ' A decimal column's parameter keeps its scale, so a fraction is saved whole.
+        CLS_Main.Run_Sql("create table T_PRICE (id bigint identity(1,1) not null, price decimal(18,2) null)")
+        Assert.True(CLS_Main.Create_Store_ProcedureEx("T_PRICE", "SP_PRICE", "where id=@id", "where id=@id", False, "id", False))
+        CLS_Main.Clear_Field_And_Value_Store_Procedure()
+        For Each p In {"action=insert", "id=0", "price=1.25"}
+            CLS_Main.Fill_Store_Procedure(0, p.Split("="c)(0), p.Split("="c)(1))
+        Next
+        Assert.True(CLS_Main.Run_Sql_Store_Procedure("SP_PRICE", 0, False))
+        Assert.Equal("1", CLS_Main.Get_return_Sql("select count(*) from T_PRICE where price = 1.25"))
         CLS_Main.Run_Sql("insert into T_CODING2 (code, noe, name1) values ('7', 1, N'a')")
         CLS_Main.Clear_Field_And_Value_Store_Procedure()
         For Each p In {"action=update", "id=1", "code=8", "noe=1", "name1=b"}
