@@ -164,6 +164,10 @@ Public Class RecordsTests
             ' An empty required box stops the save.
             Assert.False(CLS_Main.Common.SaveForm(tcode, Noe, f, CLS_Main.Noe_NameTable.T_CODING, tcode))
             tname.Text = "b"
+            ' An empty checked box stops the save also when its message is not to be shown.
+            tcode.Text = ""
+            Assert.False(CLS_Main.Common.SaveForm(tcode, Noe, f, CLS_Main.Noe_NameTable.T_CODING, tcode, True, True, False))
+            tcode.Text = "8"
             Assert.True(CLS_Main.Common.SaveForm(tcode, Noe, f, CLS_Main.Noe_NameTable.T_CODING, tcode))
             Assert.Equal({"مقدار نمی تواند خالی باشد"}, m.Seen.Select(Function(x) x.Trim()))
         End Using
