@@ -305,7 +305,10 @@ Partial Public Class CLS_Main
 
             End If
             ' The count passed is the last index of VALUE_ARRAY, not its length.
-            Run_Sql_Store_Procedure_End(FRM_NAME, Name_Store_Procedure, VALUE_ARRAY.Count - 1, True)
+            If Not Run_Sql_Store_Procedure_End(FRM_NAME, Name_Store_Procedure, VALUE_ARRAY.Count - 1, True) Then
+                Cursor.Current = Cursors.Default
+                Return False
+            End If
 
             Cursor.Current = Cursors.Default
         Catch ex As Exception
