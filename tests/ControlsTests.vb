@@ -550,4 +550,16 @@ Public Class ControlsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Replace_all_changes_the_text_and_keeps_the_rich_text_markup()
+        Dim r = OnForm(New RichTextBox With {.Text = "part one" & vbLf & "second par line"})
+        Using fr As New Frm_Replace(r)
+            CType(F(fr, "txtSearchTerm"), Control).Text = "par"
+            CType(F(fr, "txtReplacementText"), Control).Text = "X"
+            Run(fr, "btnReplaceAll_Click", fr, EventArgs.Empty)
+        End Using
+        Assert.Equal("Xt one" & vbLf & "second X line", r.Text)
+        r.FindForm().Close()
+    End Sub
+
 End Class
