@@ -168,6 +168,22 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub Filter_on_a_fractional_number_keeps_its_decimal_point()
+        Dim g = Host()
+        Answering(Sub(f)
+                      Find(Of RadioButton)(f, "rdbNumber").Checked = True
+                      Find(Of ListBox)(f, "lstColumns").SelectedValue = "code_p"
+                      Find(Of ComboBox)(f, "cboOperator").SelectedValue = CInt(ClsFilter.enuOperators.cstLargerThan)
+                      Find(Of TextBox)(f, "txtData").Text = "20.5"
+                      Click(f, "btnAdd")
+                      Assert.Equal("[code_p] >= 20.5", Find(Of TextBox)(f, "txtConditionString").Text)
+                      Click(f, "cmdOk")
+                  End Sub, Sub() Click(g, "cmd_filter"))
+        Assert.Equal(1, g.Dgv.RowCount)
+        g.FindForm.Close()
+    End Sub
+
+    <Fact>
     Public Sub Grid_settings_saved_and_read_back()
         Dim g = Host()
         CLS_Main.Run_Sql("drop table T_GRID_SETTING", True, True)
