@@ -73,6 +73,34 @@ Public Class LoginTests
     End Sub
 
     <Fact>
+    Public Sub Log_in_counts_failed_tries_per_user_code()
+        Db.Connect()
+        CLS_Main.Run_Sql($"insert into T_USERS (code, name, pass, active) values ('5', N'Ali', '{Hash("s3")}', 1)", True, True)
+        CLS_Main.Run_Sql($"insert into T_USERS (code, name, pass, active) values ('7', N'New', '{Hash("s7")}', 1)", True, True)
+        Dim f As New Frm_GetRamz()
+        f.Show()
+        Dim ans = GetType(Frm_GetRamz).GetField("mAnsCap", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim Attempt = Sub(pCode As String, pPass As String)
+                       C(f, "t_code").Text = pCode : f.t_code_Leave(f, EventArgs.Empty)
+                       C(f, "t_ramz").Text = pPass : C(f, "t_ans").Text = ans.GetValue(f).ToString()
+                       Click(f, "c_ok")
+                   End Sub
+        Using m As New Modals
+            Attempt("5", "bad")
+            Attempt("5", "bad")
+            ' Two failures of user 5 leave user 7 free to log in.
+            Attempt("7", "s7")
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+            Assert.Equal("1", CLS_Main.Get_return_Sql("select active from T_USERS where code = '7'"))
+            ' A third try of user 5 blocks it, even with its right password.
+            Attempt("5", "s3")
+            Assert.Equal(DialogResult.Cancel, f.DialogResult)
+            Assert.Equal("0", CLS_Main.Get_return_Sql("select active from T_USERS where code = '5'"))
+        End Using
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub Change_password_checks_repeat_and_updates_only_the_user_row()
         Db.Connect()
         CLS_Main.Run_Sql($"insert into T_CODING (noe, name1, name2) values (2, '5', '{Hash("old")}')", True, True)
