@@ -71,10 +71,10 @@ Public Class Frm_RSS
         Dim H As String = GetSetting(My.Application.Info.AssemblyName, "RSS", "Height", Me.Height)
         Dim SP As String = GetSetting(My.Application.Info.AssemblyName, "RSS", "Spliter", "253")
         Try
-            Me.Left = Val(L)
-            Me.Top = Val(T)
             Me.Width = Val(W)
             Me.Height = Val(H)
+            Me.Left = Val(L)
+            Me.Top = Val(T)
             SpL_1.SplitterDistance = Val(SP)
         Catch ex As Exception
             ShowError_Handle(ex, True)
