@@ -67,6 +67,7 @@ Public Class Frm_MizKar
             Next
 
         End If
+        R.Close()
     End Sub
 
 
