@@ -568,7 +568,9 @@ Public Class RALDATEC_TextBoxExc
 
             If PValue.Trim = "" Then
                 U_BindingSource.Filter = ""
-                U_DataTable = CLS_Main.Get_DataTable(SW_SQLSTRING.Replace("#", ""), False, Nothing, True)
+                Dim AllDT As DataTable = CLS_Main.Get_DataTable(SW_SQLSTRING.Replace("#", ""), False, Nothing, True)
+                U_DataTable.Clear()
+                U_DataTable.Merge(AllDT)
                 Exit Sub
             End If
             Dim SORE As String = ""
