@@ -300,6 +300,7 @@ Public Class RALDATEC_PictureBox
             If Not HasImage() Then Exit Sub
             Dim my_bitmap As New Bitmap(U_Picture.Image)
             U_Picture.Image = RotateImg(my_bitmap, Convert.ToSingle(45))
+            my_bitmap.Dispose()
 
         End If
     End Sub
