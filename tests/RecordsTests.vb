@@ -377,6 +377,39 @@ Public Class RecordsTests
     End Sub
 
     <Fact>
+    Public Sub Lookup_box_set_to_a_value_not_in_its_list_shows_no_item()
+        Db.Connect()
+        For Each r In {"21,Tehran", "22,Qom"}
+            CLS_Main.Run_Sql($"insert into T_CODING2 (code, noe, name1) values ('{r.Split(","c)(0)}', 5, N'{r.Split(","c)(1)}')")
+        Next
+        Dim f As New Form, exc As New RALDATEC_TextBoxExc
+        f.Controls.Add(exc)
+        f.Show()
+        exc.U_SetColumns("select code, name1 from T_CODING2 where name1 like N'%#%' order by code", "code,name1", "code,name", "Auto", "code", "name1", 180, "code")
+        exc.U_SetItem("code", "22")
+        Assert.Equal("22", exc.Text)
+        exc.U_SetItem("code", "99")
+        Assert.Equal("", exc.Text)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Lookup_box_from_a_table_without_value_or_search_columns_takes_typing()
+        Dim dt As New DataTable
+        dt.Columns.Add("code")
+        dt.Rows.Add("21") : dt.Rows.Add("22")
+        Dim f As New Form, exc As New RALDATEC_TextBoxExc
+        f.Controls.Add(exc)
+        f.Show()
+        Using m As New Modals
+            Assert.Null(Record.Exception(Sub() exc.U_SetColumns(dt, "code", "code")))
+            exc.Text = "2"
+            Assert.Empty(m.Seen)
+        End Using
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub Combo_fills_from_sql_sets_and_gets_by_field()
         Db.Connect()
         CLS_Main.Run_Sql("insert into T_CODING2 (code, noe, name1) values ('21', 5, N'Tehran')")
