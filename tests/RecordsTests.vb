@@ -437,4 +437,18 @@ Public Class RecordsTests
         f.Close()
     End Sub
 
+    <Fact>
+    Public Sub Combo_refilled_from_sql_that_returns_no_rows_is_empty()
+        Db.Connect()
+        CLS_Main.Run_Sql("insert into T_CODING2 (code, noe, name1) values ('21', 5, N'Tehran')")
+        Dim f As New Form, cmb As New RALDATEC_ComboBox
+        f.Controls.Add(cmb)
+        f.Show()
+        cmb._Excute_Sql1("select id, code, name1 from T_CODING2 where noe = 5 order by id", "name1", "id-code")
+        Assert.Equal({"Tehran"}, cmb.Items.Cast(Of Object).Select(Function(x) x.ToString()))
+        cmb._Excute_Sql1("select id, code, name1 from T_CODING2 where noe = 6 order by id", "name1", "id-code")
+        Assert.Empty(cmb.Items.Cast(Of Object))
+        f.Close()
+    End Sub
+
 End Class
