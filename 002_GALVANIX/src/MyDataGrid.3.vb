@@ -249,9 +249,9 @@ Partial Public Class MyDataGrid
             Ar_SumIn.Add(0)
             Ar_Avg.Add(0)
             Ar_Min.Add(Double.MaxValue)
-            Ar_Max.Add(0)
+            Ar_Max.Add(Double.MinValue)
             Ar_AvgIn.Add(0)
-            Ar_MaxIn.Add(0)
+            Ar_MaxIn.Add(Double.MinValue)
             Ar_MinIn.Add(Double.MaxValue)
         Next
         Dim CellVal As Double = 0
@@ -306,9 +306,11 @@ Partial Public Class MyDataGrid
                 Else
                     Ar_AvgIn(j) = 0
                 End If
-                ' When no row was reached, 0 is shown instead of Double.MaxValue.
+                ' When no row was reached, 0 is shown instead of Double.MaxValue or Double.MinValue.
                 If Ar_MinIn(j) = Double.MaxValue Then Ar_MinIn(j) = 0
                 If Ar_Min(j) = Double.MaxValue Then Ar_Min(j) = 0
+                If Ar_MaxIn(j) = Double.MinValue Then Ar_MaxIn(j) = 0
+                If Ar_Max(j) = Double.MinValue Then Ar_Max(j) = 0
                 ' Row_SumIn shows the chosen statistic; any value not listed falls back to the
                 ' full column sum.
                 Select Case LastRowCalc
