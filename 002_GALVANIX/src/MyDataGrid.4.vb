@@ -474,7 +474,7 @@ Partial Public Class MyDataGrid
                 ' Appending +'' makes the column a string, so LIKE also works on numeric columns.
                 ' "]" and "'" are removed so the typed text cannot break the expression. Column
                 ' Name with text "ab" gives Name+'' like '%ab%'.
-                _FILTER_MAIN = Ar_Find.Item(cmb_Search.SelectedIndex) & "+'' like '%" & t_search.Text.Replace("]", "").Replace("'", "") & "%'"
+                _FILTER_MAIN = Ar_Find.Item(cmb_Search.SelectedIndex) & "+'' like '%" & t_search.Text.Replace("]", "").Replace("'", "").Replace("*", "[*]").Replace("%", "[%]") & "%'"
                 bs.Filter = _FILTER_MAIN
 
 
