@@ -617,7 +617,7 @@ Public Class RALDATEC_TextBoxExc
                 SORE = SORE + (MArSearchCols(i) + "+")
             Next
             If SORE.Length > 0 Then SORE = Mid(SORE, 1, Len(SORE) - 1)
-            filter = SORE + "+'' like '%" & PValue & "%'"
+            filter = SORE + "+'' like '%" & PValue.Replace("*", "[*]").Replace("%", "[%]") & "%'"
             U_BindingSource.MoveFirst()
             U_BindingSource.Filter = filter
             U_BindingSource.MoveFirst()
