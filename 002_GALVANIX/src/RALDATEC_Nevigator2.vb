@@ -248,12 +248,12 @@ Public Class RALDATEC_Nevigator2
             Dim SQL_COMMAND = New Data.SqlClient.SqlCommand(sql, SQL_CONNECTION)
             Dim SQL_DAPATER = New System.Data.SqlClient.SqlDataAdapter(SQL_COMMAND)
             SQL_DAPATER.Fill(DT)
-            ' If an exception skips this Close, the Close at the start of the next call covers it.
             SQL_CONNECTION.Close()
 
         Catch ex As Exception
             ' On failure the caller still gets a DataTable, never Nothing.
             MsgBox("Error in Get_DataTable ... " & ex.Message, Microsoft.VisualBasic.MsgBoxStyle.Critical, "Error")
+            If SQL_CONNECTION IsNot Nothing Then SQL_CONNECTION.Close()
             Get_DataTable = DT
             Exit Function
         End Try
