@@ -54,6 +54,9 @@ Public Class RALDATECComboBoxColumn
         Me.HeaderText = Me.__HeaderText
         Me.ReadOnly = __Read_Only
         Me.Width = Me.__Width
+        If Me.__MinimumWidth > Me.MinimumWidth Then
+            Me.MinimumWidth = Me.__MinimumWidth
+        End If
         Me.Resizable = Resizable
         Me.DataSource = Me.__DataSource
         Me.DisplayMember = Me.__DisplayMember
@@ -319,6 +322,9 @@ Public Class RALDATECTextBoxColumn
         ' editable.
         Me.ReadOnly = __Read_Only
         Me.Width = Me.__Width
+        If Me.__MinimumWidth > Me.MinimumWidth Then
+            Me.MinimumWidth = Me.__MinimumWidth
+        End If
 
         ' NotSet leaves the grid's inherited alignment in effect.
         Me.DefaultCellStyle.Alignment = Me.__Alignment
