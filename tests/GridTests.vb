@@ -108,6 +108,21 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub Search_boxes_take_an_asterisk_or_a_percent_sign_as_text()
+        Dim g = Host()
+        g.Dgv(1, 1).Value = "b*h%"
+        For Each t In {"b*h%", "*", "%"}
+            Find(Of TextBox)(g, "_txtname1").Text = t
+            Assert.Equal(1, g.Dgv.RowCount)
+        Next
+        Find(Of TextBox)(g, "_txtname1").Text = ""
+        Find(Of ComboBox)(g, "cmb_Search").SelectedIndex = 1
+        Assert.Empty(Answering(Sub(f) f.Close(), Sub() g.t_search.Text = "b*h%"))
+        Assert.Equal(1, g.Dgv.RowCount)
+        g.FindForm.Close()
+    End Sub
+
+    <Fact>
     Public Sub Query_overload_shows_its_query_from_CALDAVO_DB_as_the_windows_user()
         Dim g = Host()
         Db.Create("CALDAVO_DB")
