@@ -299,6 +299,36 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub Statistics_a_figure_alone_with_a_count_condition()
+        Dim g = Host()
+        Dim rows As New List(Of String)
+        Dim seen = Answering(Sub(f)
+                                 If TypeOf f IsNot Frm_AmarNameh Then f.Close() : Return
+                                 Dim gr = Own(Of raldatecGrouping)(f, "RaldatecGrouping1")
+                                 Dim groups = Own(Of raldatecSelectFields)(gr, "lstGroups"), conds = Own(Of raldatecSelectFields)(gr, "lstConditions")
+                                 ' no field: the figure of all rows, with no GROUP BY
+                                 Own(Of ComboBox)(groups, "_CboAction").SelectedValue = "SUM"
+                                 Own(Of ComboBox)(groups, "_cboField").SelectedValue = "code_p"
+                                 Click(groups, "_btnAdd")
+                                 ' a condition on COUNT goes to HAVING
+                                 Own(Of ComboBox)(conds, "_CboAction").SelectedValue = "COUNT"
+                                 Own(Of ComboBox)(conds, "_cboField").SelectedValue = "code"
+                                 Own(Of ComboBox)(conds, "_cboCondition").SelectedValue = "<>"
+                                 Own(Of TextBox)(conds, "_txtCondition").Text = "0"
+                                 Click(conds, "_btnAdd")
+                                 Click(gr, "btnRun")
+                                 Dim res = Own(Of MyDataGrid)(f, "dgv1").Dgv
+                                 For r = 0 To res.RowCount - 1
+                                     rows.Add(CStr(res(0, r).Value))
+                                 Next
+                                 f.Close()
+                             End Sub, Sub() Click(g, "cmd_amar"))
+        Assert.Equal({"Frm_AmarNameh"}, seen)
+        Assert.Equal({"65"}, rows)
+        g.FindForm.Close()
+    End Sub
+
+    <Fact>
     Public Sub Context_menu_formats_copies_and_pastes_cells()
         Dim g = Host()
         g.Dgv.CurrentCell = g.Dgv(2, 0)
