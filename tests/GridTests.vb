@@ -351,6 +351,19 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub Cut_cells_pasted_over_their_own_place()
+        Dim g = Host()
+        g.Dgv.CurrentCell = g.Dgv(1, 0)
+        g.Dgv(1, 1).Selected = True
+        Click(g, "m2_cut")
+        ' the last cut cell (row 1) goes to the current cell: the block moves one row down
+        g.Dgv.CurrentCell = g.Dgv(1, 2)
+        Click(g, "m2_paste")
+        Assert.Equal({"", "alef", "beh"}, Enumerable.Range(0, 3).Select(Function(i) CStr(g.Dgv(1, i).Value)))
+        g.FindForm.Close()
+    End Sub
+
+    <Fact>
     Public Sub Export_to_text_dos_text_and_excel()
         Dim g = Host()
         Dim x As New Frm_Export(g)
