@@ -278,7 +278,7 @@ Partial Public Class CLS_Main
             Dim n As Integer = 0
 
             ' Views whose names start with sys are left out of the list.
-            SQL1 = " select " & vbTab & "* from" & vbTab & QuoteName(Database) & ".INFORMATION_SCHEMA.VIEWS where TABLE_NAME not like 'sys%' "
+            SQL1 = " select " & vbTab & "V.*, (select M.definition from " & QuoteName(Database) & ".sys.sql_modules M where M.object_id = OBJECT_ID(QUOTENAME(V.TABLE_CATALOG) + '.' + QUOTENAME(V.TABLE_SCHEMA) + '.' + QUOTENAME(V.TABLE_NAME))) AS FULL_DEFINITION from" & vbTab & QuoteName(Database) & ".INFORMATION_SCHEMA.VIEWS V where TABLE_NAME not like 'sys%' "
 
 
             'GET:------------------------------------------------
@@ -296,7 +296,9 @@ Partial Public Class CLS_Main
                     SQL1 = SQL1 & " DROP VIEW [dbo]." & QuoteName(DR_PUBLIC.Item("TABLE_NAME").ToString) & " " & vbCr
 
                 End If
-                SQL1 = SQL1 & DR_PUBLIC.Item("VIEW_DEFINITION").ToString & vbCr
+                ' VIEW_DEFINITION holds at most the first 4000 characters, so the whole text is
+                ' read from sys.sql_modules.
+                SQL1 = SQL1 & DR_PUBLIC.Item("FULL_DEFINITION").ToString & vbCr
                 _SCRIPT_SCRIPT_VIEW.Add(SQL1)
 
                 n = n + 1
@@ -635,7 +637,7 @@ Partial Public Class CLS_Main
                 Cursor.Current = Cursors.Default
 
             Catch ex As Exception
-
+                Cursor.Current = Cursors.Default
             End Try
             Return Al
 
@@ -667,6 +669,7 @@ Partial Public Class CLS_Main
                 End If
                 oSqlDb = Nothing
             Next
+            oSqlServer.DisConnect()
 
             Return Al
 
