@@ -146,7 +146,7 @@ lbl_String:
                 ' missing current cell throws and ends up as a False result.
                 pGrid.Dgv.EndEdit()
                 Dim indx As Integer = pGrid.Dgv.CurrentCell.RowIndex
-                Delete(indx, pAskMessage)
+                If Not Delete(indx, pAskMessage) Then Return False
             Catch ex As System.Data.SqlClient.SqlException
                 ShowError_Handle(ex, True)
                 Return False
@@ -160,7 +160,7 @@ lbl_String:
             Try
                 ' This sends every pending change through Save, including rows already marked
                 ' deleted.
-                Save()
+                If Not Save() Then Return False
                 If pShowMessageDeleted Then MessageBox.Show("رکورد حذف شد", "", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Return True
             Catch ex As System.Data.SqlClient.SqlException
