@@ -391,8 +391,7 @@ Partial Public Class CLS_Main
         End If
 
         If Not My.Computer.FileSystem.FileExists(_Path_Restore) Then
-            ' Critical (16) plus Question (32) adds up to 48, which shows the exclamation icon.
-            MsgBox("مشخصات یک بازیابی نسخه پشتیبان مربوط به تاریخ # ذخیره شده است".Replace("#", _Date_Restore) & vbCr & vbCr & "ولی بعلت اینکه فایل انتخاب شده در مسیر خود نمی باشد عملیات بازیابی انجام نمی شود" & vbCr & vbCr & "فایل انتخاب شده : " & vbCr & _Path_Restore, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.MsgBoxRight, "")
+            MsgBox("مشخصات یک بازیابی نسخه پشتیبان مربوط به تاریخ # ذخیره شده است".Replace("#", _Date_Restore) & vbCr & vbCr & "ولی بعلت اینکه فایل انتخاب شده در مسیر خود نمی باشد عملیات بازیابی انجام نمی شود" & vbCr & vbCr & "فایل انتخاب شده : " & vbCr & _Path_Restore, MsgBoxStyle.Critical + MsgBoxStyle.MsgBoxRight, "")
             Exit Function
         End If
 
@@ -401,16 +400,15 @@ Partial Public Class CLS_Main
         AB &= vbCr & vbCr & "فایل مربوطه" & "  " & vbCr & _Path_Restore
         AB &= vbCr & vbCr & "بانک اطلاعاتی" & "  " & vbCr & _Database_Restore
         AB &= vbCr & vbCr & "آیا برای بازیابی مطمئن هستید؟"
-        ' Critical plus Question again gives 48, the exclamation icon. DefaultButton2 makes No the
-        ' default answer.
-        REZULT = MsgBox(AB, MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.MsgBoxRight, "بازیابی نسخه پشتیبان")
+        ' DefaultButton2 makes No the default answer.
+        REZULT = MsgBox(AB, MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.MsgBoxRight, "بازیابی نسخه پشتیبان")
         If REZULT = MsgBoxResult.No Then Exit Function
 
 lb:
         If Check_Ted_Connect(_Database_Restore, True) = False Then
             ' OkCancel (1) plus YesNo (4) adds up to 5, which is RetryCancel. Retry loops back to
             ' the check, and Cancel gives up.
-            REZULT = MsgBox("بانک اطلاعاتی در حال حاضر توسط کاربر دیگری باز بوده و قابل بازیابی نمی باشد", MsgBoxStyle.OkCancel + MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "")
+            REZULT = MsgBox("بانک اطلاعاتی در حال حاضر توسط کاربر دیگری باز بوده و قابل بازیابی نمی باشد", MsgBoxStyle.OkCancel + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "")
             If REZULT = MsgBoxResult.Cancel Then Exit Function
             GoTo lb
         End If
