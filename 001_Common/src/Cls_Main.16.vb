@@ -49,7 +49,7 @@ Partial Public Class CLS_Main
             If Check_Ted_Connect(LAST_DB_NAME, True) = False Then
 
                 ' Only Cancel leaves the loop. Any other answer runs the connection check again.
-                If MsgBox("بانک اطلاعاتی در حال حاضر توسط کاربر دیگری باز بوده و قابل ايجاد نمی باشد", MsgBoxStyle.OkCancel Or MsgBoxStyle.Question Or MsgBoxStyle.Critical Or MsgBoxStyle.YesNo, "") = Microsoft.VisualBasic.MsgBoxResult.Cancel Then
+                If MsgBox("بانک اطلاعاتی در حال حاضر توسط کاربر دیگری باز بوده و قابل ايجاد نمی باشد", MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical Or MsgBoxStyle.YesNo, "") = Microsoft.VisualBasic.MsgBoxResult.Cancel Then
                     Exit Function
                 End If
             Else
