@@ -61,16 +61,16 @@ Public Class Frm_Restore_Database
             SqlQuery = ""
             SqlQuery += " RESTORE DATABASE @DataBase"
             SqlQuery += " FROM disk = @Path"
-            Dim SQL_CONNECTION_INSERT As SqlConnection
             ' Uses master as the catalog because SQL Server cannot restore a database this
             ' connection is using.
-            SQL_CONNECTION_INSERT = New SqlConnection("Integrated Security=true;Initial Catalog=master;Data Source=" & REC_CONNECTION.server & ";Uid=" & REC_USER.User_Server & ";Pwd=" & REC_USER.Pass_Server & ";")
-            SQL_CONNECTION_INSERT.Open()
+            Using SQL_CONNECTION_INSERT As New SqlConnection("Integrated Security=true;Initial Catalog=master;Data Source=" & REC_CONNECTION.server & ";Uid=" & REC_USER.User_Server & ";Pwd=" & REC_USER.Pass_Server & ";")
+                SQL_CONNECTION_INSERT.Open()
 
-            Dim SQL_COMMAND_INSERT As New SqlCommand(SqlQuery, SQL_CONNECTION_INSERT)
-            SQL_COMMAND_INSERT.Parameters.AddWithValue("@DataBase", REC_USER.DataBase)
-            SQL_COMMAND_INSERT.Parameters.AddWithValue("@Path", PATH)
-            SQL_COMMAND_INSERT.ExecuteNonQuery()
+                Dim SQL_COMMAND_INSERT As New SqlCommand(SqlQuery, SQL_CONNECTION_INSERT)
+                SQL_COMMAND_INSERT.Parameters.AddWithValue("@DataBase", REC_USER.DataBase)
+                SQL_COMMAND_INSERT.Parameters.AddWithValue("@Path", PATH)
+                SQL_COMMAND_INSERT.ExecuteNonQuery()
+            End Using
             RESTORE_DATABASE = True
         Catch ex As Exception
             MsgBox("بروز خطا در زمان بازیابی نسخه پشتیبان" & vbCr & ex.Message, MsgBoxStyle.Critical, "RESTORE_DATABASE")
