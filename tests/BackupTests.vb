@@ -141,6 +141,19 @@ Public Class BackupTests
     End Sub
 
     <Fact>
+    Public Sub Procedures_and_views_longer_than_4000_characters_are_scripted_whole()
+        Dim name = Db.Connect()
+        Dim proc = "create procedure SP_LONG as select '" & New String("p"c, 5000) & "' as t"
+        Dim view = "create view V_LONG as select '" & New String("v"c, 5000) & "' as t"
+        CLS_Main.Run_Sql(proc, True, True)
+        CLS_Main.Run_Sql(view, True, True)
+        CLS_Main.Server._Get_Ted_Procedures(name, False)
+        CLS_Main.Server._Get_Ted_Views(name, False)
+        Assert.StartsWith(proc, CLS_Main.Server._SCRIPT_SCRIPT_PROCEDURE(CLS_Main.Server._SCRIPT_NAME_PROCEDURE.IndexOf("SP_LONG")))
+        Assert.StartsWith(view, CLS_Main.Server._SCRIPT_SCRIPT_VIEW(CLS_Main.Server._SCRIPT_NAME_VIEW.IndexOf("V_LONG")))
+    End Sub
+
+    <Fact>
     Public Sub Exist_Add_and_Delete_helpers_do_what_they_name()
         Dim name = Db.Connect()
         CLS_Main.Run_Sql("create table T_A (id int not null primary key, name nvarchar(20))", True, True)
