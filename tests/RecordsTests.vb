@@ -282,6 +282,32 @@ Public Class RecordsTests
         f.Close()
     End Sub
 
+    <Fact>
+    Public Sub DBase_Delete_takes_the_row_the_sorted_grid_shows_and_reports_a_delete_that_failed()
+        Db.Connect()
+        CLS_Main.Run_Sql("insert into T_CODING (code, noe, name1) values ('1', -60, N'a')")
+        CLS_Main.Run_Sql("insert into T_CODING (code, noe, name1) values ('2', -60, N'b')")
+        Dim f As New Form, g As New MyDataGrid
+        g.Dgv.Columns.Add(New DataGridViewTextBoxColumn With {.Name = "code", .DataPropertyName = "code"})
+        f.Controls.Add(g)
+        f.Show()
+        Dim d As New CLS_Main.DBase("select * from T_CODING where noe = -60", "-60", "T_CODING")
+        g.Dgv_SetData(g.Dgv, d.dt)
+        ' Sorted by code descending, the first row shown is code 2: that row goes, and only that one.
+        g.bs.Sort = "code desc"
+        g.bs.Position = 0
+        Assert.True(d.Delete(g, False))
+        Assert.Equal("1", Rows("select code from T_CODING"))
+        ' A row another user deleted first: the database deletes nothing, and Delete says so.
+        CLS_Main.Run_Sql("delete from T_CODING where code = '1'")
+        g.bs.Position = 0
+        Using m As New Modals
+            Assert.False(d.Delete(g, False))
+            Assert.Single(m.Seen)
+        End Using
+        f.Close()
+    End Sub
+
     Private Shared Sub Key(c As Control, k As Keys)
         GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New KeyEventArgs(k)})
     End Sub
