@@ -488,6 +488,8 @@ Public Class CLS_FUNCTIONS
         ' The region replaces the control's shape. Areas matching the corner colour are no longer
         ' drawn or clickable.
         Ctrl_To_Apply.Region = New Region(ShowGraphics)
+        ShowGraphics.Dispose()
+        myBmp.Dispose()
 
     End Sub
 
