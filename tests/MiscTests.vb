@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports Common
 Imports Common.CLS_Main
 
-' Issue 19: RSS reader, update check and download, update page, help, INI settings, licence check, date/number/text helpers.
+' RSS reader, update check and download, update page, help, INI settings, licence check, date/number/text helpers.
 Public Class MiscTests
 
     ''' <summary>
