@@ -380,9 +380,9 @@ Partial Public Class CLS_Main
     ''' </summary>
     Public Shared Sub DataGrid_RowPostPaintExc(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs, Optional ByVal X As Integer = 55, Optional ByVal Fnt As Font = Nothing, Optional ByVal ShowError As Boolean = True, Optional ByVal PStrings As String = Nothing)
         Try
-            Dim MMM As New ArrayList
+            Dim Row_Labels As New ArrayList
             PStrings = PStrings.Replace(",", ";").Replace("|", ";")
-            MMM.AddRange(PStrings.Split(";"c))
+            Row_Labels.AddRange(PStrings.Split(";"c))
             Dim sf As New System.Drawing.StringFormat()
             sf.Alignment = System.Drawing.StringAlignment.Far
             sf.FormatFlags = System.Drawing.StringFormatFlags.DirectionRightToLeft
@@ -391,7 +391,7 @@ Partial Public Class CLS_Main
                 Try
                     ' ArrayList throws for an index past its end; this catch turns that into a
                     ' blank label.
-                    NOE_VAZN = MMM.Item(e.RowIndex)
+                    NOE_VAZN = Row_Labels.Item(e.RowIndex)
                 Catch ex As Exception
                     NOE_VAZN = ""
                 End Try

@@ -218,18 +218,14 @@ Partial Public Class CLS_Main
                         ' string when the web service is enabled.
                         If PSetNullNothing = False Then
                             If M2_NOE_FIELD_SP.Item(I).ToString.ToLower = "image" Then
-                                Dim jjjjj As Byte()
-                                jjjjj = New Byte() {}
-                                VALUE_ARRAY.Add(jjjjj)
+                                VALUE_ARRAY.Add(New Byte() {})
 
                             Else
                                 VALUE_ARRAY.Add("")
                             End If
                         Else
                             If M2_NOE_FIELD_SP.Item(I).ToString.ToLower = "image" Then
-                                Dim jjjjj As Byte()
-                                jjjjj = New Byte() {}
-                                VALUE_ARRAY.Add(jjjjj)
+                                VALUE_ARRAY.Add(New Byte() {})
                             Else
                                 If __WebService_Enable = False Then
                                     VALUE_ARRAY.Add(DBNull.Value)
@@ -259,17 +255,13 @@ Partial Public Class CLS_Main
                             Catch ex As Exception
                                 If PSetNullNothing = False Then
                                     If M2_NOE_FIELD_SP.Item(I).ToString.ToLower = "image" Then
-                                        Dim jjjjj As Byte()
-                                        jjjjj = New Byte() {}
-                                        VALUE_ARRAY.Add(jjjjj)
+                                        VALUE_ARRAY.Add(New Byte() {})
                                     Else
                                         VALUE_ARRAY.Add("")
                                     End If
                                 Else
                                     If M2_NOE_FIELD_SP.Item(I).ToString.ToLower = "image" Then
-                                        Dim jjjjj As Byte()
-                                        jjjjj = New Byte() {}
-                                        VALUE_ARRAY.Add(jjjjj)
+                                        VALUE_ARRAY.Add(New Byte() {})
                                     Else
                                         If __WebService_Enable = False Then
                                             VALUE_ARRAY.Add(DBNull.Value)

@@ -59,10 +59,10 @@ Public Class CLS_FUNCTIONS
         End If
         If Char.IsNumber(Key) Or Key = "." Or Key = Chr(8) Then 'VARED SHODAN NEGATIVE VAGHTI (-) KARID
             'AGAR NAGH ZDE BASHAD BESH3 BA400 MORADEMAN(0)ESH FHMAND
-            Dim SSS As Integer = 0
+            Dim Point_Count As Integer = 0
             For i As Integer = 1 To Len(Text_Box.Text)
                 If Mid(Text_Box.Text, i, 1) = "." Then
-                    SSS = SSS + 1
+                    Point_Count = Point_Count + 1
                 End If
             Next
             'AGAR FGT 1 CHER ( . ) NABASHD MEMKEN NIST VARED SHODE BASHD.
@@ -77,7 +77,7 @@ Public Class CLS_FUNCTIONS
             'AGR A3DAD VAREDISHDE BS4 NBASHD BA ASHAR KAMETR AZTOL
             Is_number = Key
             'AGR ASHAR VARED SHODEH BIST4R AZ VOL MOKEM BOD
-            If Key = "." And SSS = 1 Or Left(Text_Box.Text, 1) = "." Or (AfterPoint > Tedad_Ashar And Text_Box.SelectionStart >= pospoint) Then
+            If Key = "." And Point_Count = 1 Or Left(Text_Box.Text, 1) = "." Or (AfterPoint > Tedad_Ashar And Text_Box.SelectionStart >= pospoint) Then
                 Is_number = ""
                 Exit Function
             End If
@@ -145,10 +145,10 @@ Public Class CLS_FUNCTIONS
         End If
         If Char.IsNumber(Key) Or Key = "." Or Key = Chr(8) Then 'VARED SHODAN NEGATIVE VAGHTI (-) KARID
             'AGAR NAGH ZDE BASHAD BESH3 BA400 MORADEMAN(0)ESH FHMAND
-            Dim SSS As Integer = 0
+            Dim Point_Count As Integer = 0
             For i As Integer = 1 To Len(Text_Box.Text)
                 If Mid(Text_Box.Text, i, 1) = "." Then
-                    SSS = SSS + 1
+                    Point_Count = Point_Count + 1
                 End If
             Next
             'AGAR FGT 1 CHER ( . ) NABASHD MEMKEN NIST VARED SHODE BASHD.
@@ -159,7 +159,7 @@ Public Class CLS_FUNCTIONS
             'AGR A3DAD VAREDISHDE BS4 NBASHD BA ASHAR KAMETR AZTOL
             Is_number = Key
             'AGR ASHAR VARED SHODEH BIST4R AZ VOL MOKEM BOD
-            If Key = "." And SSS = 1 Or Left(Text_Box.Text, 1) = "." Or (AfterPoint > Tedad_Ashar And Text_Box.SelectionStart >= pospoint) Then
+            If Key = "." And Point_Count = 1 Or Left(Text_Box.Text, 1) = "." Or (AfterPoint > Tedad_Ashar And Text_Box.SelectionStart >= pospoint) Then
                 e.Handled = True
             End If
 
@@ -392,11 +392,11 @@ Public Class CLS_FUNCTIONS
     End Function
 
     Public Shared Function f_date(ByVal week As Boolean, Optional ByVal Show_Sal_Kamel As Boolean = False)
-        Dim ppp As New System.Globalization.PersianCalendar
+        Dim Pc As New System.Globalization.PersianCalendar
         Dim xx As Date = Date.Now
-        Dim y As Integer = ppp.GetYear(xx)
-        Dim M As Integer = ppp.GetMonth(xx)
-        Dim D As Integer = ppp.GetDayOfMonth(xx)
+        Dim y As Integer = Pc.GetYear(xx)
+        Dim M As Integer = Pc.GetMonth(xx)
+        Dim D As Integer = Pc.GetDayOfMonth(xx)
 
         Dim str As Object
 

@@ -82,7 +82,7 @@ Partial Public Class MyDataGrid
     End Sub
 
     Private _zoomWheelDelta As Integer = 2
-    Sub zzzz()
+    Sub ZoomByWheel()
         Dim n As Integer = _zoomWheelDelta
         Dim size As Integer = Math.Max(Dgv.RowTemplate.MinimumHeight, Dgv.RowTemplate.Height + (n / 120) * 2)
         Dgv.RowTemplate.Height = size
@@ -105,7 +105,7 @@ Partial Public Class MyDataGrid
     Private Sub DataGridView1_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Dgv.MouseWheel
         If My.Computer.Keyboard.CtrlKeyDown Then
             _zoomWheelDelta = e.Delta
-            zzzz()
+            ZoomByWheel()
         End If
 
     End Sub
