@@ -127,7 +127,7 @@ Public Class BackupTests
         CLS_Main.Run_Sql(table, True, True)
         CLS_Main.Run_Sql(indexes, True, True)
         Assert.Equal(before, Shape("T_S"))
-        ' CLS_Main.15's scripter, one batch (no GO): its own drop, the table, its key and index.
+        ' CLS_Main.ScriptDatabase.vb's scripter, one batch (no GO): its own drop, the table, its key and index.
         CLS_Main.Run_Sql(CLS_Main._Get_Script_Table("T_S", Insert_GO:=False), True, True)
         Assert.Equal(before, Shape("T_S"))
         Assert.Equal("", CLS_Main._Get_Script_Table("T_NO"))

@@ -1,5 +1,5 @@
 ' Stand-in for Crystal Reports for .NET (CrystalDecisions.CrystalReports.Engine, .Shared, .ReportSource,
-' .Windows.Forms): only the types and members Common calls (CLS_Main.11/.12 Show_Report and the report logon,
+' .Windows.Forms): only the types and members Common calls (CLS_Main.NodesHashIni.vb and CLS_Main.ReportsRightsAttach.vb: Show_Report and the report logon,
 ' CachedG_Factor, Frm_Chap_Gozaresh).  The report engine is not rebuilt: a report keeps the tables, sections
 ' and parameters its report file names, the logon, data source, parameter values and selection formula it is
 ' given, and shows or prints them as plain text, with the rows the selection formula selects (RecordSelection).

@@ -1,5 +1,5 @@
 ' Stand-in for kernel32's profile functions GetPrivateProfileString and WritePrivateProfileString (Windows INI
-' files), which Mono has not. Common's Read_INI_File and Write_INI_File (CLS_Main.11) call them unqualified, and
+' files), which Mono has not. Common's Read_INI_File and Write_INI_File (CLS_Main.NodesHashIni.vb) call them unqualified, and
 ' Common's project imports this namespace. An INI file is text: "[section]" lines, each followed by its
 ' "key=value" lines; section and key names match without regard to case. The file is read and written in the
 ' system's default encoding, as the ANSI functions do. Only the calls the code makes (a section and a key given).

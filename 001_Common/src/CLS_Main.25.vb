@@ -1,3 +1,0 @@
-Partial Public Class CLS_Main
-
-End Class
