@@ -6,8 +6,8 @@ cd "$(dirname "$0")"
 export DOTNET_CLI_TELEMETRY_OPTOUT=1 DOTNET_NOLOGO=1
 B="dotnet build -nologo -v:q -clp:ErrorsOnly"
 $B stubs/Stubs.vbproj
-C=001_Common/src/Common.vbproj
-G=002_GALVANIX/src/GALVANIX.vbproj
+C=Common/src/Common.vbproj
+G=GALVANIX/src/GALVANIX.vbproj
 $B $G -p:Pass=ref
 $B $C -p:Pass=ref -p:OtherPart=$PWD/out/ref/GALVANIX.dll
 $B $G -p:OtherPart=$PWD/out/ref/Common.dll

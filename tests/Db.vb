@@ -1,5 +1,5 @@
 ' Test helpers: a fresh database on the SQL Server stand-in (started by test.sh), made from
-' 001_Common/Schema.sql, and CLS_Main connected to it with a SQL login, as the program's start does.
+' Common/Schema.sql, and CLS_Main connected to it with a SQL login, as the program's start does.
 Imports System.Data.SqlClient
 
 Public Module Db

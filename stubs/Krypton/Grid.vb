@@ -1,5 +1,5 @@
 ' Stands in for the Krypton toolkit's grid (ComponentFactory.Krypton.Toolkit): the DataGridView and its
-' masked text box column, cell and editing control, written from what 001_Common and 002_GALVANIX call.
+' masked text box column, cell and editing control, written from what Common and GALVANIX call.
 
 Namespace ComponentFactory.Krypton.Toolkit
 

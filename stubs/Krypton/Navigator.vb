@@ -1,5 +1,5 @@
 ' Stands in for the Krypton navigator and docking libraries (ComponentFactory.Krypton.Navigator,
-' ComponentFactory.Krypton.Docking), written from what 002_GALVANIX calls: a navigator is a tab control
+' ComponentFactory.Krypton.Docking), written from what GALVANIX calls: a navigator is a tab control
 ' and each KryptonPage one of its tab pages.
 Imports System.ComponentModel
 Imports ComponentFactory.Krypton.Toolkit

@@ -1,5 +1,5 @@
 ' Stands in for the Krypton toolkit (ComponentFactory.Krypton.Toolkit): its controls, written from what
-' 001_Common and 002_GALVANIX call. Each control is the WinForms control it extends; Values and
+' Common and GALVANIX call. Each control is the WinForms control it extends; Values and
 ' StateCommon pass text, image, font, colour and alignment on to that control. Palette and style
 ' choices are kept as plain values (nothing here draws Krypton palettes).
 Imports System.ComponentModel

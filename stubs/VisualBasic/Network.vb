@@ -2,7 +2,7 @@
 ' showUI (string address, user name and password, timeout, overwrite, cancel option), which Common's
 ' Update.Do_Update calls through My.Computer.Network (CLS_Main.ChangeDBUpdateRSS.vb). Mono's run-time builds its progress dialog
 ' without its controls and fails with NullReferenceException. Common's My.Computer takes its Network from here
-' (001_Common/src/My/MyComputer.vb); every other member is the run-time's own. With showUI the file is downloaded
+' (Common/src/My/MyComputer.vb); every other member is the run-time's own. With showUI the file is downloaded
 ' while a plain progress window (label, bar, Cancel) is shown modally; the window closes when the download ends.
 
 Imports System.IO
