@@ -442,8 +442,7 @@ Partial Public Class CLS_Main
         Try
             If Mnu.Name.ToUpper = Name_Find.ToUpper Then
                 If ItemAdd.Text.Trim = "-" Then
-                    Dim SP As New ToolStripSeparator
-                    Mnu.DropDownItems.Add(SP)
+                    Mnu.DropDownItems.Add(New ToolStripSeparator)
                 Else
                     Mnu.DropDownItems.Add(ItemAdd)
                 End If

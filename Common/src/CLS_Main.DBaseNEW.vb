@@ -59,8 +59,7 @@ lbl_String:
             ' Cutting the last four characters removes the trailing "and " and keeps one
             ' space: "noe,code" gives "delete T where noe=@noe and code=@code ".
             If mWhere.Length > 0 Then mWhere = Mid(mWhere, 1, Len(mWhere) - 4)
-            Dim mDeleteSql = "delete " & TableName & " where " & mWhere
-            pAdp.DeleteCommand = New SqlClient.SqlCommand(mDeleteSql, con)
+            pAdp.DeleteCommand = New SqlClient.SqlCommand("delete " & TableName & " where " & mWhere, con)
             For i As Integer = LBound(mFLDS) To UBound(mFLDS)
                 ' With SourceColumn set, Update fills each parameter from the row being
                 ' deleted.
@@ -145,8 +144,7 @@ lbl_String:
                 ' EndEdit pushes an unfinished cell edit into the data before saving; a
                 ' missing current cell throws and ends up as a False result.
                 pGrid.Dgv.EndEdit()
-                Dim indx As Integer = pGrid.Dgv.CurrentCell.RowIndex
-                If Not Delete(indx, pAskMessage) Then Return False
+                If Not Delete(pGrid.Dgv.CurrentCell.RowIndex, pAskMessage) Then Return False
             Catch ex As System.Data.SqlClient.SqlException
                 ShowError_Handle(ex, True)
                 Return False

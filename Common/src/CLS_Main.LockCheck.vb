@@ -13,7 +13,6 @@ Partial Public Class CLS_Main
         If TypeOf pControl Is GALVANIX.RALDATEC_TextBox Then
             ' pControl stays declared as Object, so the members below are resolved late-bound at
             ' run time.
-            pControl = CType(pControl, GALVANIX.RALDATEC_TextBox)
             Dim v As String = pControl.Text.Replace("/", "").Replace(":", "").Replace(",", "")
             Select Case pControl.U_Type_Text
                 Case GALVANIX.Get_Noe.noeCode_Modiriat_Aghsat_var '4

@@ -78,8 +78,7 @@ Partial Public Class CLS_Main
     End Function
     Public Shared Function ByteArrayToImage(ByVal byteArrayIn As Byte()) As Image
         Dim ms As New System.IO.MemoryStream(byteArrayIn)
-        Dim returnImage As Image = Image.FromStream(ms)
-        Return returnImage
+        Return Image.FromStream(ms)
 
     End Function
     Public Shared Function GetSure(Optional ByVal PLenWord As Integer = 4, Optional ByVal pWord As Boolean = True) As Boolean
@@ -564,9 +563,7 @@ Partial Public Class CLS_Main
 
         Else
             Dim Dt As DataTable = __WS.Get_DataTable(WDS.CreateP_All(SQL_Reader_CONNECTION2), "1")
-            Dim DrTemp As DataTableReader
-            DrTemp = Dt.CreateDataReader()
-            Return DrTemp
+            Return Dt.CreateDataReader()
         End If
 
 

@@ -682,14 +682,10 @@ Public Class CLS_PRINT_DATAGRID
         DrawCellString("صفحه : " & Page_Number.ToString, CellTextHorizontalAlignment.CentreAlign, CellTextVerticalAlignment.MiddleAlign, RR, Draw_rect, True, Brushes.LightGray, e.Graphics, Get_font_dg(False))
     End Sub
     Public Function Get_Inch(ByVal Milimeter As Long) As Double
-        Dim k As Double
-        k = Milimeter * 0.039
-        Return Math.Round(k, 3)
+        Return Math.Round(Milimeter * 0.039, 3)
     End Function
     Public Function Get_Milimeter(ByVal Inch As Long) As Double
-        Dim k As Double
-        k = Inch * 25.4
-        Return Math.Round(k, 3)
+        Return Math.Round(Inch * 25.4, 3)
     End Function
 
 #End Region

@@ -102,8 +102,7 @@ Public Class Frm_RSS
         Try
             ' Substring throws when no node is selected or the text is shorter than four
             ' characters. The empty Catch makes such double-clicks do nothing.
-            Dim Ret As String = TR1.SelectedNode.Text.Substring(0, 4)
-            If Ret = "http" Then
+            If TR1.SelectedNode.Text.Substring(0, 4) = "http" Then
                 web.Navigate(TR1.SelectedNode.Text)
             End If
         Catch

@@ -454,7 +454,6 @@ Public Class CLS_F1
     ''' </summary>
     Public Shared Function MyFormat(ByVal Adad As String) As String
         Adad = Format(Adad.Replace(",", ""), "")
-        Dim M As String = Format(Val(Adad), "###,###,###")
-        Return M
+        Return Format(Val(Adad), "###,###,###")
     End Function
 End Class

@@ -516,7 +516,7 @@ Public Class CLS_FUNCTIONS
         Zero = Ted - (Len(Str) - 1)
         ' If there are already more decimals than Ted, Zero is negative and Replicate adds
         ' nothing. Nothing is cut off.
-        Set_Zero_Value = Value & Replicate("0", CInt(Zero))
+        Set_Zero_Value = Value & Replicate("0", Zero)
 
     End Function
 

@@ -349,7 +349,7 @@ Module Module1
             Next
             Return Kadr
         Catch ex As Exception
-            MsgBox("Error in Fun_Get_Key... " & ex.Message, 16)
+            MsgBox("Error in Fun_Get_Key... " & ex.Message, MsgBoxStyle.Critical)
             ' The -1 comes back to the caller as the text "-1".
             Return -1
         End Try
@@ -369,7 +369,7 @@ Module Module1
             Next
             Return TedadCh
         Catch ex As Exception
-            MsgBox("Error in Fun_Get_Tedad_Level... " & ex.Message, 16)
+            MsgBox("Error in Fun_Get_Tedad_Level... " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Function
 

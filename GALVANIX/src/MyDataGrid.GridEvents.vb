@@ -337,7 +337,7 @@ Partial Public Class MyDataGrid
                     Dim SumText As String = dgv_sum.Item(j, Row_Sum).Value
                     ' Three decimals when GetTedAshar reports more than zero for the total's text,
                     ' otherwise whole numbers.
-                    If GetTedAshar(SumText.ToString) > 0 Then
+                    If GetTedAshar(SumText) > 0 Then
                         dgv_sum.Columns(j).DefaultCellStyle.Format = "N3"
                     Else
                         dgv_sum.Columns(j).DefaultCellStyle.Format = "N0"

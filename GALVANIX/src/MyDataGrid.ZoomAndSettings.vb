@@ -269,7 +269,7 @@ CStr(CInt(Math.Abs(newStyle.Font.Size - 8))))
             ' "-1" is the default for a setting that was never saved; in that case the designer
             ' font size is kept.
             zoomPlus = GetSetting(My.Application.Info.AssemblyName.ToLower, GetAppName, "ZoomPlus", "-1")
-            If CStr(zoomPlus) <> "-1" Then
+            If zoomPlus <> "-1" Then
                 Dim bZoomPlus As Boolean
                 If zoomPlus = "1" Then
                     bZoomPlus = True

@@ -24,8 +24,7 @@ Public Class RALDATEC_GlassButton
 
         ' If B Mitra is not installed, the Font constructor substitutes a default family instead
         ' of failing.
-        Dim buttonFont As New Font("B Mitra", 10, FontStyle.Bold)
-        Me.Font = buttonFont
+        Me.Font = New Font("B Mitra", 10, FontStyle.Bold)
 
     End Sub
 

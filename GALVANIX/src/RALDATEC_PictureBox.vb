@@ -22,16 +22,14 @@ Public Class RALDATEC_PictureBox
             Catch ex As Exception
             End Try
         End If
-        Dim ImageBytes As Byte() = ms.ToArray
-        Return (ImageBytes)
+        Return ms.ToArray
     End Function
     ''' <summary>
     ''' Returns the same Image instance the box shows, not a copy, so points later drawn by
     ''' U_CreateCircle also appear in what the caller holds.
     ''' </summary>
     Public Function U_GetPicture()
-        Dim mp = U_Picture.Image
-        Return (mp)
+        Return U_Picture.Image
     End Function
     Dim m_PanStartPoint As New Point
     Dim _PicPath As String
@@ -183,8 +181,7 @@ Public Class RALDATEC_PictureBox
 
     End Sub
     Public Sub DeletePicture()
-        Dim p1 As Image = Nothing
-        U_Picture.Image = p1
+        U_Picture.Image = Nothing
         ' Only the image and path are cleared. _Point_X and _Point_Y keep their values, so
         ' U_Chek_Point still reports the last point.
         Me.U_PathPicture = ""

@@ -226,8 +226,7 @@ Public Class RALDATEC_TextBoxExc
             If MArFieldValue.Count > 0 Then
                 Dim NameFieldValue As String = MArFieldValue(0).ToString
                 SW_CanSearch = False
-                Dim LabelToShow As Object = U_GetItemMy(NameFieldValue)
-                Me.Text = LabelToShow.ToString
+                Me.Text = U_GetItemMy(NameFieldValue).ToString
                 SW_CanSearch = True
             End If
         Catch ex As Exception
@@ -298,8 +297,7 @@ Public Class RALDATEC_TextBoxExc
 
             If U_HaveTik Then
                 Try
-                    Dim HcN As New RALDATECCheckBoxColums("tik", "انتخاب", 0, 50, False, False, DataGridViewTriState.True, Nothing, Nothing, Nothing)
-                    Dgv.Columns.Add(HcN)
+                    Dgv.Columns.Add(New RALDATECCheckBoxColums("tik", "انتخاب", 0, 50, False, False, DataGridViewTriState.True, Nothing, Nothing, Nothing))
                 Catch ex As Exception
                 End Try
             End If
@@ -634,8 +632,7 @@ Public Class RALDATEC_TextBoxExc
     End Sub
     Public Sub CellClick()
         Me.Focus()
-        Dim E12 As New KeyEventArgs(Windows.Forms.Keys.Enter)
-        Dgv_KeyDown(New System.Object(), E12)
+        Dgv_KeyDown(New System.Object(), New KeyEventArgs(Windows.Forms.Keys.Enter))
 
     End Sub
     Private Sub Dgv_CellMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles Dgv.CellMouseClick
