@@ -208,25 +208,25 @@ Partial Public Class CLS_Main
 
             If TypeOf PForm Is Windows.Forms.MenuStrip Then
                 For i As Integer = 0 To CType(PForm, Windows.Forms.MenuStrip).Items.Count - 1
-                    Dim ss As Windows.Forms.ToolStripMenuItem = CType(PForm, Windows.Forms.MenuStrip).Items(i)
-                    For j As Integer = 0 To ss.DropDownItems.Count - 1
+                    Dim Menu_Item As Windows.Forms.ToolStripMenuItem = CType(PForm, Windows.Forms.MenuStrip).Items(i)
+                    For j As Integer = 0 To Menu_Item.DropDownItems.Count - 1
                         s = ""
                         Select Case PFindWith
                             Case Noe_MSA_CheckMojavez.Both
-                                If ss.DropDownItems(j).Tag <> Nothing Then s = ss.DropDownItems(j).Tag.ToString.ToLower
+                                If Menu_Item.DropDownItems(j).Tag <> Nothing Then s = Menu_Item.DropDownItems(j).Tag.ToString.ToLower
 
-                                s = s & ss.DropDownItems(j).Name.ToLower
+                                s = s & Menu_Item.DropDownItems(j).Name.ToLower
                             Case Noe_MSA_CheckMojavez.Name
-                                s = ss.DropDownItems(j).Name.ToLower
+                                s = Menu_Item.DropDownItems(j).Name.ToLower
                             Case Noe_MSA_CheckMojavez.Tag
-                                s = ss.DropDownItems(j).Tag.ToLower
+                                s = Menu_Item.DropDownItems(j).Tag.ToLower
                         End Select
                         If InStr(s, PName.ToLower) > 0 Then
                             If PSetVisible = True Then
-                                ss.DropDownItems(j).Enabled = False
-                                ss.DropDownItems(j).Visible = False
+                                Menu_Item.DropDownItems(j).Enabled = False
+                                Menu_Item.DropDownItems(j).Visible = False
                             Else
-                                ss.DropDownItems(j).Enabled = False
+                                Menu_Item.DropDownItems(j).Enabled = False
                             End If
 
                         End If
@@ -235,29 +235,29 @@ Partial Public Class CLS_Main
             End If
 
             If TypeOf PForm Is Windows.Forms.ToolStrip Then
-                Dim ss As Object
+                Dim Strip_Item As Object
                 For i As Integer = 0 To CType(PForm, Windows.Forms.ToolStrip).Items.Count - 1
-                    ss = CType(PForm, Windows.Forms.ToolStrip).Items(i)
-                    If TypeOf ss Is Windows.Forms.ToolStripButton Then
-                        Dim bb As Windows.Forms.ToolStripButton
-                        bb = CType(PForm, Windows.Forms.ToolStrip).Items(i)
+                    Strip_Item = CType(PForm, Windows.Forms.ToolStrip).Items(i)
+                    If TypeOf Strip_Item Is Windows.Forms.ToolStripButton Then
+                        Dim Strip_Button As Windows.Forms.ToolStripButton
+                        Strip_Button = CType(PForm, Windows.Forms.ToolStrip).Items(i)
 
                         s = ""
                         Select Case PFindWith
                             Case Noe_MSA_CheckMojavez.Both
-                                If bb.Tag <> Nothing Then s = bb.Tag.ToString.ToLower
-                                s = s & bb.Name.ToLower
+                                If Strip_Button.Tag <> Nothing Then s = Strip_Button.Tag.ToString.ToLower
+                                s = s & Strip_Button.Name.ToLower
                             Case Noe_MSA_CheckMojavez.Name
-                                s = bb.Name.ToLower
+                                s = Strip_Button.Name.ToLower
                             Case Noe_MSA_CheckMojavez.Tag
-                                s = bb.Tag.ToLower
+                                s = Strip_Button.Tag.ToLower
                         End Select
                         If InStr(s, PName.ToLower) > 0 Then
                             If PSetVisible = True Then
-                                bb.Enabled = False
-                                bb.Visible = False
+                                Strip_Button.Enabled = False
+                                Strip_Button.Visible = False
                             Else
-                                bb.Enabled = False
+                                Strip_Button.Enabled = False
                             End If
 
                         End If

@@ -656,30 +656,30 @@ Public Class CLS_PRINT_DATAGRID
     ''' </summary>
     Private Sub Draw_Page_Number(ByVal Page_Number As Long, ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal Makan As Enu_Goshehaye_Safhe, ByVal Draw_rect As Boolean)
         If Makan = Enu_Goshehaye_Safhe.چاپ_نشود Then Exit Sub
-        Dim RR As Rectangle
-        RR.Width = 80 : RR.Height = 22
+        Dim Number_Rect As Rectangle
+        Number_Rect.Width = 80 : Number_Rect.Height = 22
         Select Case Makan
             Case Enu_Goshehaye_Safhe.بالا_راست
 
-                RR.X = RECT_FOOTER.X + RECT_FOOTER.Width - 85
-                RR.Y = RECT_FOOTER.Y + 5
+                Number_Rect.X = RECT_FOOTER.X + RECT_FOOTER.Width - 85
+                Number_Rect.Y = RECT_FOOTER.Y + 5
             Case Enu_Goshehaye_Safhe.بالا_وسط
-                RR.X = ((RECT_FOOTER.X * 2) + RECT_FOOTER.Width) \ 2 - 40
-                RR.Y = RECT_FOOTER.Y + 5
+                Number_Rect.X = ((RECT_FOOTER.X * 2) + RECT_FOOTER.Width) \ 2 - 40
+                Number_Rect.Y = RECT_FOOTER.Y + 5
             Case Enu_Goshehaye_Safhe.بالا_چپ
-                RR.X = RECT_FOOTER.X + 5
-                RR.Y = RECT_FOOTER.Y + 5
+                Number_Rect.X = RECT_FOOTER.X + 5
+                Number_Rect.Y = RECT_FOOTER.Y + 5
             Case Enu_Goshehaye_Safhe.پايين_راست
-                RR.X = RECT_FOOTER.X + RECT_FOOTER.Width - 85
-                RR.Y = RECT_FOOTER.Y + RECT_FOOTER.Height - 32
+                Number_Rect.X = RECT_FOOTER.X + RECT_FOOTER.Width - 85
+                Number_Rect.Y = RECT_FOOTER.Y + RECT_FOOTER.Height - 32
             Case Enu_Goshehaye_Safhe.پايين_وسط
-                RR.X = ((RECT_FOOTER.X * 2) + RECT_FOOTER.Width) \ 2 - 40
-                RR.Y = RECT_FOOTER.Y + RECT_FOOTER.Height - 32
+                Number_Rect.X = ((RECT_FOOTER.X * 2) + RECT_FOOTER.Width) \ 2 - 40
+                Number_Rect.Y = RECT_FOOTER.Y + RECT_FOOTER.Height - 32
             Case Enu_Goshehaye_Safhe.پايين_چپ
-                RR.X = RECT_FOOTER.X + 5
-                RR.Y = RECT_FOOTER.Y + RECT_FOOTER.Height - 32
+                Number_Rect.X = RECT_FOOTER.X + 5
+                Number_Rect.Y = RECT_FOOTER.Y + RECT_FOOTER.Height - 32
         End Select
-        DrawCellString("صفحه : " & Page_Number.ToString, CellTextHorizontalAlignment.CentreAlign, CellTextVerticalAlignment.MiddleAlign, RR, Draw_rect, True, Brushes.LightGray, e.Graphics, Get_font_dg(False))
+        DrawCellString("صفحه : " & Page_Number.ToString, CellTextHorizontalAlignment.CentreAlign, CellTextVerticalAlignment.MiddleAlign, Number_Rect, Draw_rect, True, Brushes.LightGray, e.Graphics, Get_font_dg(False))
     End Sub
     Public Function Get_Inch(ByVal Milimeter As Long) As Double
         Return Math.Round(Milimeter * 0.039, 3)

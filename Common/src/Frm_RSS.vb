@@ -138,8 +138,8 @@ Public Class Frm_RSS
     End Sub
 
     Private Sub btn_find_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_find.Click
-        Dim ff As New Frm_Find(TR1)
-        ff.Show(Me)
+        Dim Find_Form As New Frm_Find(TR1)
+        Find_Form.Show(Me)
     End Sub
 
     ''' <summary>

@@ -393,10 +393,10 @@ Public Class CLS_FUNCTIONS
 
     Public Shared Function f_date(ByVal week As Boolean, Optional ByVal Show_Sal_Kamel As Boolean = False)
         Dim Pc As New System.Globalization.PersianCalendar
-        Dim xx As Date = Date.Now
-        Dim y As Integer = Pc.GetYear(xx)
-        Dim M As Integer = Pc.GetMonth(xx)
-        Dim D As Integer = Pc.GetDayOfMonth(xx)
+        Dim Now_Date As Date = Date.Now
+        Dim y As Integer = Pc.GetYear(Now_Date)
+        Dim M As Integer = Pc.GetMonth(Now_Date)
+        Dim D As Integer = Pc.GetDayOfMonth(Now_Date)
 
         Dim str As Object
 

@@ -93,7 +93,7 @@ Partial Public Class MyDataGrid
                     Dgv.SelectedCells.CopyTo(MCopy, 0)
                     LastOpr = 1
                     Clipboard.Clear()
-                    Dim ss As String = ""
+                    Dim Clip_Text As String = ""
                     Dim _lastrow As Integer = Dgv.SelectedCells(Dgv.SelectedCells.Count - 1).RowIndex
                     Dim _Firstrow As Integer = Dgv.SelectedCells(0).RowIndex
                     ' SelectedCells order follows the selection direction, so the loop runs
@@ -101,17 +101,17 @@ Partial Public Class MyDataGrid
                     ' to bottom.
                     If _lastrow >= _Firstrow Then
                         For i As Integer = 0 To Dgv.SelectedCells.Count - 1
-                            ss = ss & Dgv.SelectedCells(i).Value & ChrW(13)
+                            Clip_Text = Clip_Text & Dgv.SelectedCells(i).Value & ChrW(13)
                         Next
                     Else
                         For i As Integer = Dgv.SelectedCells.Count - 1 To 0 Step -1
-                            ss = ss & Dgv.SelectedCells(i).Value & ChrW(13)
+                            Clip_Text = Clip_Text & Dgv.SelectedCells(i).Value & ChrW(13)
 
                         Next
 
                     End If
 
-                    Clipboard.SetText(ss)
+                    Clipboard.SetText(Clip_Text)
 
 
                     ' The header mode is remembered for paste, and the grid returns to single-cell

@@ -183,8 +183,8 @@ Partial Public Class MyDataGrid
         If dt Is Nothing Then Exit Sub
         Dim RALDATEC(dt.Columns.Count - 1) As DataGridViewColumn
         ' Every column of the table gets a grid column with the same name and caption.
-        For ccc = 0 To dt.Columns.Count - 1
-            RALDATEC(ccc) = New RALDATECTextBoxColumn(dt.Columns(ccc).ColumnName, dt.Columns(ccc).Caption, Nothing, Get_Noe._None, 90, 100, 0, True, Noe_SearchMode._Like, DataGridViewContentAlignment.NotSet, DataGridViewTriState.True, True, False, DataGridViewColumnSortMode.Automatic, False, False, False, False, False, 5, Nothing, Nothing, Nothing, "", Nothing)
+        For Column_Index = 0 To dt.Columns.Count - 1
+            RALDATEC(Column_Index) = New RALDATECTextBoxColumn(dt.Columns(Column_Index).ColumnName, dt.Columns(Column_Index).Caption, Nothing, Get_Noe._None, 90, 100, 0, True, Noe_SearchMode._Like, DataGridViewContentAlignment.NotSet, DataGridViewTriState.True, True, False, DataGridViewColumnSortMode.Automatic, False, False, False, False, False, 5, Nothing, Nothing, Nothing, "", Nothing)
         Next
         ' Columns are set in a first call and the data in a second one.
         Dgv_SetData(Me.Dgv, dt:=Nothing, RALDATEC)

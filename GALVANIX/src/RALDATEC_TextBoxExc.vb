@@ -547,10 +547,10 @@ Public Class RALDATEC_TextBoxExc
         If SW_CanSearch = False Then Exit Sub
         Try
             Dim Val As String = Me.Text.Replace("[", "").Replace("'", "").Replace(".", "")
-            Dim sshp As Integer
-            sshp = Me.SelectionStart
+            Dim Sel_Start As Integer
+            Sel_Start = Me.SelectionStart
             Val = CLS_Main.OKSTR(Val)
-            Me.SelectionStart = sshp
+            Me.SelectionStart = Sel_Start
             If SW_SQLSTRING.Trim <> "" Then
                 Me.Search(Val)
             Else
