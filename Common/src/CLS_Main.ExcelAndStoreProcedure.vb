@@ -157,14 +157,7 @@ Partial Public Class CLS_Main
 
             CurrentThread.CurrentCulture = Last_CultureInfo
 
-            If ExcelApp IsNot Nothing Then
-                Try
-                    ExcelApp.DisplayAlerts = False
-                    ExcelApp.Quit()
-                Catch
-                End Try
-                ExcelApp = Nothing
-            End If
+            If ExcelApp IsNot Nothing Then Quit_Excel(ExcelApp)
 
             Xsplash.Hide()
             ShowError_Handle(ex, ShowError)
@@ -172,6 +165,18 @@ Partial Public Class CLS_Main
         End Try
             Xsplash.Hide()
 
+    End Sub
+
+    ''' <summary>
+    ''' Quits an Excel instance left by a failed export without asking to save its workbook; a
+    ''' failure to quit is ignored, so the export's own error is the one reported.
+    ''' </summary>
+    Private Shared Sub Quit_Excel(ByVal App As Object)
+        Try
+            App.DisplayAlerts = False
+            App.Quit()
+        Catch
+        End Try
     End Sub
 
     Public Shared Function Xport2XL(ByVal DGV As DataGridView,
@@ -230,44 +235,38 @@ Partial Public Class CLS_Main
             ' Row 1 holds the headers, so data starts at row 2.
             Rowstart = 2
             ColStart = 0
-            ' Any failure while writing cells is passed on to the outer handler, so no partial
-            ' workbook is saved or reported as a success.
-            Try
+            For cnt = 0 To DGV.ColumnCount - 1
+                ' Hidden grid columns are skipped, so sheet columns stay packed with no gaps.
+                If DGV.Columns(cnt).Visible Then
+                    ObjWS.Range(alphabet(ColStart) & "1").Value =
+                                DGV.Columns(cnt).HeaderText
+                    ObjWS.Range(alphabet(ColStart) & "1").Interior.ColorIndex = 4
+                    ' The pixel width is divided by 8, so a 100-pixel grid column becomes
+                    ' width 12.5.
+                    ObjWS.Range(alphabet(ColStart) & "1").ColumnWidth =
+                                DGV.Columns(cnt).Width / 8
+                    ColStart = ColStart + 1
+                End If
+            Next
+
+            Rowstart = 2
+            For idx = 0 To DGV.RowCount - 1
+                ColStart = 0
                 For cnt = 0 To DGV.ColumnCount - 1
-                    ' Hidden grid columns are skipped, so sheet columns stay packed with no gaps.
                     If DGV.Columns(cnt).Visible Then
-                        ObjWS.Range(alphabet(ColStart) & "1").Value =
-                                    DGV.Columns(cnt).HeaderText
-                        ObjWS.Range(alphabet(ColStart) & "1").Interior.ColorIndex = 4
-                        ' The pixel width is divided by 8, so a 100-pixel grid column becomes
-                        ' width 12.5.
-                        ObjWS.Range(alphabet(ColStart) & "1").ColumnWidth =
-                                    DGV.Columns(cnt).Width / 8
+                        ' DBNull cells are written as an empty string.
+                        If DGV.Item(cnt, idx).Value Is DBNull.Value Then
+
+                            ObjWS.Range(alphabet(ColStart) & Rowstart.ToString).Value = ""
+                        Else
+                            ObjWS.Range(alphabet(ColStart) &
+                                    Rowstart.ToString).Value = DGV.Item(cnt, idx).Value
+                        End If
                         ColStart = ColStart + 1
                     End If
                 Next
-
-                Rowstart = 2
-                For idx = 0 To DGV.RowCount - 1
-                    ColStart = 0
-                    For cnt = 0 To DGV.ColumnCount - 1
-                        If DGV.Columns(cnt).Visible Then
-                            ' DBNull cells are written as an empty string.
-                            If DGV.Item(cnt, idx).Value Is DBNull.Value Then
-
-                                ObjWS.Range(alphabet(ColStart) & Rowstart.ToString).Value = ""
-                            Else
-                                ObjWS.Range(alphabet(ColStart) &
-                                        Rowstart.ToString).Value = DGV.Item(cnt, idx).Value
-                            End If
-                            ColStart = ColStart + 1
-                        End If
-                    Next
-                    Rowstart = Rowstart + 1
-                Next
-            Catch ex As Exception
-                Throw
-            End Try
+                Rowstart = Rowstart + 1
+            Next
 
             If (sFile <> "") Then
                 ObjWS.SaveAs(sFile)
@@ -287,14 +286,7 @@ Partial Public Class CLS_Main
             Return True
         Catch ex As Exception
             CurrentThread.CurrentCulture = Old_CurrentThread
-            If ObjXL IsNot Nothing Then
-                Try
-                    ObjXL.DisplayAlerts = False
-                    ObjXL.Quit()
-                Catch
-                End Try
-                ObjXL = Nothing
-            End If
+            If ObjXL IsNot Nothing Then Quit_Excel(ObjXL)
             ShowError_Handle(ex, ShowError)
             Return False
         End Try
