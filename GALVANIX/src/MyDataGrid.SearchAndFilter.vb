@@ -80,18 +80,19 @@ Partial Public Class MyDataGrid
             ' Conditions from separate search boxes are joined with AND, so a row must match every
             ' non-empty box.
             If STR.Length > 0 Then STR += " AND "
+            ' Brackets and single quotes are removed because they would close the column name or
+            ' the quoted pattern; * and % are bracketed so they match as plain characters.
+            Dim Typed As String = txt.Text.Replace("]", "").Replace("'", "").Replace("[", "").Replace("*", "[*]").Replace("%", "[%]")
 
             Select Case T.ToString.ToLower
                 Case "system.double", "system.int64", "system.int32", "system.int16"
                     ' Prefixing an empty string makes the expression concatenate, turning the
                     ' number into text so LIKE can match digits, e.g. typing 12 matches 3120.
-                    STR += "''+[" & c.Name & "] like '%" & txt.Text.Replace("]", "").Replace("'", "").Replace("[", "").Replace("*", "[*]").Replace("%", "[%]") & "%'"
+                    STR += "''+[" & c.Name & "] like '%" & Typed & "%'"
                 Case "system.string"
-                    ' Brackets and single quotes are removed because they would close the column
-                    ' name or the quoted pattern.
-                    STR += "[" & c.Name & "] like '%" & txt.Text.Replace("]", "").Replace("'", "").Replace("[", "").Replace("*", "[*]").Replace("%", "[%]") & "%'"
+                    STR += "[" & c.Name & "] like '%" & Typed & "%'"
                 Case Else
-                    STR += "[" & c.Name & "] like '%" & txt.Text.Replace("]", "").Replace("'", "").Replace("[", "").Replace("*", "[*]").Replace("%", "[%]") & "%'"
+                    STR += "[" & c.Name & "] like '%" & Typed & "%'"
             End Select
 
         Next

@@ -566,9 +566,8 @@ Public Class RALDATEC_TextBoxExc
 
             If PValue.Trim = "" Then
                 U_BindingSource.Filter = ""
-                Dim AllDT As DataTable = CLS_Main.Get_DataTable(SW_SQLSTRING.Replace("#", ""), False, Nothing, True)
                 U_DataTable.Clear()
-                U_DataTable.Merge(AllDT)
+                U_DataTable.Merge(CLS_Main.Get_DataTable(SW_SQLSTRING.Replace("#", ""), False, Nothing, True))
                 Exit Sub
             End If
             Dim SORE As String = ""
@@ -588,9 +587,8 @@ Public Class RALDATEC_TextBoxExc
             Next
 
             If SW_SQLSTRING.Trim <> "" Then
-                Dim TempDT As DataTable = CLS_Main.Get_DataTable(SW_SQLSTRING.Replace("#", PValue), False, Nothing, True)
                 U_DataTable.Clear()
-                U_DataTable.Merge(TempDT)
+                U_DataTable.Merge(CLS_Main.Get_DataTable(SW_SQLSTRING.Replace("#", PValue), False, Nothing, True))
                 Exit Sub
             End If
 
