@@ -222,6 +222,7 @@ Public Class PrintingTests
         Assert.True(CLS_Main.Word.WordOpenFile(tpl))
         Assert.True(CLS_Main.Word.WordInsertBookMark("Name", "Reza Karimi"))
         Assert.True(CLS_Main.Word.WordInsertBookMark("Order", "A-1402"))
+        Assert.True(CLS_Main.Word.WordShowFile())
         Dim printed = Run("pdftotext", """" & PrintedPdf(Sub() Assert.True(CLS_Main.Word.PrintDoc())) & """ -")
         Assert.Contains("Dear Reza Karimi, order A-1402 is ready.", printed)
         Assert.True(CLS_Main.Word.CloseFile(tpl, True))

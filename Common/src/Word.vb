@@ -41,6 +41,7 @@ Partial Public Class CLS_Main
                 MsgBox("خطا در نمایش نرم افزار ورد" + vbCr + ex.Message, MsgBoxStyle.Exclamation, "ShowWordFile")
                 Return False
             End Try
+            Return True
 
         End Function
 
