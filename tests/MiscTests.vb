@@ -261,6 +261,10 @@ Public Class MiscTests
         For Each Fmt As Func(Of String, String) In {Function(S) MyFormat(S), Function(S) GALVANIX.CLS_FUNCTIONS.MyFormat(S), Function(S) GALVANIX.CLS_F1.MyFormat(S)}
             Assert.Equal({"1,234,567", "1,234,568", ""}, {Fmt("1234567"), Fmt("1,234,567.6"), Fmt("abc")})
         Next
+        ' Amounts in words: an amount's fraction is dropped, not spelled as more digits.
+        For Each Words As Func(Of String, String) In {Function(S) FZS(S), Function(S) GALVANIX.CLS_F1.FZS(S)}
+            Assert.Equal({Words("1"), Words("250")}, {Words("1.5"), Words("250.75")})
+        Next
         Assert.Equal({"1234567", "1234567", "1234567"}, {MyVal("1,234,567"), GALVANIX.CLS_FUNCTIONS.MyVal("1,234,567"), GALVANIX.CLS_F1.MyVal("1,234,567")})
         ' Key filters: True = key swallowed. Common's drops "." and "-", GALVANIX's CLS_FUNCTIONS lets them through.
         Dim Keys = Function(F As Func(Of KeyPressEventArgs, Object)) String.Concat("5a.".Select(Function(C) If(CBool(F(New KeyPressEventArgs(C))), "1", "0")))

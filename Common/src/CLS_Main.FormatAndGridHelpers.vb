@@ -9,8 +9,9 @@ Partial Public Class CLS_Main
         Dim adad_Record As String = ""
         Try
             ' Val reads only the leading numeric part, so "1,234" becomes 1 and non-numeric text
-            ' becomes zero. Abs discards the sign, so negative amounts are spelled as positive.
-            x = Math.Abs(Val(x)).ToString()
+            ' becomes zero. Abs discards the sign, so negative amounts are spelled as positive, and
+            ' Int drops a fraction, so 1.5 is spelled as 1.
+            x = Int(Math.Abs(Val(x))).ToString()
             Dim yek(10) As String
             Dim dah(10) As String
             Dim sali(10) As String

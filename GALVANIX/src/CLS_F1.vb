@@ -250,11 +250,11 @@ Public Class CLS_F1
         End If
     End Sub
     ''' <summary>
-    ''' x is ByRef and is overwritten with its Val form. Val stops at the first comma, so "1,234"
-    ''' becomes "1". Pass digits without separators, for example via MyVal.
+    ''' x is ByRef and is overwritten with its Val form, without a fraction. Val stops at the first
+    ''' comma, so "1,234" becomes "1". Pass digits without separators, for example via MyVal.
     ''' </summary>
     Public Shared Function FZS(ByRef x As String) As String
-        x = Val(x).ToString
+        x = Fix(Val(x)).ToString
         Dim tmp As String
         Dim milarbanj, milarbanm, hezarj, hezarm, basbanj As String
         Dim basbanm, Tabsad(10), Dahj(10), mytext, mtext As String
