@@ -254,6 +254,18 @@ Public Class MiscTests
         Assert.True(IS_FREE_DATE("  /  /  "))
         Assert.Equal("05/01/03", SET_OK_DATE(" 5/ 1/ 3"))
         Assert.Equal("", SET_OK_DATE("05/13/03"))
+        ' The date check on a box, called late-bound as the grid's date cell calls it: an impossible date is
+        ' refused after its message, a valid one kept and padded, in a masked box and in a plain one.
+        Using M As New Modals
+            For Each Box As Object In {New MaskedTextBox, New TextBox}
+                Box.Text = "05/13/01"
+                Assert.False(GALVANIX.CLS_FUNCTIONS.Chek_Date(Box, False))
+                Box.Text = " 5/ 1/ 3"
+                Assert.True(GALVANIX.CLS_FUNCTIONS.Chek_Date(Box, False))
+                Assert.Equal("05/01/03", Box.Text)
+            Next
+            Assert.Equal(2, M.Seen.Count)
+        End Using
     End Sub
 
     <Fact>

@@ -219,11 +219,10 @@ Public Class CLS_FUNCTIONS
             If is_date(IIf(Noe = Get_Noe._Date Or Noe = Get_Noe._Date_Time, Mid(Mask_Date.Text, 1, 8), Mid(Mask_Date.Text, 3, 8))) = False Then
                 MsgBox("تاريخ وارد شده معتبر نمي باشد", MsgBoxStyle.Exclamation, "")
                 If Focus Then Mask_Date.Focus()
+                Return False
             Else
                 Set_Ok_Date(Mask_Date, Noe)
             End If
-            ' True only means no exception was raised. An invalid date shows the message and still
-            ' returns True.
             Return True
         Catch ex As Exception
             Return False
@@ -238,6 +237,7 @@ Public Class CLS_FUNCTIONS
             If is_date(IIf(Noe = Get_Noe._Date Or Noe = Get_Noe._Date_Time, Mid(Mask_Date.Text, 1, 8), Mid(Mask_Date.Text, 3, 8))) = False Then
                 MsgBox("تاريخ وارد شده معتبر نمي باشد", MsgBoxStyle.Exclamation, "")
                 If Focus Then Mask_Date.Focus()
+                Return False
             Else
                 Set_Ok_Date(Mask_Date, Noe)
             End If
@@ -261,7 +261,7 @@ Public Class CLS_FUNCTIONS
         End If
     End Function
 
-    Public Shared Sub Set_Ok_Date(ByVal MSK As System.Windows.Forms.MaskedTextBox, Optional ByVal Noe As Get_Noe = Get_Noe._Date)
+    Public Shared Sub Set_Ok_Date(ByVal MSK As System.Windows.Forms.Control, Optional ByVal Noe As Get_Noe = Get_Noe._Date)
         Dim STR As String = MSK.Text
         If Not is_date(STR) Or Is_Free_Date(STR) Then Exit Sub
         Select Case Noe
