@@ -293,11 +293,13 @@ Public Class RecordsTests
         f.Show()
         Dim d As New CLS_Main.DBase("select * from T_CODING where noe = -60", "-60", "T_CODING")
         g.Dgv_SetData(g.Dgv, d.dt)
-        ' Sorted by code descending, the first row shown is code 2: that row goes, and only that one.
+        ' Sorted by code descending, the first row shown is code 2: that row goes, and only that one; an
+        ' unsaved edit of another row is saved with it, not lost.
         g.bs.Sort = "code desc"
         g.bs.Position = 0
+        d.dt.Select("code = '1'")(0)("name1") = "a2"
         Assert.True(d.Delete(g, False))
-        Assert.Equal("1", Rows("select code from T_CODING"))
+        Assert.Equal("1,a2", Rows("select code, name1 from T_CODING"))
         ' A row another user deleted first: the database deletes nothing, and Delete says so.
         CLS_Main.Run_Sql("delete from T_CODING where code = '1'")
         g.bs.Position = 0

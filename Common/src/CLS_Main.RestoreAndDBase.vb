@@ -244,10 +244,9 @@ Partial Public Class CLS_Main
             Try
                 pGrid.Dgv.EndEdit()
                 bs.EndEdit()
-                ' AcceptChanges marks every pending insert and edit as unchanged, so the Save that
-                ' follows writes only the deletion.
-                dt.AcceptChanges()
-                ds.AcceptChanges()
+                ' Only the row to delete is marked unchanged, so RemoveAt marks it deleted and leaves
+                ' it in dt.Rows; the Save that follows writes the other pending rows with it.
+                CType(pGrid.bs.Current, DataRowView).Row.AcceptChanges()
                 ' The position is taken before MovePrevious, because RemoveAt needs the row's
                 ' original index.
                 Dim index = pGrid.bs.Position
