@@ -53,8 +53,9 @@ Public Class WebServiceTests
         Assert.Equal("7", d.GetItem("code").ToString())
         d.dt.Rows(0)("name1") = "a"
         d.dt.Rows(1).Delete()
-        Dim add = True
+        Dim add = False
         Assert.True(d.Save(New GALVANIX.MyDataGrid, add, False))
+        Assert.True(add)
         Assert.Equal("7,a", Rows("select code, name1 from T_CODING"))
         ' Save shows the set it got back, so a second change is saved too.
         CType(d.bs.Current, DataRowView)("name1") = "b"

@@ -269,6 +269,7 @@ lbl_String:
             ds = __WS.Update_T_CODING(ds, WDS.CreateP_All(Me.mSelectSql), Me.mNoeRecord, Me.TableName, Me.mWhereDelete, Me.mWhereUpdate, Me.mExceptFiels, Me.mCols)
             ' The returned set replaces ds; dt and bs show its first table, as RefreshData sets them.
             dt = ds.Tables(0) : bs.DataSource = dt : bs.Position = Pos
+            pAddRecord = True
             Return True
         End Function
 
