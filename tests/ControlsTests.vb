@@ -305,6 +305,13 @@ Public Class ControlsTests
         Assert.Equal(New Size(32, 20), pic.U_Picture.Image.Size)
         Assert.Equal({255, 0, 0}, Rgb(CType(pic.U_Picture.Image, Bitmap).GetPixel(0, 0)))
         pic.FindForm().Close()
+        ' A picture file loaded into a box is stored in the record through a temporary file not made yet.
+        Dim box As New PictureBox, tmp = IO.Path.Combine(PicturesDir, Guid.NewGuid().ToString("N") & ".tmp")
+        Assert.True(Common.CLS_Main.Load_Pic_To_PictureBox(PictureFile(Color.Green), box))
+        Assert.True(Common.CLS_Main.Save_Pic_To_Db(box, tmp))
+        Using back = Image.FromStream(New IO.MemoryStream(CType(Common.CLS_Main.Get_return_Sql("select pic from ITITLE", False), Byte())))
+            Assert.Equal(New Size(32, 20), back.Size)
+        End Using
     End Sub
 
     <Fact>

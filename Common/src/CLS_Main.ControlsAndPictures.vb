@@ -78,7 +78,6 @@ Partial Public Class CLS_Main
     End Sub
 
     Public Shared Function Save_Pic_To_Db(ByVal Pic As PictureBox, Optional ByVal File_Name As String = "Temp.tmp", Optional ByVal Table_Name As String = "ITITLE", Optional ByVal Field_Name As String = "joz", Optional ByVal Chek_Temp_Table As Boolean = True, Optional ByVal ShowError As Boolean = True) As Boolean
-        If System.IO.File.Exists(File_Name) = False Then Return False
         Dim sFile As New IO.FileStream(File_Name, IO.FileMode.Create)
         Try
             Pic.BackgroundImage.Save(sFile, System.Drawing.Imaging.ImageFormat.Jpeg)
@@ -285,8 +284,10 @@ Partial Public Class CLS_Main
                 'Puts the image file into the file stream
                 'so you don't lock the original file
                 Dim fs As New System.IO.FileStream(Image_Path, IO.FileMode.Open, IO.FileAccess.Read)
-                'Put the picture into the picture box
-                Pic.BackgroundImage = System.Drawing.Bitmap.FromStream(fs)
+                'Put a copy of the picture into the picture box, as the stream closes below
+                Using Img As Image = System.Drawing.Bitmap.FromStream(fs)
+                    Pic.BackgroundImage = New Bitmap(Img)
+                End Using
                 fs.Close()
                 fs.Dispose()
                 Return True
@@ -305,7 +306,9 @@ Partial Public Class CLS_Main
                 'Puts the image file into the file stream
                 'so you don't lock the original file
                 Dim fs As New System.IO.FileStream(Image_Path, IO.FileMode.Open, IO.FileAccess.ReadWrite)
-                Imagee = System.Drawing.Bitmap.FromStream(fs)
+                Using Img As Image = System.Drawing.Bitmap.FromStream(fs)
+                    Imagee = New Bitmap(Img)
+                End Using
                 fs.Close()
                 fs.Dispose()
             End If
