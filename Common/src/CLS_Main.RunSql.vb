@@ -221,7 +221,7 @@ Partial Public Class CLS_Main
                 End Try
                 Return DT
             Else
-                If Db_Path = Nothing Then
+                If OLE_CONNECTION Is Nothing Then
                     Return DT
                 End If
                 Try
