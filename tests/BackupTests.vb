@@ -37,6 +37,9 @@ Public Class BackupTests
                 Assert.StartsWith(proposed & "\" & name & "_", t1.Text)
                 Assert.Contains("موفقيت", Dialogs(Sub() Click(f, "c_run")))
                 Assert.True(File.Exists(t1.Text.Replace("\", "/")))
+                ' A relative path is the server's, in its own folder: the server's result is reported, not a file here.
+                t1.Text = ".\m4.bak"
+                Assert.Contains("موفقيت", Dialogs(Sub() Click(f, "c_run")))
                 ' c_save: the folder dialog (its root, the desktop, chosen) gives <folder>\<db>_<date>_<time>.
                 Dialogs(Sub() Click(f, "c_save"), Sub(d)
                                                       Dim tv = All(d).OfType(Of TreeView).First

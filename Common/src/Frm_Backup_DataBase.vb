@@ -48,6 +48,7 @@ Public Class Frm_Backup_DataBase
         End If
         '------------------------------------------------------
         Try
+            _LastErrorMessage = ""
             ' The database name is a bracketed identifier, so any "]" is doubled; the path is a
             ' quoted string, so any "'" is doubled.
             If rdo1.Checked Then
@@ -58,9 +59,9 @@ Public Class Frm_Backup_DataBase
                 Call BackupDatabase()
             End If
             '------------------------------------------------------------
-            If My.Computer.FileSystem.FileExists(t1.Text) Then
-                ' Success is judged only by whether a file now exists at the path in t1, not by a
-                ' result from either backup method.
+            ' Success is judged by the backup's own result: Run_Sql keeps the error it met, and the
+            ' second method throws. The file is the server's, which may be on another machine.
+            If _LastErrorMessage = "" Then
                 MsgBox("تهيه نسخه پشتيبان با موفقيت انجام شد", MsgBoxStyle.Information)
             Else
                 MsgBox("تهيه نسخه پشتيبان انجام نشد", MsgBoxStyle.Exclamation)
