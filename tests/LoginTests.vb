@@ -75,7 +75,7 @@ Public Class LoginTests
     <Fact>
     Public Sub Log_in_counts_failed_tries_per_user_code()
         Db.Connect()
-        CLS_Main.Run_Sql($"insert into T_USERS (code, name, pass, active) values ('5', N'Ali', '{Hash("s3")}', 1)", True, True)
+        CLS_Main.Run_Sql($"insert into T_USERS (code, name, pass, active) values ('05', N'Ali', '{Hash("s3")}', 1)", True, True)
         CLS_Main.Run_Sql($"insert into T_USERS (code, name, pass, active) values ('7', N'New', '{Hash("s7")}', 1)", True, True)
         Dim f As New Frm_GetRamz()
         f.Show()
@@ -86,16 +86,16 @@ Public Class LoginTests
                        Click(f, "c_ok")
                    End Sub
         Using m As New Modals
-            Attempt("5", "bad")
-            Attempt("5", "bad")
-            ' Two failures of user 5 leave user 7 free to log in.
+            Attempt("05", "bad")
+            Attempt("05", "bad")
+            ' Two failures of user 05 leave user 7 free to log in.
             Attempt("7", "s7")
             Assert.Equal(DialogResult.OK, f.DialogResult)
             Assert.Equal("1", CLS_Main.Get_return_Sql("select active from T_USERS where code = '7'"))
-            ' A third try of user 5 blocks it, even with its right password.
-            Attempt("5", "s3")
+            ' A third try of user 05 blocks that user, by its own code, even with its right password.
+            Attempt("05", "s3")
             Assert.Equal(DialogResult.Cancel, f.DialogResult)
-            Assert.Equal("0", CLS_Main.Get_return_Sql("select active from T_USERS where code = '5'"))
+            Assert.Equal("0", CLS_Main.Get_return_Sql("select active from T_USERS where code = '05'"))
         End Using
         f.Close()
     End Sub

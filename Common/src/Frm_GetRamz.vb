@@ -91,7 +91,7 @@ Public Class Frm_GetRamz
         If mFails.ContainsKey(t_code.Text) Then t = mFails(t_code.Text) Else t = 0
         If t = 2 Then
             If ar_list.Contains(t_code.Text) = False Then
-                CLS_Main.Run_Sql("update T_USERS set active=0 where code='" & Val(t_code.Text) & "' ", False, False)
+                CLS_Main.Run_Sql("update T_USERS set active=0 where code='" & t_code.Text.Replace("'", "''") & "' ", False, False)
                 DialogResult = Windows.Forms.DialogResult.Cancel
                 Exit Sub
             End If
