@@ -299,6 +299,17 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub Chart_AddLine_draws_in_the_asked_colour_width_and_text()
+        Dim c As New Dundas.Charting.WinControl.Chart
+        Assert.True(GALVANIX.Chart.AddLine(c, Color.Red, PLineWidth:=3, PText:="UCL", x1:=1, y1:=5, x2:=4, y2:=5))
+        Dim a = c.Annotations(0)
+        Assert.Equal({"Red", "3", "UCL"}, {a.LineColor.Name, CStr(a.LineWidth), a.Text})
+        ' text not shown when asked so
+        GALVANIX.Chart.AddLine(c, Color.Red, PShowText:=False, PText:="LCL")
+        Assert.Equal("", c.Annotations(1).Text)
+    End Sub
+
+    <Fact>
     Public Sub Statistics_a_figure_alone_with_a_count_condition()
         Dim g = Host()
         Dim rows As New List(Of String)

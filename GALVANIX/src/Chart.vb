@@ -242,7 +242,10 @@ Public Class Chart
             If (x1 <> 0 And x2 <> 0 And y1 <> 0 And y2 <> 0) Then
                 IsSet = True
             End If
-            PChart.Annotations.AddLine("L" & Rnd(10) * 15, x1, y1, x2, y2)
+            With PChart.Annotations.AddLine("L" & Rnd(10) * 15, x1, y1, x2, y2)
+                .LineColor = PColor : .LineStyle = PLineStyle : .LineWidth = PLineWidth
+                If PShowText Then .Text = PText
+            End With
         Catch ex As Exception
             ShowError_Handle(ex, True)
             Return False

@@ -2,7 +2,8 @@
 ' (Chart.vb, raldatecGrouping.vb, Frm_AmarNameh.Designer.vb).  The chart engine is not rebuilt: Mono's
 ' System.Windows.Forms.DataVisualization throws NotImplementedException on ChartAreas.Add, so this is a plain
 ' control that keeps its areas, series, points, legends and line annotations and draws them simply
-' (columns or lines on value axes with grid lines, value labels, a legend).
+' (columns or lines on value axes with grid lines, value labels, a legend; annotation lines in their colour,
+' width and style, their text beside the end).
 
 Imports System.Collections.ObjectModel
 Imports System.ComponentModel
@@ -108,6 +109,10 @@ Namespace Dundas.Charting.WinControl
         Public Property Y1 As Double
         Public Property X2 As Double
         Public Property Y2 As Double
+        Public Property LineColor As Color = Color.Black
+        Public Property LineWidth As Integer = 1
+        Public Property LineStyle As ChartDashStyle = ChartDashStyle.Solid
+        Public Property Text As String = ""
     End Class
 
     Public Class AnnotationCollection
@@ -374,11 +379,14 @@ Namespace Dundas.Charting.WinControl
                 End If
             Next
             If isFirst Then
-                Using p As New Pen(ForeColor, 2)
-                    For Each a In Annotations
-                        g.DrawLine(p, mx(a.X1), my(a.Y1), mx(a.X2), my(a.Y2))
-                    Next
-                End Using
+                For Each a In Annotations
+                    If a.LineStyle <> ChartDashStyle.NotSet AndAlso a.LineWidth > 0 Then
+                        Using p As New Pen(a.LineColor, a.LineWidth)
+                            g.DrawLine(p, mx(a.X1), my(a.Y1), mx(a.X2), my(a.Y2))
+                        End Using
+                    End If
+                    If a.Text <> "" Then g.DrawString(a.Text, Font, Brushes.Black, mx(a.X2) + 2, my(a.Y2) - Font.Height)
+                Next
             End If
         End Sub
     End Class
