@@ -189,7 +189,8 @@ Public Class BackupTests
     <Fact>
     Public Sub Databases_are_made_listed_and_dropped()
         Dim name = Db.Connect()
-        CLS_Main.Drop_Database("N_" & name, "/data/")
+        ' The procedure is made in a batch of its own (CREATE PROCEDURE must come first) and run, with no error shown.
+        Assert.Equal("", Dialogs(Sub() CLS_Main.Drop_Database("N_" & name, "/data/")))
         Assert.True(CLS_Main.Exist_DataBase("N_" & name, False, False))
         Dim cb As New ComboBox
         Assert.True(CLS_Main.Server.Fill2Combobox(cb, CLS_Main.Server.GetNameDatabase(), True, "N_" & name))

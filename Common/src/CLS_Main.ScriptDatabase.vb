@@ -278,6 +278,8 @@ Partial Public Class CLS_Main
         Dim Proti As String = ""
         Proti &= " if exists (select * from dbo.sysobjects where id = object_id(N'[dbo].[SP_DROP_DB]') and OBJECTPROPERTY(id, N'IsProcedure') = 1)"
         Proti &= " drop procedure [dbo].[SP_DROP_DB] " & vbCr & "    " & vbCr
+        ' CREATE PROCEDURE must be the first statement of its batch, so the drop runs on its own.
+        Run_Sql(Proti, False, True)
         Proti &= " create Procedure SP_DROP_DB as " & vbCr
         Proti += "  " & vbCr & " IF EXISTS (SELECT name FROM master.dbo.sysdatabases WHERE name = N'" & _Sql_Text(New_Name) & "') "
         Proti &= " " & vbTab & "DROP DATABASE " & _Sql_Name(New_Name) & vbCr & "  " & vbCr
@@ -288,7 +290,7 @@ Partial Public Class CLS_Main
         Proti &= " LOG ON (NAME = N'" & _Sql_Text(New_Name) & "_Log', "
         Proti &= " FILENAME = N'" & _Sql_Text(Path & New_Name) & ".LDF' ) " & vbCr & "   "
 
-        Run_Sql(Proti, False, True)
+        Run_Sql(Mid(Proti, InStr(Proti, " create Procedure")), False, True)
         ' Run_Sql leaves SQL_CONNECTION closed; the procedure call needs it open.
         SQL_CONNECTION.Open()
         Run_Sql_Store_Procedure("SP_DROP_DB", 0, True)

@@ -194,6 +194,8 @@ Public Module Lexer
         If t.Is_("CREATE", "ALTER") Then
             If j < toks.Count AndAlso toks(j).Is_("OR") Then j += 2
             If j < toks.Count AndAlso toks(j).Is_("PROC", "PROCEDURE", "VIEW", "FUNCTION", "TRIGGER") Then
+                ' as on the server, such a statement must open its batch (here: the text or a GO line)
+                If i > 0 AndAlso Not toks(i - 1).Is_("GO") Then Throw New SqlErr(111, "'" & t.Up() & " " & If(toks(j).Is_("PROC"), "PROCEDURE", toks(j).Up()) & "' must be the first statement in a query batch.", 15)
                 Dim k = j
                 While k < toks.Count AndAlso Not toks(k).Is_("GO") : k += 1 : End While
                 s.Toks.AddRange(toks.GetRange(i, k - i))
