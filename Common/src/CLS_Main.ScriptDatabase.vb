@@ -109,15 +109,14 @@ Partial Public Class CLS_Main
                     Dim IS_PRIMARY As Boolean = False
                     Dim IS_Indexing As Boolean = False
 
-                    ' CompareMethod.Text ignores case here. The nonclustered test below is binary,
-                    ' so it only matches lower case.
-                    If InStr(Type, "CLUSTERED,".ToLower, CompareMethod.Text) > 0 Then IS_PRIMARY = True
-                    If InStr(Type, "nonclustered", CompareMethod.Binary) > 0 Then IS_Indexing = True
+                    ' The description reads like "nonclustered, unique, primary key located on PRIMARY":
+                    ' a primary key is added as its constraint, any other index by CREATE INDEX.
+                    If InStr(Type, "primary key") > 0 Then IS_PRIMARY = True Else IS_Indexing = True
 
                     If IS_PRIMARY = True Then
 
                         Proti += " ALTER TABLE [" & Table & "] WITH NOCHECK ADD " & vbCr & Chr(9)
-                        Proti &= " CONSTRAINT [" & Key_index & "] PRIMARY KEY " & IIf(IS_PRIMARY, " CLUSTERED ", "") & vbCr & Chr(9)
+                        Proti &= " CONSTRAINT [" & Key_index & "] PRIMARY KEY " & IIf(Type.StartsWith("clustered"), " CLUSTERED ", " NONCLUSTERED ") & vbCr & Chr(9)
                         Proti += " ( " & vbCr & Chr(9)
 
                         For I As Integer = 1 To Fun_Get_Tedad_Level2(Key_Colum_index, ",", True)
@@ -153,7 +152,7 @@ Partial Public Class CLS_Main
 
                         ' Drops the final ", " and leaves a trailing space.
                         Kolid_index = Left(Kolid_index, Len(Kolid_index) - 2)
-                        Proti += " CREATE INDEX [" & Key_index & "] ON [" & Table & "] ( " & Kolid_index & " ) " & vbCr & vbCr
+                        Proti += " CREATE " & IIf(InStr(Type, ", unique") > 0, "UNIQUE ", "") & IIf(Type.StartsWith("clustered"), "CLUSTERED ", "") & "INDEX [" & Key_index & "] ON [" & Table & "] ( " & Kolid_index & " ) " & vbCr & vbCr
                     End If
 
                 End While

@@ -476,20 +476,24 @@ Partial Public Class Session
     Private Sub HelpIndex(table As String)
         If ObjectType(table) <> "U" Then Throw New SqlErr(15009, "The object '" & table & "' does not exist in database '" & Db & "' or is invalid for this operation.")
         Dim rs = ResultSet.Make("index_name:nvarchar(128)", "index_description:varchar(210)", "index_keys:nvarchar(2078)")
-        Dim cons = Exec("SELECT name, xtype, cols FROM __objs WHERE tbl = " & L(table) & " COLLATE NOCASE AND xtype IN ('PK','UQ')").Rows
-        Dim descOf = Function(n As String, unique As Boolean) As String
+        Dim cons = Exec("SELECT name, xtype, cols, src FROM __objs WHERE tbl = " & L(table) & " COLLATE NOCASE AND xtype IN ('PK','UQ')").Rows
+        Dim says = Function(src As Object, word As String) Not Nul(src) AndAlso Lexer.Tokenize(CStr(src)).Any(Function(x) x.Is_(word))
+        Dim descOf = Function(n As String, unique As Boolean, clustered As Boolean) As String
                          Dim c = cons.FirstOrDefault(Function(r) CStr(r(0)).Equals(n, StringComparison.OrdinalIgnoreCase))
-                         If c IsNot Nothing AndAlso CStr(c(1)) = "PK" Then Return "clustered, unique, primary key located on PRIMARY"
-                         If c IsNot Nothing Then Return "nonclustered, unique, unique key located on PRIMARY"
-                         Return "nonclustered" & If(unique, ", unique", "") & " located on PRIMARY"
+                         ' a key is clustered as its text says; a primary key unless it says NONCLUSTERED
+                         If c IsNot Nothing Then clustered = If(CStr(c(1)) = "PK", Not says(c(3), "NONCLUSTERED"), says(c(3), "CLUSTERED"))
+                         Dim kind = If(clustered, "clustered", "nonclustered")
+                         If c IsNot Nothing AndAlso CStr(c(1)) = "PK" Then Return kind & ", unique, primary key located on PRIMARY"
+                         If c IsNot Nothing Then Return kind & ", unique, unique key located on PRIMARY"
+                         Return kind & If(unique, ", unique", "") & " located on PRIMARY"
                      End Function
         ' a primary key on the identity column is SQLite's rowid, not an index
         For Each c In cons
             If Not Nul(c(2)) AndAlso Columns(table).Any(Function(x) x.Type.Identity AndAlso x.Col.Equals(CStr(c(2)), StringComparison.OrdinalIgnoreCase)) Then
-                rs.Add(c(0), descOf(CStr(c(0)), True), c(2))
+                rs.Add(c(0), descOf(CStr(c(0)), True, False), c(2))
             End If
         Next
-        For Each ix In Exec("SELECT name, """ & "unique" & """, origin FROM pragma_index_list(" & L(table) & ") ORDER BY name").Rows
+        For Each ix In Exec("SELECT l.name, l.""unique"", l.origin, m.sql FROM pragma_index_list(" & L(table) & ") l LEFT JOIN sqlite_master m ON m.name = l.name ORDER BY l.name").Rows
             Dim keys = String.Join(", ", Exec("SELECT name, ""desc"" FROM pragma_index_xinfo(" & L(CStr(ix(0))) & ") WHERE key = 1 ORDER BY seqno").Rows.Select(Function(r) CStr(r(0)) & If(SqlType.ToLong(r(1)) = 1, "(-)", "")))
             Dim n = CStr(ix(0))
             If n.StartsWith("sqlite_autoindex_") Then
@@ -497,7 +501,7 @@ Partial Public Class Session
                 n = If(c Is Nothing, If(CStr(ix(2)) = "pk", "PK_", "UQ_") & table, CStr(c(0)))
                 If c Is Nothing Then rs.Add(n, If(CStr(ix(2)) = "pk", "clustered, unique, primary key located on PRIMARY", "nonclustered, unique, unique key located on PRIMARY"), keys) : Continue For
             End If
-            rs.Add(n, descOf(n, SqlType.ToLong(ix(1)) = 1), keys)
+            rs.Add(n, descOf(n, SqlType.ToLong(ix(1)) = 1, Not Nul(ix(3)) AndAlso CStr(ix(3)).Contains("/* CLUSTERED */")), keys)
         Next
         If rs.Rows.Count = 0 Then
             W.Message(False, 15472, 1, 0, "The object '" & table & "' does not have any indexes, or you do not have permissions.", "sp_helpindex", 1)

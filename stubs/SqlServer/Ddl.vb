@@ -106,9 +106,10 @@ Partial Public Class Session
     End Function
 
     Private Sub CreateIndex(s As Stmt)
-        Dim t = s.Toks, i = 1, unique = False
+        Dim t = s.Toks, i = 1, unique = False, clustered = False
         While t(i).Is_("UNIQUE", "CLUSTERED", "NONCLUSTERED")
             If t(i).Is_("UNIQUE") Then unique = True
+            If t(i).Is_("CLUSTERED") Then clustered = True
             i += 1
         End While
         i += 1 ' INDEX
@@ -119,7 +120,8 @@ Partial Public Class Session
         Dim cols = Lexer.SplitCommas(t, i + 1, Lexer.Close(t, i)).Select(Function(c) Q(c(0).Text) & If(c.Count > 1 AndAlso c(1).Is_("DESC"), " DESC", ""))
         Dim rs = Exec("SELECT count(*) FROM sqlite_master WHERE type = 'index' AND name = " & L(name) & " COLLATE NOCASE")
         If SqlType.ToLong(rs.Rows(0)(0)) > 0 Then Throw New SqlErr(1913, "The operation failed because an index or statistics with name '" & name & "' already exists on table '" & table & "'.")
-        Exec("CREATE " & If(unique, "UNIQUE ", "") & "INDEX " & Q(name) & " ON " & Q(table) & " (" & String.Join(", ", cols) & ")")
+        ' SQLite keeps the comment in the index's text, where sp_helpindex reads that the index is clustered
+        Exec("CREATE " & If(unique, "UNIQUE ", "") & "INDEX " & Q(name) & " ON " & Q(table) & If(clustered, " /* CLUSTERED */", "") & " (" & String.Join(", ", cols) & ")")
     End Sub
 
     Private Sub DoAlter(s As Stmt)
