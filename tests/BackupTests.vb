@@ -109,8 +109,8 @@ Public Class BackupTests
 
     ''' <summary>The columns of a table as sp_columns gives them, and its indexes as sp_helpindex does.</summary>
     Private Shared Function Shape(table As String) As String
-        Dim cols = CLS_Main.Get_DataTable("sp_columns " & table).Rows.Cast(Of DataRow).Select(Function(r) r("COLUMN_NAME") & " " & r("TYPE_NAME") & "(" & r("PRECISION") & ") " & r("IS_NULLABLE"))
-        Dim ixs = CLS_Main.Get_DataTable("sp_helpindex " & table).Rows.Cast(Of DataRow).Select(Function(r) r("index_name") & "(" & r("index_keys") & ") " & r("index_description"))
+        Dim cols = CLS_Main.Get_DataTable("sp_columns N'" & table.Replace("'", "''") & "'").Rows.Cast(Of DataRow).Select(Function(r) r("COLUMN_NAME") & " " & r("TYPE_NAME") & "(" & r("PRECISION") & ") " & r("IS_NULLABLE"))
+        Dim ixs = CLS_Main.Get_DataTable("sp_helpindex N'" & table.Replace("'", "''") & "'").Rows.Cast(Of DataRow).Select(Function(r) r("index_name") & "(" & r("index_keys") & ") " & r("index_description"))
         Return String.Join(", ", cols) & " / " & String.Join(", ", ixs.OrderBy(Function(x) x))
     End Function
 
@@ -124,6 +124,7 @@ Public Class BackupTests
         CLS_Main.Run_Sql("create table T_S (id int identity(1,1) not null primary key, name nvarchar(50) not null, amount float null)", True, True)
         CLS_Main.Run_Sql("create index IX_S_name on T_S (name desc)", True, True)
         CLS_Main.Run_Sql("create table T_K (a int not null, b nvarchar(20) not null, c int null, constraint PK_K primary key nonclustered (a)); create unique index UX_K_b on T_K (b); create clustered index CX_K_c on T_K (c)", True, True)
+        CLS_Main.Run_Sql("create table [Order Item's] (a int not null primary key, b int null); create index IX_OI on [Order Item's] (b)", True, True)
         Dim before = Shape("T_S")
         Assert.True(CLS_Main.Server.ConnectSmo("", name, "", ""))
         Dim table = CLS_Main.Server.GetScriptTables("T_S"), indexes = CLS_Main.Server.GetScriptIndexes("T_S")
@@ -139,12 +140,16 @@ Public Class BackupTests
         Assert.EndsWith(" / CX_K_c(c) clustered located on PRIMARY, PK_K(a) nonclustered, unique, primary key located on PRIMARY, UX_K_b(b) nonclustered, unique located on PRIMARY", before)
         CLS_Main.Run_Sql(CLS_Main._Get_Script_Table("T_K", Insert_GO:=False), True, True)
         Assert.Equal(before, Shape("T_K"))
+        ' A table named with a reserved word, a space and an apostrophe, with its key and an index.
+        before = Shape("Order Item's")
+        CLS_Main.Run_Sql(CLS_Main._Get_Script_Table("Order Item's", Insert_GO:=False), True, True)
+        Assert.Equal(before, Shape("Order Item's"))
         Assert.Equal("", CLS_Main._Get_Script_Table("T_NO"))
         ' The whole database under a new name: CREATE DATABASE with its files, then the tables, procedures, views.
         For Each s In {CLS_Main.Server._Ret_Script_Database(name, "N_" & name, "/data/"), CLS_Main._Ret_Script_Database(name, "N_" & name, "/data")}
             Assert.Contains("CREATE DATABASE [N_" & name & "]  ON (NAME = N'N_" & name & "',  FILENAME = N'/data", s)
             Assert.Contains("N_" & name & ".MDF'", s)
-            Assert.Matches("CREATE TABLE (\[dbo\]\.\[)?T_S", s)
+            Assert.Matches("CREATE TABLE (\[dbo\]\.)?\[T_S\]", s)
         Next
         Assert.Contains(vbCr & "IF EXISTS (SELECT name FROM sysobjects WHERE name = 'SP_T_CODING2'", CLS_Main.Server._Ret_Script_Database(name, "N_" & name, "/data/"))
     End Sub

@@ -48,10 +48,10 @@ Partial Public Class CLS_Main
 
             ' Drops the table first so the script can run again against a database that already
             ' has it.
-            Proti = " if exists (select * from sysobjects where id = object_id(N'[" & Table & "]') and OBJECTPROPERTY(id, N'IsUserTable') = 1 ) "
-            Proti &= " drop table [" & Table & "] " & vbCr
+            Proti = " if exists (select * from sysobjects where id = object_id(N'" & _Sql_Text(_Sql_Name(Table)) & "') and OBJECTPROPERTY(id, N'IsUserTable') = 1 ) "
+            Proti &= " drop table " & _Sql_Name(Table) & " " & vbCr
 
-            Proti &= " CREATE TABLE " & Table & " ( " & vbCr & Chr(9)
+            Proti &= " CREATE TABLE " & _Sql_Name(Table) & " ( " & vbCr & Chr(9)
 
             While REC.Read
                 Application.DoEvents()
@@ -115,7 +115,7 @@ Partial Public Class CLS_Main
 
                     If IS_PRIMARY = True Then
 
-                        Proti += " ALTER TABLE [" & Table & "] WITH NOCHECK ADD " & vbCr & Chr(9)
+                        Proti += " ALTER TABLE " & _Sql_Name(Table) & " WITH NOCHECK ADD " & vbCr & Chr(9)
                         Proti &= " CONSTRAINT [" & Key_index & "] PRIMARY KEY " & IIf(Type.StartsWith("clustered"), " CLUSTERED ", " NONCLUSTERED ") & vbCr & Chr(9)
                         Proti += " ( " & vbCr & Chr(9)
 
@@ -152,7 +152,7 @@ Partial Public Class CLS_Main
 
                         ' Drops the final ", " and leaves a trailing space.
                         Kolid_index = Left(Kolid_index, Len(Kolid_index) - 2)
-                        Proti += " CREATE " & IIf(InStr(Type, ", unique") > 0, "UNIQUE ", "") & IIf(Type.StartsWith("clustered"), "CLUSTERED ", "") & "INDEX [" & Key_index & "] ON [" & Table & "] ( " & Kolid_index & " ) " & vbCr & vbCr
+                        Proti += " CREATE " & IIf(InStr(Type, ", unique") > 0, "UNIQUE ", "") & IIf(Type.StartsWith("clustered"), "CLUSTERED ", "") & "INDEX [" & Key_index & "] ON " & _Sql_Name(Table) & " ( " & Kolid_index & " ) " & vbCr & vbCr
                     End If
 
                 End While

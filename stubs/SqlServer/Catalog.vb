@@ -347,6 +347,8 @@ Partial Public Class Session
 
     Private Function ObjName(v As Object) As String
         If v Is Nothing Then Return Nothing
+        ' a name without brackets, quotes or dots is the name whole, spaces and apostrophes too (as OBJECT_ID reads it)
+        If SqlType.AsText(v).IndexOfAny({"["c, """"c, "."c}) < 0 Then Return SqlType.AsText(v).Trim()
         Dim toks = Lexer.Tokenize(SqlType.AsText(v).Trim()), i = 0
         Return Lexer.ReadName(toks, i).Last()
     End Function
