@@ -308,7 +308,7 @@ Public Class ControlsTests
         ' A picture file loaded into a box is stored in the record through a temporary file not made yet.
         Dim box As New PictureBox, tmp = IO.Path.Combine(PicturesDir, Guid.NewGuid().ToString("N") & ".tmp")
         Assert.True(Common.CLS_Main.Load_Pic_To_PictureBox(PictureFile(Color.Green), box))
-        Assert.True(Common.CLS_Main.Save_Pic_To_Db(box, tmp))
+        Assert.True(Common.CLS_Main.Save_Pic_To_Db(box, tmp, ShowError:=False))
         Using back = Image.FromStream(New IO.MemoryStream(CType(Common.CLS_Main.Get_return_Sql("select pic from ITITLE", False), Byte())))
             Assert.Equal(New Size(32, 20), back.Size)
         End Using

@@ -91,7 +91,10 @@ Partial Public Class CLS_Main
             Dim CMD As New SqlCommand("", SQL_CONNECTION)
             CMD.CommandText = "update " & Table_Name & " set pic=@arm"
             CMD.Parameters.AddWithValue("@arm", CType(buffer, Object))
+            ' Run_Sql and Get_return_Sql leave SQL_CONNECTION closed; the update needs it open.
+            SQL_CONNECTION.Open()
             CMD.ExecuteNonQuery()
+            SQL_CONNECTION.Close()
             Clear_Field_And_Value_Store_Procedure()
             Return True
         Catch ex As Exception
