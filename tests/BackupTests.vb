@@ -109,7 +109,7 @@ Public Class BackupTests
 
     ''' <summary>The columns of a table as sp_columns gives them, and its indexes as sp_helpindex does.</summary>
     Private Shared Function Shape(table As String) As String
-        Dim cols = CLS_Main.Get_DataTable("sp_columns N'" & table.Replace("'", "''") & "'").Rows.Cast(Of DataRow).Select(Function(r) r("COLUMN_NAME") & " " & r("TYPE_NAME") & "(" & r("PRECISION") & ") " & r("IS_NULLABLE"))
+        Dim cols = CLS_Main.Get_DataTable("sp_columns N'" & table.Replace("'", "''") & "'").Rows.Cast(Of DataRow).Select(Function(r) r("COLUMN_NAME") & " " & r("TYPE_NAME") & "(" & r("PRECISION") & "," & r("SCALE") & ") " & r("IS_NULLABLE"))
         Dim ixs = CLS_Main.Get_DataTable("sp_helpindex N'" & table.Replace("'", "''") & "'").Rows.Cast(Of DataRow).Select(Function(r) r("index_name") & "(" & r("index_keys") & ") " & r("index_description"))
         Return String.Join(", ", cols) & " / " & String.Join(", ", ixs.OrderBy(Function(x) x))
     End Function
@@ -125,6 +125,7 @@ Public Class BackupTests
         CLS_Main.Run_Sql("create index IX_S_name on T_S (name desc)", True, True)
         CLS_Main.Run_Sql("create table T_K (a int not null, b nvarchar(20) not null, c int null, constraint PK_K primary key nonclustered (a)); create unique index UX_K_b on T_K (b); create clustered index CX_K_c on T_K (c)", True, True)
         CLS_Main.Run_Sql("create table [Order Item's] (a int not null primary key, b int null); create index IX_OI on [Order Item's] (b)", True, True)
+        CLS_Main.Run_Sql("create table T_N (id numeric(12,0) identity(1,1) not null, a decimal(10,3) null, b nchar(5) null, c varbinary(16) null, d nvarchar(max) null, e varbinary(max) null, f binary(4) null)", True, True)
         Dim before = Shape("T_S")
         Assert.True(CLS_Main.Server.ConnectSmo("", name, "", ""))
         Dim table = CLS_Main.Server.GetScriptTables("T_S"), indexes = CLS_Main.Server.GetScriptIndexes("T_S")
@@ -135,6 +136,10 @@ Public Class BackupTests
         ' CLS_Main.ScriptDatabase.vb's scripter, one batch (no GO): its own drop, the table, its key and index.
         CLS_Main.Run_Sql(CLS_Main._Get_Script_Table("T_S", Insert_GO:=False), True, True)
         Assert.Equal(before, Shape("T_S"))
+        ' Sized types keep their size, precision and scale.
+        before = Shape("T_N")
+        CLS_Main.Run_Sql(CLS_Main._Get_Script_Table("T_N", Insert_GO:=False), True, True)
+        Assert.Equal(before, Shape("T_N"))
         ' A nonclustered primary key, a unique index and a plain clustered index are made again as they were.
         before = Shape("T_K")
         Assert.EndsWith(" / CX_K_c(c) clustered located on PRIMARY, PK_K(a) nonclustered, unique, primary key located on PRIMARY, UX_K_b(b) nonclustered, unique located on PRIMARY", before)

@@ -66,15 +66,18 @@ Partial Public Class CLS_Main
                 Dim Is_Identity As Boolean = Type_Colum_tbl.EndsWith(" identity")
                 If Is_Identity Then Type_Colum_tbl = Left(Type_Colum_tbl, Len(Type_Colum_tbl) - 9)
 
-                ' Only these three types get a length and a collation. Every other type is written
-                ' bare.
-                If Type_Colum_tbl = "nvarchar" Or Type_Colum_tbl = "varchar" Or Type_Colum_tbl = "char" Then
+                ' The character types get a length and a collation, the binary types a length, and
+                ' decimal and numeric a precision and scale (before IDENTITY). Every other type is
+                ' written bare. A length of 0 is max.
+                If Type_Colum_tbl = "nvarchar" Or Type_Colum_tbl = "varchar" Or Type_Colum_tbl = "char" Or Type_Colum_tbl = "nchar" Then
                     Like_Collates = True
                 Else
                     Like_Collates = False
                 End If
+                Dim Is_Decimal As Boolean = Type_Colum_tbl = "decimal" Or Type_Colum_tbl = "numeric"
+                Dim Is_Binary As Boolean = Type_Colum_tbl = "varbinary" Or Type_Colum_tbl = "binary"
 
-                Proti = Proti & "[" & Name_Colum_tbl & "] [" & Type_Colum_tbl & "] " & IIf(Is_Identity, "IDENTITY ", "")
+                Proti = Proti & "[" & Name_Colum_tbl & "] [" & Type_Colum_tbl & "] " & IIf(Is_Decimal, "(" & precision & "," & REC.Item("SCALE") & ") ", "") & IIf(Is_Identity, "IDENTITY ", "")
 
                 If Type_Colum_tbl = "image" Then
                     Proti += "     " & IIf(Is_NULL, _NULL_NAME, _NOT_NULL_NAME) & " , " & vbCr & Chr(9)
@@ -82,9 +85,9 @@ Partial Public Class CLS_Main
                     If Like_Collates Then
                         ' PRECISION is the length in characters and LENGTH is in bytes, so
                         ' nvarchar(50) reports PRECISION 50 and LENGTH 100 and is written as (50).
-                        Proti += "    (" & IIf(Like_Collates, precision, "") & ")    " & IIf(SET_COLLATE, IIf(Like_Collates, _COLLATE_MSSQL2000, ""), "") & IIf(Is_NULL, _NULL_NAME, _NOT_NULL_NAME) & " , " & vbCr & Chr(9)
+                        Proti += "    (" & IIf(precision = "0", "max", precision) & ")    " & IIf(SET_COLLATE, IIf(Like_Collates, _COLLATE_MSSQL2000, ""), "") & IIf(Is_NULL, _NULL_NAME, _NOT_NULL_NAME) & " , " & vbCr & Chr(9)
                     Else
-                        Proti += "     " & IIf(Is_NULL, _NULL_NAME, _NOT_NULL_NAME) & " , " & vbCr & Chr(9)
+                        Proti += "     " & IIf(Is_Binary, "(" & IIf(precision = "0", "max", precision) & ") ", "") & IIf(Is_NULL, _NULL_NAME, _NOT_NULL_NAME) & " , " & vbCr & Chr(9)
                     End If
                 End If
             End While
