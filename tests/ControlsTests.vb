@@ -162,6 +162,10 @@ Public Class ControlsTests
         nav.U_Field = "nothere"
         nav.BindingNavigatorMoveFirstItem.PerformClick()
         Assert.Equal("c", box.Text)
+        ' A row whose field is null empties the control.
+        nav.U_Field = "code"
+        nav.BindingNavigatorMoveLastItem.PerformClick()
+        Assert.Equal("", box.Text)
         nav.FindForm().Close()
         ' Nevigator2 opens on the last row; its new-record button offers the last code plus one.
         Dim nav2 = OnForm(New RALDATEC_Nevigator2())
@@ -178,6 +182,8 @@ Public Class ControlsTests
         Assert.True(nav2.cmd_Next.Enabled)
         nav2.cmd_Next.PerformClick()
         Assert.Equal("42", box.Text)
+        nav2.cmd_Last.PerformClick()
+        Assert.Equal("", box.Text)
         nav2.t_Position.Text = "1"
         Run(nav2, "t_Position_KeyDown", nav2.t_Position, New KeyEventArgs(Keys.Enter))
         Assert.Equal("41", box.Text)

@@ -57,7 +57,7 @@ Public Class RALDATEC_Nevigator
         If BindingNavigator1.BindingSource Is Nothing Then Exit Sub
         Try
             Dim drv As DataRowView = BindingNavigator1.BindingSource.Current
-            U_Value = drv(U_Field)
+            U_Value = If(IsDBNull(drv(U_Field)), "", drv(U_Field))
             If U_Control Is Nothing Then Exit Sub
             U_Control.Text = U_Value
             If U_LeaveControl = False Then Exit Sub
@@ -95,7 +95,7 @@ Public Class RALDATEC_Nevigator
             ' Any failure, including an empty list or a field not found in the row, is caught
             ' below, and nothing is copied or focused.
             Dim drv As DataRowView = BindingNavigator1.BindingSource.Current
-            U_Value = drv(U_Field)
+            U_Value = If(IsDBNull(drv(U_Field)), "", drv(U_Field))
             If U_Control Is Nothing Then Exit Sub
             U_Control.Text = U_Value
             If U_LeaveControl = False Then Exit Sub

@@ -162,12 +162,11 @@ Public Class RALDATEC_Nevigator2
             Me.cmd_First.Enabled = False
             Me.cmd_Previous.Enabled = False
         End If
-        ' Any failure here is swallowed after the buttons are set: no current row, a missing
-        ' U_Field column, or a DBNull value that cannot become a String. U_Control then keeps its
-        ' old text.
+        ' Any failure here is swallowed after the buttons are set: no current row or a missing
+        ' U_Field column. U_Control then keeps its old text. A null field gives "".
         Try
             Dim rv As DataRowView = U_BindingSource.Current
-            Me.U_Value = rv(Me.U_Field)
+            Me.U_Value = If(IsDBNull(rv(Me.U_Field)), "", rv(Me.U_Field))
             If Me.U_Control IsNot Nothing Then
                 ' SetMax writes the field value plus one, so "41" becomes "42". A value Val cannot
                 ' read counts as 0 and gives "1".
