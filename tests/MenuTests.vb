@@ -115,6 +115,11 @@ Public Class MenuTests
             Assert.Equal(",off,off,off", Locked(Opened()))
             Assert.True(CLS_Main.AccessUser.CheckAccessUser(Opened()))
             Assert.False(CLS_Main.AccessUser.CheckAccessUser(Opened(), CLS_Main.Noe_MSA_Mojavez.حذف_ركورد))
+            ' A control named in capitals is found too.
+            Dim Btn As New Button With {.Name = "btnDelete"}
+            Opened().Controls.Add(Btn)
+            CLS_Main.AccessUser.LockAccessUser(Opened(), CLS_Main.Noe_MSA_Mojavez.حذف_ركورد, False)
+            Assert.False(Btn.Enabled)
             Opened().Tag = "Common|dll|Frm_Setting|1|41|100|41"
             Assert.False(CLS_Main.AccessUser.CheckAccessUser(Opened()))
             Dim Said = Dialogs(Sub() Assert.False(CLS_Main.AccessMenu.FGetMenu(CLS_Main.FrmMain, "Missing|dll|Frm_X|1|40|100|40")))

@@ -273,7 +273,7 @@ Partial Public Class CLS_Main
                 Case Noe_MSA_CheckMojavez.Tag
                     s = PForm.Tag
             End Select
-            If InStr(s, PName.ToLower) > 0 Then
+            If InStr(LCase(s), PName.ToLower) > 0 Then
                 If PSetVisible = True Then
                     PForm.Enabled = False
                     PForm.Visible = False
