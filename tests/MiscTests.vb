@@ -155,6 +155,14 @@ Public Class MiscTests
             [Update].PathToSaveFile = Nothing
             Assert.True([Update].PathIsWeb([Update].NewFile))
             Assert.True([Update].UpdateNeed())
+            ' Also on a machine behind UTC, where the missing file's creation time falls in the year 1600.
+            Dim Tz = Environment.GetEnvironmentVariable("TZ")
+            Environment.SetEnvironmentVariable("TZ", "America/New_York") : TimeZoneInfo.ClearCachedData()
+            Try
+                Assert.True([Update].UpdateNeed())
+            Finally
+                Environment.SetEnvironmentVariable("TZ", Tz) : TimeZoneInfo.ClearCachedData()
+            End Try
             Assert.Equal(NewExe.Length, [Update].NewFileLength)
             Assert.Empty(M.Seen)
             Assert.True([Update].Do_Update([Update].NewFile))

@@ -368,14 +368,14 @@ Partial Public Class CLS_Main
                 End If
                 newFileInfo = GetFileInfo(PathIsWeb(NewFile))
                 ' A FileInfo for a file that does not exist reports a creation time in the year
-                ' 1601. The check below uses that year to choose between comparing dates and
+                ' 1601 UTC. The check below uses that year to choose between comparing dates and
                 ' comparing sizes.
                 If newFileInfo Is Nothing Then
                     Return False
                 End If
 
                 '---------------------  compaire with length and  datetime --------------------
-                If newFileInfo.CreationTime.Year <> 1601 Then
+                If newFileInfo.CreationTimeUtc.Year <> 1601 Then
 
 
                     ' Only a strictly later creation time counts as newer; equal times give False.
