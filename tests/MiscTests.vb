@@ -63,6 +63,7 @@ Public Class MiscTests
                         For I = 1 To 20
                             Dim C = L.GetContext(), B As Byte() = Nothing
                             Try
+                                Threading.Thread.Sleep(300)   ' a remote server's answer takes a while
                                 If Files.TryGetValue(C.Request.Url.AbsolutePath, B) Then
                                     C.Response.ContentLength64 = B.Length
                                     ' In pieces with pauses, so that a large file takes a while (its progress window stays to be seen).

@@ -424,10 +424,10 @@ Partial Public Class CLS_Main
                 Return False
             End If
             Try
-                ' The arguments show the progress UI, use a 100 ms connection timeout and
+                ' The arguments show the progress UI, use a 100 second connection timeout and
                 ' overwrite an existing file. Cancelling throws, which lands in the Catch and
                 ' returns False.
-                My.Computer.Network.DownloadFile(pFileName, PathToSaveFile, User, Password, True, 100, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
+                My.Computer.Network.DownloadFile(pFileName, PathToSaveFile, User, Password, True, 100000, True, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
             Catch ex As Exception
                 If pShowMessage Then MessageBox.Show("دانلود قطع شد" & vbCr & ex.Message, "Aborted", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Return False
