@@ -220,6 +220,15 @@ Public Class BackupTests
         Assert.Contains(name, all)
         Assert.Equal(all.Where(Function(n) n <> "master").OrderBy(Function(n) n), CLS_Main.Server.GetNameDataBasesDMO(Db.Server).Cast(Of String).OrderBy(Function(n) n))
         Assert.Contains(IO.Path.Combine(Db.Root, "out", "sqlserver", "data"), CLS_Main.Server.GetPathDataBasesDMO(Db.Server).Cast(Of String))
+        ' By the program's SQL login, on a server where this Windows user has no login: the database's file.
+        Dim Users = Environment.GetEnvironmentVariable("NTLM_USER_FILE")
+        Environment.SetEnvironmentVariable("NTLM_USER_FILE", Path.Combine(Db.Root, "out", "no-users.txt"))
+        Data.SqlClient.SqlConnection.ClearAllPools()
+        Try
+            Assert.EndsWith(name & ".mdf", CLS_Main._Get_Path_DataBase(name))
+        Finally
+            Environment.SetEnvironmentVariable("NTLM_USER_FILE", Users)
+        End Try
         Assert.True(CLS_Main.Server.DetachDB(Db.Server, name))
         Assert.DoesNotContain(name, CLS_Main.Server.GetNameDataBasesSP(Db.Server).Cast(Of String))
         ' Servers: this computer, and those whose SQL Server Browser answers (the stand-in runs none).

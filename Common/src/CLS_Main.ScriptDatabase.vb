@@ -323,8 +323,8 @@ Partial Public Class CLS_Main
         Try
             Connect = ""
             ' SqlClient uses Windows authentication while Integrated Security is true and ignores
-            ' Uid and Pwd.
-            Connect = "Integrated Security=true;" & _
+            ' Uid and Pwd, so it follows the program's connection.
+            Connect = "Integrated Security=" & REC_CONNECTION.IntegratedSecurity & ";" & _
                       "Initial Catalog=master;" & _
                       "Data Source=" & REC_CONNECTION.server & ";" & _
                       "Uid=" & REC_CONNECTION.user & ";" & _
