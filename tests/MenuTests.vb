@@ -125,6 +125,9 @@ Public Class MenuTests
             Dim Said = Dialogs(Sub() Assert.False(CLS_Main.AccessMenu.FGetMenu(CLS_Main.FrmMain, "Missing|dll|Frm_X|1|40|100|40")))
             Assert.Contains("فایل زیر پیدا نشد", Said)
             Assert.Contains("Missing.dll", Said)
+            ' A class the dll lacks: no form, the loading screen closes and the menu reports failure.
+            Assert.False(CLS_Main.AccessMenu.FGetMenu(CLS_Main.FrmMain, "Common|dll|Frm_NotThere|1|40|100|40"))
+            Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(F) TypeOf F Is PleaseWait)
         Finally
             CLS_Main.REC_USER.UserNamayeshMenu = False
             Done()

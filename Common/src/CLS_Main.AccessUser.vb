@@ -75,6 +75,9 @@ Partial Public Class CLS_Main
                         PleaseWait.CloseLoadingScreen()
                         CLS_Main.ShowError_Handle(ex, True)
                     End Try
+                Else
+                    PleaseWait.CloseLoadingScreen()
+                    Return False
                 End If
             Catch ex As Exception
                 PleaseWait.CloseLoadingScreen()
