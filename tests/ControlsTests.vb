@@ -318,6 +318,16 @@ Public Class ControlsTests
         Using back = Image.FromStream(New IO.MemoryStream(CType(Common.CLS_Main.Get_return_Sql("select pic from ITITLE", False), Byte())))
             Assert.Equal(New Size(32, 20), back.Size)
         End Using
+        ' A picture kept by its path, loaded while another program has the file open for reading.
+        pic = NewPictureBox()
+        pic.Tag = "path" : pic.U_SavePath = True
+        Dim file = PictureFile(Color.Blue), paths As New DataTable
+        paths.Columns.Add("path") : paths.Rows.Add(file)
+        Using held As New IO.FileStream(file, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
+            Assert.True(Common.CLS_Main.Get_Value_From_Sql_Data_Reader(pic.FindForm(), paths))
+        End Using
+        Assert.Equal(New Size(32, 20), pic.U_Picture.Image.Size)
+        pic.FindForm().Close()
     End Sub
 
     <Fact>

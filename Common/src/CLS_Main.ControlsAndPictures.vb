@@ -286,13 +286,12 @@ Partial Public Class CLS_Main
             If My.Computer.FileSystem.FileExists(Image_Path) Then
                 'Puts the image file into the file stream
                 'so you don't lock the original file
-                Dim fs As New System.IO.FileStream(Image_Path, IO.FileMode.Open, IO.FileAccess.Read)
-                'Put a copy of the picture into the picture box, as the stream closes below
-                Using Img As Image = System.Drawing.Bitmap.FromStream(fs)
-                    Pic.BackgroundImage = New Bitmap(Img)
+                Using fs As New System.IO.FileStream(Image_Path, IO.FileMode.Open, IO.FileAccess.Read)
+                    'Put a copy of the picture into the picture box, as the stream closes below
+                    Using Img As Image = System.Drawing.Bitmap.FromStream(fs)
+                        Pic.BackgroundImage = New Bitmap(Img)
+                    End Using
                 End Using
-                fs.Close()
-                fs.Dispose()
                 Return True
             Else
                 Pic.BackgroundImage = Nothing
@@ -308,12 +307,11 @@ Partial Public Class CLS_Main
             If My.Computer.FileSystem.FileExists(Image_Path) Then
                 'Puts the image file into the file stream
                 'so you don't lock the original file
-                Dim fs As New System.IO.FileStream(Image_Path, IO.FileMode.Open, IO.FileAccess.ReadWrite)
-                Using Img As Image = System.Drawing.Bitmap.FromStream(fs)
-                    Imagee = New Bitmap(Img)
+                Using fs As New System.IO.FileStream(Image_Path, IO.FileMode.Open, IO.FileAccess.Read)
+                    Using Img As Image = System.Drawing.Bitmap.FromStream(fs)
+                        Imagee = New Bitmap(Img)
+                    End Using
                 End Using
-                fs.Close()
-                fs.Dispose()
             End If
             Return Imagee
         Catch ex As Exception
