@@ -287,6 +287,8 @@ Public Class MiscTests
             Assert.Equal({Words("1"), Words("250")}, {Words("1.5"), Words("250.75")})
         Next
         Assert.Equal({"1234567", "1234567", "1234567"}, {MyVal("1,234,567"), GALVANIX.CLS_FUNCTIONS.MyVal("1,234,567"), GALVANIX.CLS_F1.MyVal("1,234,567")})
+        ' A cell's number cut to its integer and decimal widths, also when the integer part fills the width.
+        Assert.Equal({"123.60", "12.50"}, {GALVANIX.CLS_FUNCTIONS.MyFormat_Ashar("12345.6", 3, 2), GALVANIX.CLS_FUNCTIONS.MyFormat_Ashar("12.5", 3, 2)})
         ' Key filters: True = key swallowed. Common's drops "." and "-", GALVANIX's CLS_FUNCTIONS lets them through.
         Dim Keys = Function(F As Func(Of KeyPressEventArgs, Object)) String.Concat("5a.".Select(Function(C) If(CBool(F(New KeyPressEventArgs(C))), "1", "0")))
         Assert.Equal("011", Keys(Function(E) Is_number(E)))

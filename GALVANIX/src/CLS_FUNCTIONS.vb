@@ -541,7 +541,7 @@ Public Class CLS_FUNCTIONS
         Else
             ' The integer part is cut to Ted_Sahih characters from the left. For "12345.6" with
             ' Ted_Sahih 3 and Ted_Ashar 2 the result is "123.60".
-            MyFormat_Ashar = Left(Trim(S) & Space(Ted_Sahih), CInt(IIf(Ted_Sahih > InStr(S, "."), InStr(S, ".") - 1, Ted_Sahih)))
+            MyFormat_Ashar = Left(Trim(S) & Space(Ted_Sahih), CInt(IIf(Ted_Sahih >= InStr(S, "."), InStr(S, ".") - 1, Ted_Sahih)))
         End If
         ' The fraction is padded with zeros and then cut to exactly Ted_Ashar digits. A Ted_Ashar
         ' of 0 drops both the fraction and the dot.
