@@ -419,6 +419,15 @@ Public Class ControlsTests
         Assert.Same(back, b.BackgroundImage)
         b.PerformClick()
         Assert.Equal(1, clicks)
+        ' Rendered picture: the shape follows the picture as the button shows it, stretched over the button.
+        Dim shape As New Bitmap(220, 70)
+        Using Painter = Graphics.FromImage(shape)
+            Painter.Clear(Color.White)
+            Painter.FillRectangle(Brushes.Black, 110, 0, 110, 70)
+        End Using
+        b.BackgroundImage = shape
+        b.U_Render_Picture = True
+        Assert.Equal({True, False}, {b.Region.IsVisible(80, 17), b.Region.IsVisible(20, 17)})
         b.FindForm().Close()
         ' RALDATEC_ButtonKrypton, as Common's Frm_Find sets it: the text given through Values.Text is shown;
         ' its icons need no key, and the 24-pixel one wins over the 32-pixel one.

@@ -442,10 +442,13 @@ Public Class CLS_FUNCTIONS
 
     Public Shared Sub Apply_Icon_To_Control(ByVal Pic_Box1 As Control, ByVal Ctrl_To_Apply As Control, Optional ByVal Change_Size_Control As Boolean = False, Optional ByVal Draw_Pic_To_Control As Boolean = False)
 
-        ' This PictureBox is never sized to its image, so it keeps the default PictureBox size.
-        ' That size is what gets sampled and what Change_Size_Control applies.
+        ' This PictureBox takes the source control's size with the image stretched over it, as
+        ' Draw_Pic_To_Control shows it. That size is what gets sampled and what
+        ' Change_Size_Control applies.
         Dim PicBox1 As New PictureBox
         PicBox1.Image = Pic_Box1.BackgroundImage
+        PicBox1.Size = Pic_Box1.Size
+        PicBox1.SizeMode = PictureBoxSizeMode.StretchImage
         Dim SizePicBox1 As Size = PicBox1.Size
         If TypeOf (Ctrl_To_Apply) Is Form Then
             With DirectCast(Ctrl_To_Apply, Form)
