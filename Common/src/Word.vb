@@ -23,7 +23,6 @@ Partial Public Class CLS_Main
             If Not System.IO.File.Exists(pFileName) Then Return False
             Try
                 oWord = CreateObject("Word.Application")
-                oDoc = CreateObject("Word.Document")
 
                 oWord.Visible = False
                 oDoc = oWord.Documents.Add(pFileName)
