@@ -1,6 +1,6 @@
 ' Stand-in for Microsoft Word's automation objects, which the code reaches late-bound with
-' CreateObject("Word.Application") and CreateObject("Word.Document") (there is no COM here; Excel.vb says
-' how CreateObject finds these classes under Mono). A template is a text file (UTF-8, or any encoding
+' CreateObject("Word.Application") (there is no COM here; Excel.vb says how CreateObject finds these
+' classes under Mono). A template is a text file (UTF-8, or any encoding
 ' with a byte order mark; HTML is text too) in which a bookmark is written {Name} (letters, digits, _).
 ' Setting Bookmarks(Name).Range.Text puts the text in place of the marker, which ends the bookmark as in
 ' Word when the bookmark's whole range is replaced. Documents.Add(template) makes a new document from it,
@@ -58,7 +58,6 @@ Namespace Office.Word
         End Function
     End Class
 
-    <ProgId("Word.Document")>
     Public Class Document
         Friend Text As String = ""
         Friend FullName As String = ""
