@@ -306,7 +306,10 @@ Partial Public Class CLS_Main
             Run_Sql("use master", False, True)
             Proti += "use master " & "IF EXISTS (SELECT name FROM master.dbo.sysdatabases WHERE name = N'" & Replace(Name, "'", "''") & "') "
             Proti += " drop database [" & Replace(Name, "]", "]]") & "]"
+            ' Run_Sql shows and records an error instead of throwing it.
+            _LastErrorMessage = ""
             Run_Sql(Proti, False, True)
+            If _LastErrorMessage <> "" Then Return False
             If Show_MSG Then MsgBox("Delete ok ...", MsgBoxStyle.Information, "")
             Return True
         Catch ex As Exception
