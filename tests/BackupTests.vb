@@ -181,6 +181,10 @@ Public Class BackupTests
         Assert.Equal({True, False}, {CLS_Main.ChangeDB.Exist_Table("T_A"), CLS_Main.ChangeDB.Exist_Table("T_NO")})
         Assert.Equal({True, False}, {CLS_Main.ChangeDB.Exist_View("V_Acc_List_T_CODING2"), CLS_Main.ChangeDB.Exist_View("V_NO")})
         Assert.Equal({True, False}, {CLS_Main.ChangeDB.Exist_SP("SP_T_CODING"), CLS_Main.ChangeDB.Exist_SP("SP_NO")})
+        ' Drop_*: True when dropped.
+        CLS_Main.Run_Sql("create view V_A as select id from T_A", True, True)
+        Assert.Equal({True, True}, {CLS_Main.ChangeDB.Drop_View("V_A"), CLS_Main.ChangeDB.Drop_SP("SP_T_CODING")})
+        Assert.Equal({False, False}, {CLS_Main.ChangeDB.Exist_View("V_A"), CLS_Main.ChangeDB.Exist_SP("SP_T_CODING")})
         Assert.Equal({True, False}, {CLS_Main.ChangeDB.Exist_Col_Type("T_A", "name", "nvarchar"), CLS_Main.ChangeDB.Exist_Col_Type("T_A", "name", "int")})
         Assert.Equal({True, False}, {CLS_Main.ChangeDB.Exist_Col_Len("T_A", "name", "20"), CLS_Main.ChangeDB.Exist_Col_Len("T_A", "name", "30")})
         Assert.True(CLS_Main.ChangeDB.Exist_DataBase_Change(name))

@@ -36,16 +36,18 @@ Partial Public Class CLS_Main
             End Try
         End Function
         Public Shared Function Drop_View(ByVal pViewName As String, Optional ByVal pAdd_dbo2ViewName As Boolean = True, Optional ByVal Show_MSG As Boolean = False, Optional ByVal ShowError As Boolean = True) As Boolean
-            ' Returns True only when Run_Sql reports a count above zero. Any other value,
-            ' including zero, gives False.
+            ' DROP affects no rows, so Run_Sql gives -1 on success too; only an error leaves its
+            ' message.
+            _LastErrorMessage = ""
             Dim xRows As Integer = Run_Sql("DROP VIEW " & IIf(pAdd_dbo2ViewName, "dbo.", "") & pViewName, True, ShowError)
-            If xRows > 0 Then Return True
+            If xRows <> -1 Or _LastErrorMessage = "" Then Return True
             Return False
         End Function
         Public Shared Function Drop_SP(ByVal pProcedureName As String, Optional ByVal pAdd_dbo2ViewName As Boolean = True, Optional ByVal Show_MSG As Boolean = False, Optional ByVal ShowError As Boolean = True) As Boolean
-            ' Same rule as Drop_View: only a count above zero counts as dropped.
+            ' Same rule as Drop_View: only an error counts as not dropped.
+            _LastErrorMessage = ""
             Dim xRows As Integer = Run_Sql("DROP PROCEDURE " & IIf(pAdd_dbo2ViewName, "dbo.", "") & pProcedureName, True, ShowError)
-            If xRows > 0 Then Return True
+            If xRows <> -1 Or _LastErrorMessage = "" Then Return True
             Return False
         End Function
         Public Shared Function Exist_View(ByVal pViewName As String, Optional ByVal pAdd_dbo2ViewName As Boolean = True, Optional ByVal Show_MSG As Boolean = False, Optional ByVal ShowError As Boolean = True) As Boolean
