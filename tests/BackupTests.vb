@@ -157,6 +157,8 @@ Public Class BackupTests
             Assert.Matches("CREATE TABLE (\[dbo\]\.)?\[T_S\]", s)
         Next
         Assert.Contains(vbCr & "IF EXISTS (SELECT name FROM sysobjects WHERE name = 'SP_T_CODING2'", CLS_Main.Server._Ret_Script_Database(name, "N_" & name, "/data/"))
+        ' A new name with a space: the script moves into it by its bracketed name.
+        Assert.Contains(" use [N " & name & "]", CLS_Main.Server._Ret_Script_Database(name, "N " & name, "/data/"))
     End Sub
 
     <Fact>

@@ -517,7 +517,7 @@ Optional ByVal Only_DB As Boolean = False, Optional ByVal Run_Script As Boolean 
             If Only_DB Then
                 Return (mScript_Table + " use master ")
             Else
-                mScript_Table += (" use " & New_Name & vbCr) & IIf(Insert_GO, " GO ", "") + vbCr
+                mScript_Table += (" use [" & New_Name & "]" & vbCr) & IIf(Insert_GO, " GO ", "") + vbCr
             End If
             Dim p As Integer
             '-------------------- Get Script Tables And Indexes
