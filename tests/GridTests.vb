@@ -146,6 +146,9 @@ Public Class GridTests
             g.GetSumIn()
             Assert.Equal(c.Item2, CDbl(sum(2, 1).Value))
         Next
+        ' Columns to total given by their indexes.
+        g.U_SetColsSum("0", True)
+        Assert.Equal(6.0, CDbl(sum(0, 0).Value))
         g.FindForm.Close()
     End Sub
 

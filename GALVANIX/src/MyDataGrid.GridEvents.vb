@@ -25,7 +25,7 @@ Partial Public Class MyDataGrid
     End Sub
 #Region "DoCalc"
     ''' <summary>
-    ''' pCols is a comma list added to COLS_SUM; empty pCols adds every Int32, Int64 or Double
+    ''' pCols is a comma list of column indexes added to COLS_SUM; empty pCols adds every Int32, Int64 or Double
     ''' column by index. Without pClear_COLS_SUM entries are appended, so repeats can build up.
     ''' </summary>
     Public Sub U_SetColsSum(ByVal pCols As String, Optional ByVal pClear_COLS_SUM As Boolean = False, Optional ByVal Do_Calc As Boolean = True)
@@ -33,7 +33,7 @@ Partial Public Class MyDataGrid
             Dim VR() = pCols.Split(","c)
             If pClear_COLS_SUM Then COLS_SUM.Clear()
             For Z As Integer = LBound(VR) To UBound(VR)
-                COLS_SUM.Add(VR(Z))
+                COLS_SUM.Add(CInt(VR(Z)))
             Next
         Else
             If pClear_COLS_SUM Then COLS_SUM.Clear()
